@@ -1,0 +1,19 @@
+Imports System.Windows.Forms
+
+Public Class FocusMenuStrip
+  Inherits MenuStrip
+  Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+    ' With no open forms, every message passes through.
+    If Application.OpenForms.Count > 0 AndAlso Not Application.OpenForms(0).ContainsFocus Then
+      Select Case m.Msg
+        Case &H200 ' WM_MOUSEMOVE
+          ' Swallowed so hovering never highlights items while the form lacks focus.
+          Exit Select
+        Case Else
+          MyBase.WndProc(m)
+      End Select
+    Else
+      MyBase.WndProc(m)
+    End If
+  End Sub
+End Class
