@@ -13,7 +13,7 @@ using System.Web.UI.HtmlControls;
 using System.Xml;
 using WFM70.Lib;
 
-namespace WFM70
+namespace WFM70.Lib
 {
 	/// <summary>
 	/// Static helpers shared by every request in the application; the static fields below hold

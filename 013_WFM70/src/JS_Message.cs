@@ -5,6 +5,7 @@ using System.Resources;
 
 using System.Web.UI;
 using System.Data.SqlClient;
+using WFM70.Lib;
 
 namespace WFM70
 {

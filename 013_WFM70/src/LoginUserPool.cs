@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using System.Web;
+using WFM70.Lib;
 
 namespace WFM70
 {

@@ -7,7 +7,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// CallBack_Del에 대한 요약 설명입니다.
 	/// </summary>
-	public class CallBack_Del : WFM70.Lib.ConBasePage
+	public class CallBack_Del : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.DropDownList Ddl_Area;
 		protected System.Web.UI.WebControls.Button Btn_Ok;

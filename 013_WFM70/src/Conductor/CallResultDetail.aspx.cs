@@ -10,7 +10,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// CallResultDetail에 대한 요약 설명입니다.
 	/// </summary>
-	public class CallResultDetail : WFM70.Lib.ConBasePage
+	public class CallResultDetail : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.HtmlControls.HtmlInputText txtSDate;
 		protected System.Web.UI.HtmlControls.HtmlInputText txtEDate;

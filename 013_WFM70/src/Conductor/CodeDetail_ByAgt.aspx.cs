@@ -11,7 +11,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// CodeDetail_ByAgt에 대한 요약 설명입니다.
 	/// </summary>
-	public class CodeDetail_ByAgt : WFM70.Lib.ConBasePage
+	public class CodeDetail_ByAgt : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.DataGrid Grid_List;
 		protected System.Web.UI.HtmlControls.HtmlInputText txtSDate;

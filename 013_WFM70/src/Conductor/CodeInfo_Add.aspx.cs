@@ -7,7 +7,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// 서버 추가 페이지
 	/// </summary>
-	public class CodeInfo_Add : WFM70.Lib.ConBasePage
+	public class CodeInfo_Add : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.Literal Literal_Msg;
 		protected System.Web.UI.WebControls.Button Btn_Delete;

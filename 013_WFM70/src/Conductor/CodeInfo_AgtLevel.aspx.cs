@@ -10,7 +10,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// CodeInfo_AgtLevel 페이지
 	/// </summary>
-	public class CodeInfo_AgtLevel : WFM70.Lib.ConBasePage
+	public class CodeInfo_AgtLevel : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.Literal Literal_Msg;
 		protected System.Web.UI.WebControls.Button Btn_Save;

@@ -11,7 +11,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// 슈퍼바이저 레벨별 사용권한 설정
 	/// </summary>
-	public class CondEnv_Power : WFM70.Lib.ConBasePage
+	public class CondEnv_Power : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.DropDownList ddl_AdmLevel;
 		protected System.Web.UI.HtmlControls.HtmlGenericControl wndtitle;

@@ -8,7 +8,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	/// Main에 대한 요약 설명입니다.
 	/// </summary>
-	public class Main : WFM70.Lib.ConBasePage
+	public class Main : WFM70.Conductor.ConBasePage
 	{
 		private void Page_Load(object sender, System.EventArgs e)
 		{

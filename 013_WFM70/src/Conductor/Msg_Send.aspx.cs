@@ -9,7 +9,7 @@ namespace WFM70.Conductor
 	/// <summary>
 	///		Msg_Send에 대한 요약 설명입니다.
 	/// </summary>
-	public class Msg_Send : WFM70.Lib.ConBasePage
+	public class Msg_Send : WFM70.Conductor.ConBasePage
 	{
 		protected System.Web.UI.WebControls.Button Btn_MsgSend;
 		protected System.Web.UI.WebControls.TextBox Edt_Msg;

@@ -9,7 +9,6 @@ using System.Web.UI.HtmlControls;
 using System.Text;
 
 using WFM70.Lib;
-using WFM70.Control;
 
 namespace WFM70.Conductor
 {

@@ -30,6 +30,20 @@ namespace WFM70.Lib
 		// The response from the remote device.
 		private string response = "";
 
+		/// <summary>
+		/// ServerIP:Port is polled with packets of class ClassID carrying AddData; a reply is kept
+		/// only within the reply window from the last read (GetRecvData).
+		/// </summary>
+		public ClientSoClass(string ServerIP, int Port, string ClassID, string AddData)
+		{
+			_svrIP = ServerIP;
+			_port = Port;
+			_clsID = ClassID;
+			_addData = AddData;
+			_duration = new TimeSpan(0, 0, 30);
+			_lastReq = DateTime.Now;
+		}
+
 		public string DataToSend
 		{
 			set { _sendData = value; }
