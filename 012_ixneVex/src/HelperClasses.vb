@@ -227,6 +227,15 @@ Public Class AlroLioSplit
         End Set
     End Property
 
+    ''' <summary>
+    ''' The statistics read from the wallboard control, the same slots Values gives.
+    ''' </summary>
+    Friend ReadOnly Property strStats() As String()
+        Get
+            Return strValues
+        End Get
+    End Property
+
     Friend Property Values() As Array
         Get
             ' Returns the internal array itself, so writes through it change this split.

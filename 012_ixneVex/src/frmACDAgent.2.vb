@@ -74,7 +74,7 @@ Partial Friend Class frmACDAgent
     Dim strRing As String = ""
     Dim intDefaultBreak As Integer = 0
     Dim sndRinger As New Media.SoundPlayer(My.Resources.Ring)
-    Dim dlgOpt As Form = Nothing
+    Dim dlgOpt As dlgOptions = Nothing
     Class strSplitStructure
         Public strSplits As String
         Public strAgtStatus As String
@@ -99,14 +99,14 @@ Partial Friend Class frmACDAgent
     Dim bConfReconnect As Boolean = False
     Dim bCallRec As Boolean = False
     Dim strLastDialed As String = Nothing
-    Dim nCallType As Integer = 0, nPrevCallType As Integer = 0, nxferType As Integer = 0
+    Dim nCallType As Integer = 0
     Dim hkyAsciVaues As New Hashtable
     Dim dtHotKeys As New DataTable
     Dim xmlFilePath As String = My.Application.Info.DirectoryPath
     ''' <summary>
     ''' Holds 14 entries, indexed 0 to 13.
     ''' </summary>
-    Dim hkyShortcuts(13) As HotkeyList
+    Friend hkyShortcuts(13) As Global.ixneVex.HotkeyList
     Public WithEvents tapi As New TAPILine
 
     ' for screen pop
@@ -119,8 +119,6 @@ Partial Friend Class frmACDAgent
     ''' Declared as Object, so calls on it are late-bound; Option Strict Off allows this.
     ''' </summary>
     Shared dlgPwd As Object
-    Shared dlgSI As dlgChangeSplitInfo
-    Shared dlgOnlineHelp As dlgHelp
 
     Dim nLoginSplits As Integer = 0
     Dim strMode As String = "0"
@@ -142,10 +140,6 @@ Partial Friend Class frmACDAgent
     Dim nAgtStatItems As Integer = 0
 
     '*****     VARIABLES FOR PHONE LIST      *****
-    Shared dlgFavorite As dlgAddFavorite
-    Shared dlgMessage As dlgMessageList
-    Shared dlgSubmitMessage As dlgSubmitMessage
-    Shared dlgDatabase As dlgDBQuery
     Shared dsCallerSACD As DataSet
     Dim objMessageTable As DataTable
     Dim nPrevCallInfoCnt As Integer = 0

@@ -64,9 +64,9 @@ Partial Friend Class frmACDAgent
                     ' A row bound to Ctrl+Q is stored with an empty key and is never assigned to a
                     ' menu item.
                     If drRowA.Item(1).ToString = "Ctrl+Q" Then
-                        hkyShortcuts(rows) = New HotkeyList(drRowA.Item(0).ToString, "")
+                        hkyShortcuts(rows) = New Global.ixneVex.HotkeyList(drRowA.Item(0).ToString, "")
                     Else
-                        hkyShortcuts(rows) = New HotkeyList(drRowA.Item(0).ToString, drRowA.Item(1).ToString)
+                        hkyShortcuts(rows) = New Global.ixneVex.HotkeyList(drRowA.Item(0).ToString, drRowA.Item(1).ToString)
                         If Not String.IsNullOrEmpty(drRowA.Item(1).ToString.Trim) Then
                             AssignHotKey(drRowA.Item(0).ToString, drRowA.Item(1).ToString)
                         End If
