@@ -1,4 +1,5 @@
 using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
 using System.Security;
 
 internal partial class Module
@@ -8,23 +9,23 @@ internal partial class Module
     /// value with no HRESULT-to-exception translation, so callers must check the int result
     /// themselves.
     /// </summary>
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public static extern int ComnDBLogOut();
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int ComnGetPrivateProfileString(sbyte* p0, sbyte* p1, sbyte* p2, sbyte* p3, int p4, sbyte* p5);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern sbyte* strcpy(sbyte* p0, sbyte* p1);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int ComnDBLogOn(sbyte* p0, sbyte* p1, sbyte* p2);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public static extern void exit(int p0);
 
@@ -32,43 +33,43 @@ internal partial class Module
     /// The byte counts for memset, memcmp and memcpy are unsigned, so a negative int cast to uint
     /// becomes a huge length.
     /// </summary>
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern void* memset(void* p0, int p1, uint p2);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int memcmp(void* p0, void* p1, uint p2);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern void* memcpy(void* p0, void* p1, uint p2);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int ComnGetSharedMemory(int p0, sbyte** p1, int p2, int p3);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public static extern int ComnGetMessageQueue(int p0, int p1, int p2);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern uint strlen(sbyte* p0);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("ComnIODS")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int ComnGetPrivateProfileInt(sbyte* p0, sbyte* p1, int p2, sbyte* p3);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("kernel32")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int DeleteFileA(sbyte* p0);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public unsafe static extern int _access(sbyte* p0, int p1);
 
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    [DllImport("libcmt")]
     [SuppressUnmanagedCodeSecurity]
     public static extern uint _mainCRTStartup();
 
