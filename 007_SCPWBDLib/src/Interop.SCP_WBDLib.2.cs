@@ -300,7 +300,6 @@ namespace SCP_WBDLib
         }
         public void Dispose()
         {
-            Finalize();
             System.GC.SuppressFinalize(this);
         }
     }

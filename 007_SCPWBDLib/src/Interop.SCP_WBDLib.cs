@@ -79,6 +79,14 @@ namespace SCP_WBDLib {
 	[TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl)]
 	[ComSourceInterfaces("SCP_WBDLib._DSCP_WBDEvents\0\0")]
 	public class SCP_WBDClass : _DSCP_WBD, SCP_WBD, _DSCP_WBDEvents_Event {
+		[DispId(1)]
+		public virtual extern int DataCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
+
+		public virtual extern event _DSCP_WBDEvents_ReadyStateChangeEventHandler ReadyStateChange;
+		public virtual extern event _DSCP_WBDEvents_DataReceiveEventHandler DataReceive;
+		public virtual extern event _DSCP_WBDEvents_DisConnectServerEventHandler DisConnectServer;
+		public virtual extern event _DSCP_WBDEvents_ServerMessageEventHandler ServerMessageEvent;
+
 		/// <summary>
 		/// Each member is reached through IDispatch by its DispId, not by name or order. The
 		/// DispIds here must match _DSCP_WBD exactly, or calls reach the wrong member.
@@ -147,6 +155,13 @@ namespace SCP_WBDLib {
 	[Guid("FA519CAE-743A-485F-8565-2580575DC6E3")]
 	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	public interface _DSCP_WBD {
+		/// <summary>
+		/// How many statistics the wallboard sends; SaveDataProcess then fills positions 0 to
+		/// DataCount - 1.
+		/// </summary>
+		[DispId(1)]
+		int DataCount { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
+
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		[DispId(3)]
 		void SetSVRIP([In][MarshalAs(UnmanagedType.BStr)] string lpszSVRIP);

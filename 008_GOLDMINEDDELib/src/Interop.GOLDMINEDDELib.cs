@@ -47,6 +47,8 @@ namespace GOLDMINEDDELib
     [ComSourceInterfaces("GOLDMINEDDELib._DGoldMineDDEEvents\0\0")]
     public class GoldMineDDEClass : _DGoldMineDDE, GoldMineDDE, _DGoldMineDDEEvents_Event
     {
+        public virtual extern event _DGoldMineDDEEvents_OnGmDDEEventEventHandler OnGmDDEEvent;
+
         // Methods:
         [DispId(1)]
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]

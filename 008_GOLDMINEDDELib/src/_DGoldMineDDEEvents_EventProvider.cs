@@ -100,6 +100,12 @@ namespace GOLDMINEDDELib
             }
         }
 
+        event _DGoldMineDDEEvents_OnGmDDEEventEventHandler _DGoldMineDDEEvents_Event.OnGmDDEEvent
+        {
+            add { add_OnGmDDEEvent(value); }
+            remove { remove_OnGmDDEEvent(value); }
+        }
+
         public _DGoldMineDDEEvents_EventProvider(Object objSource)
         {
             // Throws InvalidCastException if the source is not a connection point container.

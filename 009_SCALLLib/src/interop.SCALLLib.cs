@@ -9,7 +9,7 @@ namespace SCALLLib
 	/// must live on a thread that can pump COM messages for the event handlers to fire.
 	/// </summary>
 	[global::System.Runtime.InteropServices.ComImport, global::System.Runtime.InteropServices.Guid("618CB2BC-2366-4FCE-91AB-BE38B451CABA"), global::System.Runtime.InteropServices.ComSourceInterfaces("SCALLLib._DSCallEvents\0\0"), global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None), global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate | global::System.Runtime.InteropServices.TypeLibTypeFlags.FControl)]
-	public class SCallClass : global::SCALLLib._DSCall, global::SCALLLib.SCall, global::SCALLLib._DSCallEvents_Event
+	public partial class SCallClass : global::SCALLLib._DSCall, global::SCALLLib.SCall, global::SCALLLib._DSCallEvents_Event
 	{
 		/// <summary>
 		/// Every member is an InternalCall stub that the runtime routes through COM by its DispId.
