@@ -3,6 +3,11 @@ Imports System
 
 Public Class MyToolStrip
     Inherits ToolStrip
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' Only OpenForms(0) is checked for focus. When no form is open, every message passes
         ' through.

@@ -58,4 +58,48 @@ Partial Class frmACDAgent
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuPassword As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuStnLock As System.Windows.Forms.ToolStripMenuItem
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents AgentWindowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EndWrapUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem24 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem25 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem26 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem27 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem30 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem31 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem45 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem46 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsCall As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cbtAnswer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbtRelease As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbtHold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbtPickup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbtTransfer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblCall1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall7 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblCall8 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents AutoLogDelTimer As System.Windows.Forms.Timer
+    Friend WithEvents TopToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents BottomToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents LeftToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents RightToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ContentPanel As System.Windows.Forms.ToolStripContentPanel
 End Class

@@ -21,16 +21,16 @@ Partial Friend Class frmACDAgent
     Friend WithEvents ConsultFailTimer As System.Windows.Forms.Timer
 
     Private pntLocation As Point = New Point
-    Private blnInCall As Boolean = False
+    Friend blnInCall As Boolean = False
 
     Dim bFlag As Boolean = False
-    Dim bBreak As Boolean = False
-    Dim bXfer As Boolean = False
-    Dim bConf As Boolean = False
+    Friend bBreak As Boolean = False
+    Friend bXfer As Boolean = False
+    Friend bConf As Boolean = False
     Dim bLog1 As Boolean = False
     Dim bExWrap As Boolean = False
-    Dim bMultiGrp As Boolean = False
-    Dim bEnbCompCancel As Boolean = False
+    Friend bMultiGrp As Boolean = False
+    Friend bEnbCompCancel As Boolean = False
     Dim bAgtIDReadOnly As Boolean = False
     Dim bAgtDevReadOnly As Boolean = False
     Dim bUseCallRecorder As Boolean = False
@@ -46,16 +46,16 @@ Partial Friend Class frmACDAgent
     Private bCallrecPrsd As Boolean = False
 
 
-    Private bIn As Boolean = False
+    Friend bIn As Boolean = False
     Private bMax As Boolean = False
-    Private bAgtStatFlag As Boolean = True
-    Private bSplitStatFlag As Boolean = True
+    Friend bAgtStatFlag As Boolean = True
+    Friend bSplitStatFlag As Boolean = True
     Dim bRegRead As Boolean = False
 
 
     Private bInSockCLosed As Boolean = False
     Private intRetry As Integer = 0
-    Private strAgtIDchg As String = Nothing
+    Friend strAgtIDchg As String = Nothing
     Private bDND As Boolean = False
     Private bUserDND As Boolean = False
 
@@ -63,18 +63,18 @@ Partial Friend Class frmACDAgent
     Private bConsultfailed As Boolean = False
     Private bCallerDataLoaded As Boolean = False
     Dim bLogCreated As Boolean = False
-    Dim strLanguage As String = "English"
-    Dim blnScreenPop As Boolean = True
-    Dim blnBringToFore As Boolean = True
-    Dim blnPlaySound As Boolean = True
-    Dim blnScreenPopTop As Boolean = False
-    Dim bCIM As Boolean = False
-    Dim nLogLevel As Integer = 1
+    Friend strLanguage As String = "English"
+    Friend blnScreenPop As Boolean = True
+    Friend blnBringToFore As Boolean = True
+    Friend blnPlaySound As Boolean = True
+    Friend blnScreenPopTop As Boolean = False
+    Friend bCIM As Boolean = False
+    Friend nLogLevel As Integer = 1
     Dim strFolder As String = "C:\temp"
-    Dim strRing As String = ""
-    Dim intDefaultBreak As Integer = 0
+    Friend strRing As String = ""
+    Friend intDefaultBreak As Integer = 0
     Dim sndRinger As New Media.SoundPlayer(My.Resources.Ring)
-    Dim dlgOpt As dlgOptions = Nothing
+    Friend dlgOpt As dlgOptions = Nothing
     Class strSplitStructure
         Public strSplits As String
         Public strAgtStatus As String
@@ -87,21 +87,21 @@ Partial Friend Class frmACDAgent
     ''' <summary>
     ''' VB array bounds are inclusive; strBreaks(7) holds the eight slots 0 to 7.
     ''' </summary>
-    Dim strBreaks(7) As String
-    Dim strSplitStats(8) As AlroLioSplit
-    Dim sttStatistics(28) As AlroLioStat
-    Dim sttAgtStats(16) As AlroLioAgentStat
-    Dim cdtCallerInfo(10) As CallerData
+    Friend strBreaks(7) As String
+    Friend strSplitStats(8) As AlroLioSplit
+    Friend sttStatistics(28) As AlroLioStat
+    Friend sttAgtStats(16) As AlroLioAgentStat
+    Friend cdtCallerInfo(10) As CallerData
     Dim bEmergency As Boolean = False
     Dim bMsgBox As Boolean = False
     Dim bCallConferenced As Boolean = False
     Dim bConsultCallType As Integer = 0
     Dim bConfReconnect As Boolean = False
     Dim bCallRec As Boolean = False
-    Dim strLastDialed As String = Nothing
-    Dim nCallType As Integer = 0
-    Dim hkyAsciVaues As New Hashtable
-    Dim dtHotKeys As New DataTable
+    Friend strLastDialed As String = Nothing
+    Friend nCallType As Integer = 0
+    Friend hkyAsciVaues As New Hashtable
+    Friend dtHotKeys As New DataTable
     Dim xmlFilePath As String = My.Application.Info.DirectoryPath
     ''' <summary>
     ''' Holds 14 entries, indexed 0 to 13.
@@ -114,13 +114,13 @@ Partial Friend Class frmACDAgent
     ''' <summary>
     ''' Shared, so the list is replaced on each form load. It is created before AutoLogin.
     ''' </summary>
-    Shared dlgPopList As List(Of dlgScreenPop)
+    Friend Shared dlgPopList As List(Of dlgScreenPop)
     ''' <summary>
     ''' Declared as Object, so calls on it are late-bound; Option Strict Off allows this.
     ''' </summary>
     Shared dlgPwd As Object
 
-    Dim nLoginSplits As Integer = 0
+    Friend nLoginSplits As Integer = 0
     Dim strMode As String = "0"
     Shared blnCancelLogin As Boolean
 
@@ -130,26 +130,26 @@ Partial Friend Class frmACDAgent
     Dim bSplitList As Boolean = False
 
     '**** VARIABLES FOR WALL BOARD ****
-    Dim bWallBoard As Boolean = False
+    Friend bWallBoard As Boolean = False
     Dim bMsgTicker As Boolean = False
-    Dim bAgtStat As Boolean = False
+    Friend bAgtStat As Boolean = False
     Dim xmlDataSet As DataSet
     Dim xmlDataTable As DataTable
-    Dim nStateTime As Integer = 0
-    Dim nWBItems As Integer = 0
-    Dim nAgtStatItems As Integer = 0
+    Friend nStateTime As Integer = 0
+    Friend nWBItems As Integer = 0
+    Friend nAgtStatItems As Integer = 0
 
     '*****     VARIABLES FOR PHONE LIST      *****
     Shared dsCallerSACD As DataSet
     Dim objMessageTable As DataTable
     Dim nPrevCallInfoCnt As Integer = 0
-    Shared pntScreenPopPos As Point
-    Shared pntCallLogPos As Point
+    Friend Shared pntScreenPopPos As Point
+    Friend Shared pntCallLogPos As Point
     Shared pntMessagePos As Point
-    Shared pntAddFavePos As Point
-    Shared pntDialPos As Point
-    Shared pntConfPos As Point
-    Shared pntXferPos As Point
+    Friend Shared pntAddFavePos As Point
+    Friend Shared pntDialPos As Point
+    Friend Shared pntConfPos As Point
+    Friend Shared pntXferPos As Point
 
     Declare Auto Function SetWindowText Lib "user32" (ByVal hWnd As Integer, ByVal lpstring As String) As Integer
 
