@@ -118,9 +118,11 @@ int ComnDBLogOn(const char *dsn, const char *uid, const char *pwd)
     ((odbc_setenv_t)dlsym(odbc, "SQLSetEnvAttr"))(hEnv, 200 /*ODBC_VERSION*/, (void *)3, 0);
     if (((odbc_alloc_t)dlsym(odbc, "SQLAllocHandle"))(2 /*DBC*/, hEnv, &hDbc) & ~1)
         return -1;
-    if (strchr(dsn, '='))   /* a connection string (Driver=...;Server=...) rather than a DSN name */
-        rc = ((odbc_drvconn_t)dlsym(odbc, "SQLDriverConnect"))(hDbc, NULL, dsn, -3, NULL, 0, NULL, 0);
-    else
+    if (strchr(dsn, '=')) { /* a connection string (Driver=...;Server=...) rather than a DSN name */
+        char conn[1024];
+        snprintf(conn, sizeof conn, "%s;UID=%s;PWD=%s", dsn, uid, pwd);
+        rc = ((odbc_drvconn_t)dlsym(odbc, "SQLDriverConnect"))(hDbc, NULL, conn, -3, NULL, 0, NULL, 0);
+    } else
         rc = ((odbc_conn_t)dlsym(odbc, "SQLConnect"))(hDbc, dsn, -3, uid, -3, pwd, -3);
     return (rc & ~1) ? -1 : 0;
 }
