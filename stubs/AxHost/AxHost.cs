@@ -27,6 +27,7 @@ public abstract class AxHost : Control, ISupportInitialize
     protected AxHost(string clsid)
     {
         this.clsid = new Guid(clsid);
+        SetVisibleCore(false);
     }
 
     protected delegate void AboutBoxDelegate();
