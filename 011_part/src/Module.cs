@@ -5,39 +5,39 @@ using System.Security;
 
 partial class Module
 {
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int strncmp(sbyte *p0, sbyte *p1, uint p2);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int ComnGetPrivateProfileString(sbyte *p0, sbyte *p1, sbyte *p2, sbyte *p3, int p4, sbyte *p5);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe sbyte* strcpy(sbyte *p0, sbyte *p1);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe void *memset(void *p0, int p1, uint p2);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern void exit(int p0);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int ComnPutPrivateProfileString(sbyte *p0, sbyte *p1, sbyte *p2, int p3, sbyte *p4);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int strcmp(sbyte *p0, sbyte *p1);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe sbyte* ComnRTrim(sbyte *p0, int p1);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int IodsCampIdx(sbyte *p0);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe sbyte* strncpy(sbyte *p0, sbyte *p1, uint p2);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe void GetCurTime(int p0, int p1, sbyte p2, sbyte *p3);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe void tbncopy(sbyte *p0, sbyte *p1, int p2);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int FindAgtID(sbyte *p0);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int ComnGetSharedMemory(int p0, sbyte **p1, int p2, int p3);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("ComnIODS"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe int ComnGetPrivateProfileInt(sbyte *p0, sbyte *p1, int p2, sbyte *p3);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern unsafe uint strlen(sbyte *p0);
-    [MethodImpl(MethodImplOptions.Unmanaged|MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity] 
+    [DllImport("libcmt"), SuppressUnmanagedCodeSecurity] 
     public static extern uint _mainCRTStartup();
 
     /// <summary>
