@@ -145,6 +145,10 @@ public abstract class AxHost : Control, ISupportInitialize
 
     private static Type FindControl(Assembly assembly, Guid clsid)
     {
+        if (assembly.GlobalAssemblyCache || assembly.IsDynamic)
+        {
+            return null;
+        }
         Type[] types;
         try
         {
