@@ -123,7 +123,7 @@ Partial Public Class dlgOptions
     End Sub
 
 
-    Private Sub dlgOptions_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlgOptions_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         Dim i As Integer
 
         ' Setup runs only when the dialog becomes visible; hiding it changes nothing.

@@ -211,7 +211,7 @@ Partial Friend Class frmACDAgent
         End If
     End Sub
 
-    Private Sub AutoAnswerTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AutoAnswerTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoAnswerTimer.Tick
         'Added for CR019
         Dim RetVal As Long, szCallID As String
         ' The timer turns itself off first, so each ring is answered at most once, even if the
@@ -275,15 +275,15 @@ Partial Friend Class frmACDAgent
         End If
     End Sub
 
-    Private Sub RequestAssistanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RequestAssistanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RequestAssistanceToolStripMenuItem.Click
         Req_Assistance()
     End Sub
 
-    Private Sub RecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecordToolStripMenuItem.Click
         Record()
     End Sub
 
-    Private Sub AUtoEndWrapUpTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AUtoEndWrapUpTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AUtoEndWrapUpTimer.Tick
         Dim RetVal As Long
         If Me.dlgScreenPop IsNot Nothing Then
             'changes for CR069
@@ -344,7 +344,7 @@ AutoEndWrapUpTimer_Tick_Exit:
 
     '<Change Begin CR050>
     'Changes for CR053
-    Private Sub DisconnectFailTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DisconnectFailTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectFailTimer.Tick
         Dim RetVal As Long
         ' This timer fires once per failed disconnect and then forces wrap-up to end.
         DisconnectFailTimer.Enabled = False
@@ -364,7 +364,7 @@ AutoEndWrapUpTimer_Tick_Exit:
         ShowLastErrorMsg("End Wrapup", "DisconnectFailTimer_Tick", False, False, False, True, False)
     End Sub
     '< Change Begin CR043 >
-    Private Sub FavAgtStateTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FavAgtStateTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FavAgtStateTimer.Tick
         ' Only a null check guards this call; the favorites form is not checked for disposal
         ' first.
         If childFrmFavList IsNot Nothing Then
@@ -373,7 +373,7 @@ AutoEndWrapUpTimer_Tick_Exit:
     End Sub
     '< Change End CR043 >
     '<Change Begin CR050> '<Change Begin ITR 7460/ITR 7836 >
-    Private Sub ExtendWrapUpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExtendWrapUpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExtendWrapUpToolStripMenuItem.Click
         If nLogLevel > 0 Then Log(5, 1, "LOG", "", "Extend Wrap-up", "", 0, "Wrap-up Extended")
         tbtWrapup.Text = "CnclWrapup"
         ' Stopping the auto-end timer keeps wrap-up open until the agent ends it from the menu.
@@ -384,7 +384,7 @@ AutoEndWrapUpTimer_Tick_Exit:
         tbtWrapup.ToolTipText = objRes.LoadString(111)
         '<Change End  ITR 7460/ITR 7836 >
     End Sub
-    Private Sub EndWrapUpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EndWrapUpToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EndWrapUpToolStripMenuItem.Click
         Dim RetVal As Long
         'Disable auto end wrap-up timer
         RetVal = AxSCall1.CtiEndReady()

@@ -67,7 +67,7 @@ Partial Friend Class frmACDAgent
     ''' logged in and only if their own menu is checked. The two wallboards also need bSplitStatFlag
     ''' or bAgtStatFlag.
     ''' </summary>
-    Private Sub MainWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MainWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainWindowToolStripMenuItem.Click
 
         ' *******************************
         ' Check menu to show main window
@@ -162,7 +162,7 @@ Partial Friend Class frmACDAgent
     ''' Copies the statistics returned by the wallboard control into the split and agent arrays,
     ''' then refreshes the wallboards. Nothing is read while nSelItemIndex is Nothing.
     ''' </summary>
-    Private Sub AxSCP_WBD1_DataReceive(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxSCP_WBD1_DataReceive(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxSCP_WBD1.DataReceive
         Dim nCount As Integer
         Dim i As Integer
         Dim j As Integer
@@ -258,7 +258,7 @@ Partial Friend Class frmACDAgent
         End Try
     End Sub
 
-    Private Sub AxSCP_WBD1_ServerMessageEvent(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxSCP_WBD1_ServerMessageEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxSCP_WBD1.ServerMessageEvent
 
         Dim _serverMessage As String
 
@@ -378,7 +378,7 @@ Partial Friend Class frmACDAgent
         End Try
     End Sub
 
-    Private Sub AgentWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AgentWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgentWindowToolStripMenuItem.Click
         AgentWindow()
     End Sub
 
@@ -458,7 +458,7 @@ Partial Friend Class frmACDAgent
     ''' before today. Times are ignored: a file created Monday at 23:59 is removed on Saturday at
     ''' 00:01. Subfolders are not searched.
     ''' </summary>
-    Private Sub AutoLogDelTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AutoLogDelTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoLogDelTimer.Tick
         ' *** Delete Log older than 5 days
         Dim dtFileStamp As Date
         Dim strFileName As String
@@ -538,7 +538,7 @@ Partial Friend Class frmACDAgent
         End Try
     End Sub
 
-    Private Sub LblStatusCall1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LblStatusCall1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblStatusCall1.Click
 
         ' ******************************************
         ' *** Check BorderSides property to see if active:
@@ -558,7 +558,7 @@ Partial Friend Class frmACDAgent
 
     End Sub
 
-    Private Sub LblStatusCall2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LblStatusCall2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblStatusCall2.Click
 
         ' ******************************************
         ' *** Check BorderSides property to see if active:
@@ -784,7 +784,7 @@ Partial Friend Class frmACDAgent
     ''' Each tick counts as one second in the current state. For example, 3725 ticks show
     ''' "01:02:05", and 90061 ticks show "1.01:01:01" with the day count in front.
     ''' </summary>
-    Private Sub AgentStateTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AgentStateTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgentStateTimer.Tick
         Dim intHH As String
         Dim intMM As String
         Dim intSS As String

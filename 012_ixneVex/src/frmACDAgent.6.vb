@@ -291,7 +291,7 @@ Partial Friend Class frmACDAgent
         bConfPrsd = False
     End Sub
 
-    Private Sub lblCall_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub lblCall_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblCall1.MouseUp, lblCall2.MouseUp, lblCall3.MouseUp, lblCall4.MouseUp, lblCall5.MouseUp, lblCall6.MouseUp, lblCall7.MouseUp, lblCall8.MouseUp
         Dim mp As Point = Control.MousePosition 'MousePosition method returns the mouse position not relative to form.
 
         ' InStr returns 0 when "No Call" is absent, so only labels showing a real call select it.

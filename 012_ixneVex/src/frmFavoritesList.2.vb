@@ -82,7 +82,7 @@ Partial Public Class frmFavoritesList
     End Function
 
 
-    Private Sub frmFavoritesList_Move(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmFavoritesList_Move(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Move
         ' Error Trapping: Complete
         '------------------------------------------------------------------------------
         '   Reposition the Favorite Call Popup Menu so that it stays consistent with
@@ -121,7 +121,7 @@ Partial Public Class frmFavoritesList
         '------------------------------------------------------------------------------
         Return nFavCnt
     End Function
-    Private Sub mnuCall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCall.Click
         ' Error Trapping: Complete
         '------------------------------------------------------------------------------
         ' Front of Hierarchy to initiate the Call Method
@@ -184,7 +184,7 @@ Partial Public Class frmFavoritesList
 
 
     End Sub
-    Private Sub mnuXfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuXfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuXfer.Click
         ' Error Trapping: Complete
         '------------------------------------------------------------------------------
         ' Front of Hierarchy to initiate the Transfer Method
@@ -245,7 +245,7 @@ Partial Public Class frmFavoritesList
 
     End Sub
 
-    Private Sub frmFavoritesList_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmFavoritesList_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Error Trapping: Complete
         '------------------------------------------------------------------------------
         '   Set the Popup Menu
@@ -259,7 +259,7 @@ Partial Public Class frmFavoritesList
         End Try
 
     End Sub
-    Private Sub mnuConf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuConf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConf.Click
         ' Error Trapping: Complete
         '------------------------------------------------------------------------------
         ' Front of Hierarchy to initiate the Conferencing the Favorite
@@ -371,53 +371,53 @@ Partial Public Class frmFavoritesList
     End Sub
 #Region "Main Form Functions"
     '  Frees up the need to re-position the cursor each time from the CallControl Window
-    Private Sub AgentWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AgentWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgentWindowToolStripMenuItem.Click
         ' These handlers forward to the owner and cast it to frmACDAgent without a catch. Only the
         ' exit handler below catches a failure.
         CType(Me.Owner, frmACDAgent).AgentWindow()
     End Sub
-    Private Sub OptionsWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptionsWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsWindowToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).OptionsWindow()
     End Sub
-    Private Sub DialToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DialToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DialToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Dial()
     End Sub
     '-- We only need one Code Unit for the calls (from CSTATION function)
-    Private Sub AnswerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnswerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnswerToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Answer()
     End Sub
-    Private Sub DisconnectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DisconnectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Disconnect()
     End Sub
-    Private Sub RedialToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RedialToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedialToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Redial()
     End Sub
-    Private Sub HoldToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HoldToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HoldToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Hold()
     End Sub
-    Private Sub TransferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TransferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransferToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Transfer()
     End Sub
-    Private Sub ConferenceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConferenceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConferenceToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Conference()
     End Sub
-    Private Sub RequestAssistanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RequestAssistanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RequestAssistanceToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).Req_Assistance()
     End Sub
-    Private Sub RecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecordToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).CallRec()
     End Sub
-    Private Sub DNDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DNDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DNDToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).subDND(sender)
     End Sub
-    Private Sub AutoAnswerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AutoAnswerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoAnswerToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).AutoAns(sender)
     End Sub
-    Private Sub WrapupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub WrapupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WrapupToolStripMenuItem.Click
         CType(Me.Owner, frmACDAgent).ToggleWrapup()
     End Sub
 
-    Private Sub mnuCallerInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCallerInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCallerInfo.Click
         ' Toggles the caller information popup and keeps this menu's check mark in step with the
         ' owner's. Nothing happens while dlgScreenPop is Nothing.
         If CType(Me.Owner, frmACDAgent).dlgScreenPop IsNot Nothing AndAlso CType(Me.Owner, frmACDAgent).dlgScreenPop.Visible = False Then
@@ -430,7 +430,7 @@ Partial Public Class frmFavoritesList
             CType(Me.Owner, frmACDAgent).CallerInformationPopupToolStripMenuItem.Checked = False
         End If
     End Sub
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Try
             CType(Me.Owner, frmACDAgent).OnExit()
         Catch eClickExit As System.Exception
@@ -538,11 +538,11 @@ Partial Public Class frmFavoritesList
     ''' nSelected is a one-based button number, unlike the zero-based slot index, and -1 means no
     ''' button is selected.
     ''' </summary>
-    Private Sub cmsType_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs)
+    Private Sub cmsType_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles cmsType.Closing
         ' Disable the current one
         If nSelected <> -1 Then CType(Me.Controls("btnFave" & CStr(nSelected)), RollButton1).SetCurrent(False)
     End Sub
-    Private Sub cmsOptions_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs)
+    Private Sub cmsOptions_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles cmsOptions.Closing
         ' Disable the current one
         If nSelected <> -1 Then CType(Me.Controls("btnFave" & CStr(nSelected)), RollButton1).SetCurrent(False)
     End Sub
