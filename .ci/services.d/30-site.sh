@@ -1,5 +1,5 @@
 # Starts the supervisor web site (013_WFM70/src): mono-fastcgi-server4 on 127.0.0.1:9070 and nginx
-# on 127.0.0.1:8070 (013_WFM70/host/nginx.conf; pid, logs and temp files under /tmp/wfm70-site),
+# on 127.0.0.1:8080 (013_WFM70/host/nginx.conf; pid, logs and temp files under /tmp/wfm70-site),
 # unless they already run, and waits until the site answers. Sourced by .ci/services.
 site_start() {
   local root site i
@@ -16,10 +16,10 @@ site_start() {
   fi
   # the first request starts the application and compiles its pages
   for i in $(seq 1 120); do
-    curl -s -o /dev/null -m 30 -w '%{http_code}' http://127.0.0.1:8070/Lib/SessionOut.htm 2>/dev/null | grep -q 200 && return 0
+    curl -s -o /dev/null -m 30 -w '%{http_code}' http://127.0.0.1:8080/Lib/SessionOut.htm 2>/dev/null | grep -q 200 && return 0
     sleep 0.5
   done
-  echo "web site did not answer on http://127.0.0.1:8070/ (see /tmp/wfm70-site/)" >&2
+  echo "web site did not answer on http://127.0.0.1:8080/ (see /tmp/wfm70-site/)" >&2
   return 1
 }
 site_start
