@@ -1,0 +1,23 @@
+-- ACDDB first-start rows: the supervisor who logs in first (admin / admin; PASSWORD is Base64 as
+-- Default.aspx compares it, AGENT_SKILL '999' marks a supervisor, level 1 may use every menu),
+-- centre 00 (web.config CURCENTER) with one area, its primary group and two splits, the level
+-- names and the monitoring start time. Loaded only into an empty SMC_AGENT_INFO.
+-- No SMC_LICENSE_INFO row: the site's licence check stays in force until a licence is entered.
+
+INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, PASSWORD, AREA_CODE, AGENT_LEVEL, AGENT_SKILL, USE_CHK, AGENT_LEVEL1, AGENT_LEVEL2, REMARK)
+VALUES ('00', 'admin', 'Administrator', 'YWRtaW4=', 'A1', '1', '999', 'Y', 'Y', 'Y', 'first supervisor');
+
+INSERT INTO SMC_AREA_CODE_INFO (CENTER_ID, AREA_CODE, AREA_NAME, REMARK) VALUES ('00', 'A1', 'Centre', '');
+
+INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, IO_TYPE)
+VALUES ('00', 'A1', 'P1100', '*****', 'Service', 'Y', 'I');
+INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, IO_TYPE,
+  ACD_PORT_WAIT_TERM, DEFAULT_WRAPUP_TIME, BASE_WAIT_CALL_CNT, RESULT_WRITE, SHORT_SERVICE_TIME, WAIT_MAX_QUEUE_TIME, WAIT_STATE)
+VALUES ('00', 'A1', 'P1100', 'S1110', 'Inbound', 'Y', 'I', 30, 10, -1, 'N', 0, 120, 'N'),
+       ('00', 'A1', 'P1100', 'S1120', 'Outbound', 'Y', 'O', 30, 10, -1, 'N', 0, 120, 'N');
+
+INSERT INTO SMC_AGENT_LEVEL (LEVEL_TYPE, LEVEL_CODE, LEVEL_NAME, REMARK) VALUES
+  ('0', '1', 'Skill 1', ''), ('0', '5', 'Skill 5', ''), ('0', '9', 'Skill 9', ''),
+  ('1', '1', 'Level 1', ''), ('1', '2', 'Level 2', ''), ('1', '3', 'Level 3', ''), ('1', '4', 'Level 4', '');
+
+INSERT INTO SMC_ENV (STARTTIME, WBT) VALUES ('000000', '1');
