@@ -13,8 +13,8 @@ INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID,
 VALUES ('00', 'A1', 'P1100', '*****', 'Service', 'Y', 'I');
 INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, IO_TYPE,
   ACD_PORT_WAIT_TERM, DEFAULT_WRAPUP_TIME, BASE_WAIT_CALL_CNT, RESULT_WRITE, SHORT_SERVICE_TIME, WAIT_MAX_QUEUE_TIME, WAIT_STATE)
-VALUES ('00', 'A1', 'P1100', 'S1110', 'Inbound', 'Y', 'I', 30, 10, -1, 'N', 0, 120, 'N'),
-       ('00', 'A1', 'P1100', 'S1120', 'Outbound', 'Y', 'O', 30, 10, -1, 'N', 0, 120, 'N');
+VALUES ('00', 'A1', 'P1100', 'S1110', 'Inbound', 'Y', 'I', 30, 10, '-1', 'N', 0, 120, 'N'),
+       ('00', 'A1', 'P1100', 'S1120', 'Outbound', 'Y', 'O', 30, 10, '-1', 'N', 0, 120, 'N');
 
 INSERT INTO SMC_AGENT_LEVEL (LEVEL_TYPE, LEVEL_CODE, LEVEL_NAME, REMARK) VALUES
   ('0', '1', 'Skill 1', ''), ('0', '5', 'Skill 5', ''), ('0', '9', 'Skill 9', ''),

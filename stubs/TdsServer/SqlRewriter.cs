@@ -28,6 +28,9 @@ namespace TdsServer
 		{
 			public string Sql;
 			public string Verb;
+			/// <summary>The T-SQL parameter (without @) of each @_pN in Sql: every use is a parameter
+			/// of its own, so PostgreSQL deduces its type where it stands, as T-SQL converts it.</summary>
+			public List<string> Params = new List<string>();
 			public Dictionary<string, string> Names = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
 		}
 
@@ -68,7 +71,7 @@ namespace TdsServer
 						Statement s = new Statement();
 						s.Verb = verb;
 						StringBuilder sb = new StringBuilder();
-						Rewrite(toks, start, end, sb);
+						Rewrite(toks, start, end, sb, s.Params);
 						s.Sql = sb.ToString().Trim();
 						for (int j = start; j < end; j++)
 							if (toks[j].Kind == K.Word && !s.Names.ContainsKey(toks[j].Text)) s.Names[toks[j].Text] = toks[j].Text;
@@ -210,14 +213,14 @@ namespace TdsServer
 			return sb.ToString().Trim();
 		}
 
-		static string Sub(List<Tok> toks, int start, int end)
+		static string Sub(List<Tok> toks, int start, int end, List<string> refs)
 		{
 			StringBuilder sb = new StringBuilder();
-			Rewrite(toks, start, end, sb);
+			Rewrite(toks, start, end, sb, refs);
 			return sb.ToString().Trim();
 		}
 
-		static void Rewrite(List<Tok> toks, int start, int end, StringBuilder sb)
+		static void Rewrite(List<Tok> toks, int start, int end, StringBuilder sb, List<string> refs)
 		{
 			string limit = null;
 			for (int i = start; i < end; i++)
@@ -231,8 +234,8 @@ namespace TdsServer
 					int close = Close(toks, nx, end);
 					List<int[]> a = Args(toks, nx, close);
 					string type = Text(toks, a[0][0], a[0][1]).ToUpperInvariant();
-					string value = Sub(toks, a[1][0], a[1][1]);
-					string style = a.Count > 2 ? Sub(toks, a[2][0], a[2][1]) : null;
+					string value = Sub(toks, a[1][0], a[1][1], refs);
+					string style = a.Count > 2 ? Sub(toks, a[2][0], a[2][1], refs) : null;
 					string baseType = type.Split('(')[0].Trim();
 					if (baseType == "VARCHAR" || baseType == "NVARCHAR" || baseType == "CHAR" || baseType == "NCHAR")
 					{
@@ -253,7 +256,7 @@ namespace TdsServer
 					int close = Close(toks, nx, end);
 					List<int[]> a = Args(toks, nx, close);
 					sb.Append("datediff('").Append(Text(toks, a[0][0], a[0][1])).Append("', ")
-					  .Append(Sub(toks, a[1][0], a[1][1])).Append(", ").Append(Sub(toks, a[2][0], a[2][1])).Append(")");
+					  .Append(Sub(toks, a[1][0], a[1][1], refs)).Append(", ").Append(Sub(toks, a[2][0], a[2][1], refs)).Append(")");
 					i = close;
 				}
 				else if (t.Is("SELECT") && nx < end && toks[nx].Is("TOP"))
@@ -269,9 +272,14 @@ namespace TdsServer
 				{
 					int close = Close(toks, i, end);
 					sb.Append("(");
-					Rewrite(toks, i + 1, close, sb);
+					Rewrite(toks, i + 1, close, sb, refs);
 					if (close < end) sb.Append(")");
 					i = close;
+				}
+				else if (t.Kind == K.Param)
+				{
+					sb.Append("@_p").Append(refs.Count);
+					refs.Add(t.Text.Substring(1));
 				}
 				else if (t.Kind == K.Comment)
 					sb.Append(t.Text.StartsWith("--") ? "" : " ");

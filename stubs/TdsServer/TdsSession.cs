@@ -294,8 +294,14 @@ namespace TdsServer
 				{
 					using (NpgsqlCommand cmd = new NpgsqlCommand(s.Sql, pg))
 					{
-						foreach (NpgsqlParameter p in prms)
-							if (s.Sql.IndexOf("@" + p.ParameterName, StringComparison.OrdinalIgnoreCase) >= 0) cmd.Parameters.Add(p.Clone());
+						for (int i = 0; i < s.Params.Count; i++)
+						{
+							NpgsqlParameter p = prms.Find(x => x.ParameterName.Equals(s.Params[i], StringComparison.OrdinalIgnoreCase));
+							if (p == null) throw new ArgumentException(string.Format("Must declare the scalar variable \"@{0}\".", s.Params[i]));
+							p = p.Clone();
+							p.ParameterName = "_p" + i;
+							cmd.Parameters.Add(p);
+						}
 						using (NpgsqlDataReader rd = cmd.ExecuteReader())
 						{
 							if (rd.FieldCount > 0)
@@ -332,6 +338,7 @@ namespace TdsServer
 			PostgresException pe = e as PostgresException;
 			int number = 50000;
 			string text = e.Message;
+			if (e is ArgumentException) number = 137;
 			if (pe != null)
 			{
 				text = pe.MessageText;

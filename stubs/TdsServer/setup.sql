@@ -18,6 +18,12 @@ CREATE OR REPLACE FUNCTION getdate() RETURNS timestamp
 DO $$ BEGIN CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat);
   EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 
+-- varchar = n compares as numbers (CASE text_column WHEN -1 ...).
+CREATE OR REPLACE FUNCTION tsql_text_eq_int(text, integer) RETURNS boolean
+  LANGUAGE sql IMMUTABLE AS 'SELECT $1::integer = $2';
+DO $$ BEGIN CREATE OPERATOR = (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_text_eq_int);
+  EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+
 -- datetime + n, datetime - n: n days later or earlier.
 CREATE OR REPLACE FUNCTION tsql_add_days(timestamp, integer) RETURNS timestamp
   LANGUAGE sql IMMUTABLE AS 'SELECT $1 + $2 * interval ''1 day''';
