@@ -133,7 +133,7 @@ internal partial class Module
     [DllImport("libcmt")]/*! write                                                !*/
     public static extern unsafe int write([In] int p0, [In] void* p1, [In] UInt p2);
 
-    [DllImport("libcmt")]/*! GetCurTime                                           !*/
+    [DllImport("ComnIODS")]/*! GetCurTime                                           !*/
     public static extern unsafe void GetCurTime([In] int p0,[In] int p1,[In] SByte p2,[In] SByte* p3);
 
     [DllImport("kernel32")]/*! Process32Next                                       !*/
@@ -211,7 +211,7 @@ internal partial class Module
     [DllImport("libcmt")]/*! fclose                                               !*/
     public static extern unsafe int fclose([In] _iobuf* p0);
 
-    [DllImport("libcmt")]/*! IodsCampIdx                                          !*/
+    [DllImport("ComnIODS")]/*! IodsCampIdx                                          !*/
     public static extern unsafe int IodsCampIdx([In] SByte* p0);
 
     [DllImport("libcmt")]/*! strncmp                                              !*/
@@ -220,13 +220,13 @@ internal partial class Module
     [DllImport("libcmt")]/*! strcmp                                               !*/
     public static extern unsafe int strcmp([In] SByte *p0,[In] SByte* p1);
 
-    [DllImport("libcmt")]/*! ComnRTrim                                            !*/
+    [DllImport("ComnIODS")]/*! ComnRTrim                                            !*/
     public static extern unsafe SByte* ComnRTrim([In] SByte* p0, [In] int p1);
 
     [DllImport("libcmt")]/*! strncpy                                              !*/
     public static extern unsafe SByte* strncpy([In] SByte* p0,[In] SByte* p1,[In] UInt p2);
 
-    [DllImport("libcmt")]/*! tbcopy                                               !*/
+    [DllImport("ComnIODS")]/*! tbcopy                                               !*/
     public static extern unsafe void tbcopy([In] SByte* p0,[In] SByte* p1,[In] int p2);
 
     [DllImport("libcmt")]/*! memcmp                                               !*/
@@ -235,7 +235,7 @@ internal partial class Module
     [DllImport("libcmt")]/*! memcpy                                               !*/
     public static extern unsafe void* memcpy([In] void *p0, [In] void *p1, [In] UInt p2);
 
-    [DllImport("libcmt")]/*! tbncopy                                              !*/
+    [DllImport("ComnIODS")]/*! tbncopy                                              !*/
     public static extern unsafe void tbncopy([In] SByte* p0,[In] SByte* p1,[In] int p2);
 
     [DllImport("kernel32")]/*! EnterCriticalSection                               !*/

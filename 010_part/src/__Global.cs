@@ -11,6 +11,6 @@ using UInt = System.UInt32;
 /// <summary>
 /// Holds no members in this file; it is imported statically as the shared global scope.
 /// </summary>
-public class __Global
+public partial class __Global
 {
 }
