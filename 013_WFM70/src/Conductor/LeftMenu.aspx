@@ -9,7 +9,6 @@
 <body>
   <form id="frmMenu" runat="server">
     <uc:LeftMenu ID="uftMenu" runat="server" />
-    <p><a href="../Default.aspx" target="_top">Log out</a></p>
   </form>
 </body>
 </html>
