@@ -16,7 +16,8 @@ site_start() {
   fi
   # the first request starts the application and compiles its pages
   for i in $(seq 1 120); do
-    curl -s -o /dev/null -m 30 -w '%{http_code}' http://127.0.0.1:8080/Lib/SessionOut.htm 2>/dev/null | grep -q 200 && return 0
+    timeout 30 bash -c 'exec 3<>/dev/tcp/127.0.0.1/8080 && printf "GET /Lib/SessionOut.htm HTTP/1.0\r\nHost: 127.0.0.1\r\n\r\n" >&3 \
+      && read -r line <&3 && [[ $line == *" 200 "* ]]' 2>/dev/null && return 0
     sleep 0.5
   done
   echo "web site did not answer on http://127.0.0.1:8080/ (see /tmp/wfm70-site/)" >&2
