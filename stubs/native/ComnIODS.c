@@ -1,7 +1,7 @@
 /* Stand-in for the vendor's ComnIODS library (ComnIODS.dll) that the campaign server programs 005, 006,
  * 010 and 011 call: shared memory by key (a file <IODS_SHM_DIR or /dev/shm>/iods-<key>.shm that every
  * program maps MAP_SHARED), INI reading, the database logon handed on to unixODBC (libodbc.so.2), and
- * the small IODS helpers (IodsCampIdx, FindAgtID, tbcopy, tbncopy, ComnRTrim, GetCurTime).
+ * the small IODS helpers the programs call (FindAgtID, tbncopy, ComnRTrim).
  * Written from the callers; every table has an 8-byte header whose int at offset 4 is the used count. */
 #include <stdio.h>
 #include <stdlib.h>
@@ -18,8 +18,6 @@
 /* shared memory keys and record sizes, as the programs' Defs files declare them */
 #define SHM_KEY_IODS_CAMP  0x5001
 #define SHM_KEY_IODS_DEV   0x5003
-#define IODSCAMP_SIZE      100
-#define IODSCAMP_NO_OFF    11
 #define IODSDEV_SIZE       835
 
 int ComnGetSharedMemory(int key, char **addr, int size, int flag)
@@ -104,8 +102,6 @@ typedef short (*odbc_alloc_t)(short, void *, void **);
 typedef short (*odbc_setenv_t)(void *, int, void *, int);
 typedef short (*odbc_conn_t)(void *, const char *, short, const char *, short, const char *, short);
 typedef short (*odbc_drvconn_t)(void *, void *, const char *, short, char *, short, short *, unsigned short);
-typedef short (*odbc_h_t)(void *);
-typedef short (*odbc_free_t)(short, void *);
 static void *odbc, *hEnv, *hDbc;
 
 int ComnDBLogOn(const char *dsn, const char *uid, const char *pwd)
@@ -127,17 +123,6 @@ int ComnDBLogOn(const char *dsn, const char *uid, const char *pwd)
     return (rc & ~1) ? -1 : 0;
 }
 
-int ComnDBLogOut(void)
-{
-    if (!odbc || !hDbc)
-        return -1;
-    ((odbc_h_t)dlsym(odbc, "SQLDisconnect"))(hDbc);
-    ((odbc_free_t)dlsym(odbc, "SQLFreeHandle"))(2, hDbc);
-    ((odbc_free_t)dlsym(odbc, "SQLFreeHandle"))(1, hEnv);
-    hDbc = hEnv = NULL;
-    return 0;
-}
-
 /* ---- IODS tables in shared memory ---- */
 static char *table(int key)
 {
@@ -153,7 +138,8 @@ static char *table(int key)
     return maps[i];
 }
 
-/* Re-reads a table's header: the used count, or -1 when the table does not exist. */
+/* Re-reads a table's header: the used count, or -1 when the table does not exist. The campaign
+ * information is the campaign table; stage information and server environment are the device table. */
 static int table_count(int key)
 {
     char *p = table(key);
@@ -163,17 +149,6 @@ static int table_count(int key)
 int ComnGetIodsCampInfo(void)   { return table_count(SHM_KEY_IODS_CAMP); }
 int ComnGetIodsStagInfo(void)   { return table_count(SHM_KEY_IODS_DEV); }
 int ComnGetIodsSvrEnvInfo(void) { return table_count(SHM_KEY_IODS_DEV) < 0 ? -1 : 0; }
-
-/* Index of the campaign number in the IODS campaign table, -1 when absent. */
-int IodsCampIdx(const char *campNo)
-{
-    char *p = table(SHM_KEY_IODS_CAMP);
-    int i;
-    for (i = 0; p && i < *(int *)(p + 4); i++)
-        if (strcmp(p + 8 + i * IODSCAMP_SIZE + IODSCAMP_NO_OFF, campNo) == 0)
-            return i;
-    return -1;
-}
 
 /* Index of the agent's device record, -1 when absent. */
 int FindAgtID(const char *agentId)
@@ -192,12 +167,6 @@ void tbncopy(char *dst, const char *src, int n)
 {
     memcpy(dst, src, n);
     dst[n] = 0;
-}
-
-/* copies a zero-ended string */
-void tbcopy(char *dst, const char *src, int n)
-{
-    strncpy(dst, src, n);
 }
 
 /* cuts the trailing blanks of the first n bytes */
