@@ -141,6 +141,12 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}'
 		HttpContext.Current.Response.Flush();
 		Assert.Equal("location.href = '../Lib/DbError.aspx?svr=server=127.0.0.1,14330&num=208'", output.ToString());
 		Assert.True(new FileInfo(logFile).Length > before);
+
+		// That page, on the site .ci/services.d/30-site.sh serves, names the server and the error.
+		string address = new Uri(new Uri("http://127.0.0.1:8080/Conductor/axTest.aspx"), output.ToString().Split('\'')[1]).ToString();
+		string page = HttpUtility.HtmlDecode(new System.Net.WebClient().DownloadString(address));
+		Assert.Contains("<span id=\"sqlPath\">127.0.0.1,14330</span>", page);
+		Assert.Contains("Invalid object name 'ACDDB'. (208)", page);
 	}
 
 	// A request of the site outside a host: virtual paths map into the site folder.
