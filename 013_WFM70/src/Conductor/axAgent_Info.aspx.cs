@@ -599,8 +599,8 @@ WHERE CENTER_ID = '{0}' AND AREA_CODE = '{1}' AND PRIMARY_GID = '{2}' AND SECOND
 				if(DR.Read())
 				{
 					key = DR["GID"].ToString();
-					gName = GroupCach.GetLastGroupName(curCenter, key);
-					fgName = GroupCach.GetGroupNames(Conn, curCenter, key);
+					gName = GroupCach.GetLastGroupName(curCenter, key.Replace(':', ';'));
+					fgName = GroupCach.GetGroupNames(Conn, curCenter, key.Replace(':', ';'));
 					
 					json.Append("\"gid\":\"" + key + "\",");
 					json.Append("\"gname\":\"" + gName + "\",");

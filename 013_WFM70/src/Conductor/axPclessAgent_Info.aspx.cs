@@ -497,8 +497,8 @@ WHERE CENTER_ID = '{0}' AND AREA_CODE = '{1}' AND PRIMARY_GID = '{2}' AND SECOND
 				if (sqlDr.Read())
 				{
 					gid = sqlDr["GID"].ToString();
-					lastGrp = GroupCach.GetLastGroupName(center, gid);
-					grpFns = GroupCach.GetGroupNames(connstr, center, gid);
+					lastGrp = GroupCach.GetLastGroupName(center, gid.Replace(':', ';'));
+					grpFns = GroupCach.GetGroupNames(connstr, center, gid.Replace(':', ';'));
 					sb.Append("\"gid\":\"" + JsonEscape(gid) + "\",");
 					sb.Append("\"gname\":\"" + JsonEscape(lastGrp) + "\",");
 					sb.Append("\"gfname\":\"" + JsonEscape(grpFns) + "\"");
