@@ -1,6 +1,6 @@
 # Starts the web site's database: PostgreSQL (Debian's cluster, created when missing) with the role
 # acduser0 and the databases acddb (013_WFM70/Database schema and first-start rows) and acdtest
-# (schema only, for tests that write), then the SQL Server stand-in stubs/TdsServer on 127.0.0.1:14330
+# (schema only, for tests that write; both made anew when CI=true), then the SQL Server stand-in stubs/TdsServer on 127.0.0.1:14330
 # in the background; each step only if not done yet, waiting until each answers. Sourced by .ci/services.
 db_start() {
   local root ver port exe i db pgconn
@@ -18,6 +18,10 @@ db_start() {
   (cd /tmp && runuser -u postgres -- psql -q -p "$port" -v ON_ERROR_STOP=1 \
     -c "DO \$\$ BEGIN CREATE ROLE acduser0 LOGIN PASSWORD 'acduser0'; EXCEPTION WHEN duplicate_object THEN NULL; END \$\$") || return 1
   for db in acddb acdtest; do
+    # CI starts from the databases a clean machine has, whatever earlier runs on this one left.
+    if [ "$CI" = true ] && ! (exec 3<>/dev/tcp/127.0.0.1/14330) 2>/dev/null; then
+      (cd /tmp && runuser -u postgres -- dropdb -p "$port" --if-exists --force "$db") || return 1
+    fi
     (cd /tmp && runuser -u postgres -- psql -p "$port" -tAc "SELECT 1 FROM pg_database WHERE datname = '$db'" | grep -q 1) \
       || (cd /tmp && runuser -u postgres -- createdb -p "$port" -O acduser0 "$db") || return 1
     PGPASSWORD=acduser0 psql -q -h 127.0.0.1 -p "$port" -U acduser0 -d "$db" -v ON_ERROR_STOP=1 -c "SET client_min_messages = warning" \
