@@ -32,9 +32,6 @@ Public Class frmMessage
     Friend lstMessages As New List(Of MessageList)
     Friend hkyShortcuts(-1) As HotkeyList
 
-    Private nAbdCount As Integer = 0
-    Private nCbkCount As Integer = 0
-
     Private Const MAX_MESSAGES As Integer = 20
 
 #Region " Form Events "
@@ -143,8 +140,6 @@ Public Class frmMessage
     Private Sub InitCompText()
         Try
             mnuClose.Text = "&" & objRes.LoadString(1532) '&Close
-            lnkAbandon.Text = objRes.LoadString(1469) & ": " & nAbdCount     '"Abandoned Calls"
-            lnkCallback.Text = objRes.LoadString(1470) & ": " & nCbkCount    '"Callback Requests"
         Catch ex As Exception
 
         End Try
@@ -180,7 +175,16 @@ Public Class frmMessage
 #Region " Abandoned Calls and Callback Requests "
 
     ''' <summary>
-    ''' Adds an abandoned call reported now and counts it.
+    ''' The abandoned calls and callback requests are kept per agent under these keys, one value
+    ''' per entry ("yyyyMMddHHmmssfff^customer ID^number", callbacks with "^information" added), so
+    ''' they stay until the agent closes them in the call log.
+    ''' </summary>
+    Private Const REG_KEY_ABANDONED As String = "Software\ACD\Agent\Abandoned List\"
+    Private Const REG_KEY_CALLBACK As String = "Software\ACD\Agent\Callback List\"
+    Private Const STAMP_FORMAT As String = "yyyyMMddHHmmssfff"
+
+    ''' <summary>
+    ''' Adds an abandoned call reported now, keeps it and counts it.
     ''' </summary>
     Friend Sub NewABD(ByVal strCustID As String, ByVal strCallerID As String)
         Dim objAbd As New AbandonedCallList
@@ -191,14 +195,14 @@ Public Class frmMessage
         ReDim Preserve abdCalls(abdCalls.Length)
         abdCalls(abdCalls.Length - 1) = objAbd
         Array.Sort(abdCalls)
-        nAbdCount = nAbdCount + 1
+        SaveAbdList()
         ShowCounts()
         NewMessage("Abandoned call: " & strCallerID)
     End Sub
 
     ''' <summary>
-    ''' Adds a callback request received now and counts it; the call log then opens on the
-    ''' callback tab.
+    ''' Adds a callback request received now, keeps it and counts it; the call log then opens on
+    ''' the callback tab.
     ''' </summary>
     Friend Sub NewCBK(ByVal strCustID As String, ByVal strCallback As String, ByVal strInfo As String)
         Dim objCbk As New CallbackRequestList
@@ -210,102 +214,84 @@ Public Class frmMessage
         ReDim Preserve cbkCalls(cbkCalls.Length)
         cbkCalls(cbkCalls.Length - 1) = objCbk
         Array.Sort(cbkCalls)
-        nCbkCount = nCbkCount + 1
         blnNewCBK = True
+        SaveCbkList()
         ShowCounts()
         NewMessage("Callback request: " & strCallback)
     End Sub
 
     ''' <summary>
-    ''' One abandoned call was closed in the call log.
+    ''' The call log closed an abandoned call: it has already emptied its slot, so what is kept
+    ''' is written again without it.
     ''' </summary>
     Friend Sub CompleteABD()
-        If nAbdCount > 0 Then nAbdCount = nAbdCount - 1
+        SaveAbdList()
         ShowCounts()
     End Sub
 
     ''' <summary>
-    ''' One callback request was closed in the call log.
+    ''' The call log closed a callback request (its slot is already empty).
     ''' </summary>
     Friend Sub CompleteCBK()
-        If nCbkCount > 0 Then nCbkCount = nCbkCount - 1
+        SaveCbkList()
         ShowCounts()
     End Sub
 
     ''' <summary>
-    ''' The server's count of abandoned calls changed: read it again.
+    ''' The abandoned calls changed: read them again and show the count.
     ''' </summary>
     Friend Sub UpdateAbdList()
-        Dim nCount As Integer
-        Try
-            nCount = CType(Owner, frmACDAgent).AxSCall1.CtiAbandonedCount()
-            If nCount >= 0 Then nAbdCount = nCount
-        Catch ex As Exception
-            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::UpdateAbdList", 0, ex.Message)
-        End Try
-        ShowCounts()
+        LoadAbandonList()
     End Sub
 
     ''' <summary>
-    ''' The server's count of callback requests changed: read it again. More requests than before
-    ''' make the call log open on the callback tab.
+    ''' The callback requests changed: read them again; more than before make the call log open on
+    ''' the callback tab.
     ''' </summary>
     Friend Sub UpdateCbkList()
-        Dim nCount As Integer
-        Try
-            nCount = CType(Owner, frmACDAgent).AxSCall1.CtiCallbackCount()
-            If nCount >= 0 Then
-                If nCount > nCbkCount Then blnNewCBK = True
-                nCbkCount = nCount
-            End If
-        Catch ex As Exception
-            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::UpdateCbkList", 0, ex.Message)
-        End Try
-        ShowCounts()
+        Dim nOld As Integer = CountOf(cbkCalls)
+        If LoadCallbackList() > nOld Then blnNewCBK = True
     End Sub
+
+    Private Function CountOf(ByVal arr As Array) As Integer
+        Dim n As Integer = 0
+        For Each obj As Object In arr
+            If obj IsNot Nothing Then n = n + 1
+        Next
+        Return n
+    End Function
 
     Private Sub ShowCounts()
         Dim strAbd As String = "Abandoned Calls"
         Dim strCbk As String = "Callback Requests"
+        Dim nAbd As Integer = CountOf(abdCalls)
+        Dim nCbk As Integer = CountOf(cbkCalls)
         Try
             strAbd = objRes.LoadString(1469)
             strCbk = objRes.LoadString(1470)
         Catch ex As Exception
         End Try
-        lnkAbandon.Text = strAbd & ": " & nAbdCount
-        lnkCallback.Text = strCbk & ": " & nCbkCount
-        lnkAbandon.LinkColor = IIf(nAbdCount > 0, Color.DarkRed, Color.Gray)
-        lnkCallback.LinkColor = IIf(nCbkCount > 0, Color.DarkRed, Color.Gray)
+        lnkAbandon.Text = strAbd & ": " & nAbd
+        lnkCallback.Text = strCbk & ": " & nCbk
+        lnkAbandon.LinkColor = IIf(nAbd > 0, Color.DarkRed, Color.Gray)
+        lnkCallback.LinkColor = IIf(nCbk > 0, Color.DarkRed, Color.Gray)
     End Sub
 
     ''' <summary>
-    ''' Reads the abandoned calls waiting for this agent from the server into abdCalls, newest
-    ''' first, and returns how many there are, or -1 when the server refuses. CtiAbandonedList
-    ''' leaves the list in Message: a two-digit count, then one LEN_ABANDONED_ITEM record per call,
-    ''' the time it was abandoned (yyyyMMddHHmmssfff, 17 characters), the customer ID (LEN_CUSTID)
-    ''' and the caller's number (LEN_CUSTTEL).
+    ''' Reads this agent's abandoned calls into abdCalls, newest first, and returns how many there
+    ''' are, or -1 when they cannot be read.
     ''' </summary>
     Friend Function LoadAbandonList() As Integer
-        Dim strList As String
-        Dim nCount As Integer
-        Dim i As Integer
-        Dim nPos As Integer
         Dim lstAbd As New List(Of AbandonedCallList)
         Dim objAbd As AbandonedCallList
+        Dim strParts() As String
         Try
-            If CType(Owner, frmACDAgent).AxSCall1.CtiAbandonedList(MAX_ABANDONED_LIST_COUNT) <> 0 Then
-                CType(Owner, frmACDAgent).ShowLastErrorMsg("Abandoned List", "frmMessage::LoadAbandonList", False, False, True, False, False)
-                Return -1
-            End If
-            strList = CType(Owner, frmACDAgent).AxSCall1.Message
-            nCount = CInt(strList.Substring(0, 2))
-            For i = 0 To nCount - 1
-                nPos = 2 + i * LEN_ABANDONED_ITEM
+            For Each strParts In ReadEntries(REG_KEY_ABANDONED, MAX_ABANDONED_LIST_COUNT)
                 objAbd = New AbandonedCallList
                 objAbd.blnCombo = False
-                objAbd.dteDate = Date.ParseExact(strList.Substring(nPos, 17), "yyyyMMddHHmmssfff", Globalization.CultureInfo.InvariantCulture)
-                objAbd.strCustID = Trim(strList.Substring(nPos + 17, LEN_CUSTID))
-                objAbd.strCID = Trim(strList.Substring(nPos + 17 + LEN_CUSTID, LEN_CUSTTEL))
+                objAbd.dteDate = Date.ParseExact(strParts(0), STAMP_FORMAT, Globalization.CultureInfo.InvariantCulture)
+                objAbd.strCustID = strParts(1)
+                objAbd.strCID = strParts(2)
                 lstAbd.Add(objAbd)
             Next
         Catch ex As Exception
@@ -314,45 +300,26 @@ Public Class frmMessage
         End Try
         abdCalls = lstAbd.ToArray()
         Array.Sort(abdCalls)
-        nAbdCount = abdCalls.Length
         ShowCounts()
         Return abdCalls.Length
     End Function
 
     ''' <summary>
-    ''' Reads up to nCount callback requests for this agent from the server into cbkCalls, newest
-    ''' first, and returns how many there are, or -1 when the server refuses. The records of
-    ''' CtiCallbackList have the layout of LoadAbandonList, with the number to call back in place
-    ''' of the caller's number.
+    ''' Reads up to nCount of this agent's callback requests into cbkCalls, newest first, and
+    ''' returns how many there are, or -1 when they cannot be read.
     ''' </summary>
     Friend Function LoadCallbackList(Optional ByVal nCount As Integer = MAX_CALLBACK_LIST_COUNT) As Integer
-        Dim strList As String
-        Dim nItems As Integer
-        Dim i As Integer
-        Dim nPos As Integer
         Dim lstCbk As New List(Of CallbackRequestList)
         Dim objCbk As CallbackRequestList
+        Dim strParts() As String
         Try
-            If CType(Owner, frmACDAgent).AxSCall1.CtiCallbackList(nCount) <> 0 Then
-                CType(Owner, frmACDAgent).ShowLastErrorMsg("Callback List", "frmMessage::LoadCallbackList", False, False, True, False, False)
-                Return -1
-            End If
-            strList = CType(Owner, frmACDAgent).AxSCall1.Message
-            nItems = CInt(strList.Substring(0, 2))
-            For i = 0 To nItems - 1
-                nPos = 2 + i * LEN_CALLBACK_ITEM
+            For Each strParts In ReadEntries(REG_KEY_CALLBACK, nCount)
                 objCbk = New CallbackRequestList
                 objCbk.blnCombo = False
-                objCbk.dteDate = Date.ParseExact(strList.Substring(nPos, 17), "yyyyMMddHHmmssfff", Globalization.CultureInfo.InvariantCulture)
-                objCbk.strCustID = Trim(strList.Substring(nPos + 17, LEN_CUSTID))
-                objCbk.strCBK = Trim(strList.Substring(nPos + 17 + LEN_CUSTID, LEN_CUSTTEL))
-                objCbk.strInfo = ""
-                ' A request reported here with its information keeps it.
-                For Each objOld As CallbackRequestList In cbkCalls
-                    If objOld IsNot Nothing AndAlso objOld.strCBK = objCbk.strCBK AndAlso objOld.strCustID = objCbk.strCustID Then
-                        objCbk.strInfo = objOld.strInfo
-                    End If
-                Next
+                objCbk.dteDate = Date.ParseExact(strParts(0), STAMP_FORMAT, Globalization.CultureInfo.InvariantCulture)
+                objCbk.strCustID = strParts(1)
+                objCbk.strCBK = strParts(2)
+                objCbk.strInfo = IIf(strParts.Length > 3, strParts(3), "")
                 lstCbk.Add(objCbk)
             Next
         Catch ex As Exception
@@ -361,11 +328,65 @@ Public Class frmMessage
         End Try
         cbkCalls = lstCbk.ToArray()
         Array.Sort(cbkCalls)
-        nCbkCount = cbkCalls.Length
-        blnNewCBK = False
         ShowCounts()
         Return cbkCalls.Length
     End Function
+
+    ''' <summary>
+    ''' The newest nCount entries under strKey for this agent, each split on "^".
+    ''' </summary>
+    Private Function ReadEntries(ByVal strKey As String, ByVal nCount As Integer) As List(Of String())
+        Dim lstEntries As New List(Of String())
+        Dim regKey As Microsoft.Win32.RegistryKey
+        regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strKey & strAgentStructure(1))
+        If regKey Is Nothing Then Return lstEntries
+        Try
+            For Each strName As String In regKey.GetValueNames()
+                lstEntries.Add(Split(CStr(regKey.GetValue(strName, "")), "^"))
+            Next
+        Finally
+            regKey.Close()
+        End Try
+        ' Stamps sort as text in time order; the newest come first.
+        lstEntries.Sort(Function(a As String(), b As String()) String.CompareOrdinal(b(0), a(0)))
+        If lstEntries.Count > nCount Then lstEntries.RemoveRange(nCount, lstEntries.Count - nCount)
+        Return lstEntries
+    End Function
+
+    Private Sub SaveAbdList()
+        Dim lstValues As New List(Of String)
+        For Each objAbd As AbandonedCallList In abdCalls
+            If objAbd IsNot Nothing Then
+                lstValues.Add(objAbd.dteDate.ToString(STAMP_FORMAT) & "^" & objAbd.strCustID & "^" & objAbd.strCID)
+            End If
+        Next
+        WriteEntries(REG_KEY_ABANDONED, "ABD", lstValues)
+    End Sub
+
+    Private Sub SaveCbkList()
+        Dim lstValues As New List(Of String)
+        For Each objCbk As CallbackRequestList In cbkCalls
+            If objCbk IsNot Nothing Then
+                lstValues.Add(objCbk.dteDate.ToString(STAMP_FORMAT) & "^" & objCbk.strCustID & "^" & objCbk.strCBK & "^" & objCbk.strInfo)
+            End If
+        Next
+        WriteEntries(REG_KEY_CALLBACK, "CBK", lstValues)
+    End Sub
+
+    ''' <summary>
+    ''' Replaces this agent's entries under strKey with lstValues (value names strPrefix1 ...).
+    ''' </summary>
+    Private Sub WriteEntries(ByVal strKey As String, ByVal strPrefix As String, ByVal lstValues As List(Of String))
+        Dim i As Integer
+        Try
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(strKey & strAgentStructure(1), False)
+            For i = 0 To lstValues.Count - 1
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & strKey & strAgentStructure(1), strPrefix & CStr(i + 1), lstValues(i))
+            Next
+        Catch ex As Exception
+            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::WriteEntries", 0, ex.ToString)
+        End Try
+    End Sub
 
 #End Region
 
