@@ -1,6 +1,9 @@
 Option Strict Off
 Option Explicit On
 
+' The VB tests drive the main window's Friend members.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("VB.Tests")>
+
 Partial Friend Class frmACDAgent
     Inherits System.Windows.Forms.Form
 
