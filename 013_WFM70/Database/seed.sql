@@ -21,3 +21,10 @@ INSERT INTO SMC_AGENT_LEVEL (LEVEL_TYPE, LEVEL_CODE, LEVEL_NAME, REMARK) VALUES
   ('1', '1', 'Level 1', ''), ('1', '2', 'Level 2', ''), ('1', '3', 'Level 3', ''), ('1', '4', 'Level 4', '');
 
 INSERT INTO SMC_ENV (STARTTIME, WBT) VALUES ('000000', '1');
+
+-- The agent features whose change each security level may allow (ConEnv_SecuLevel); none allowed yet.
+INSERT INTO SMC_AGENT_SECULEVEL (FUNC_CODE, FUNC_DESC) VALUES
+  ('001', 'Auto Answer'), ('002', 'Auto Answer Delay'), ('003', 'Wrap-up Time'), ('004', 'Wrap-up Auto End'),
+  ('005', 'Extend Wrap-up'), ('006', 'No-Answer Action'), ('007', 'DND'), ('008', 'Split Login'),
+  ('009', 'Server Address'), ('010', 'Login ID'), ('011', 'Agent Station'), ('012', 'Assign Completion Code'),
+  ('013', 'Cancel Completion Code'), ('014', 'Split Statistics'), ('015', 'Agent Statistics');

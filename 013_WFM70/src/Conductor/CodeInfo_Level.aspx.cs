@@ -127,7 +127,7 @@ WHERE LEVEL_TYPE = '1' ORDER BY LEVEL_CODE ASC";
 			// 저장
 			Btn_Save.Text = m_sManager.GetStringRes("Btn_Save");
 			//이름
-			ltl_name.Text		= m_sManager.GetStringRes("Msg_Remark");		
+			ltl_name.Text		= m_sManager.GetStringRes("Word_Name");		
 			//비고
 			ltl_remark.Text	= m_sManager.GetStringRes("Msg_Remark");		
 
