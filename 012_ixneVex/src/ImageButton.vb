@@ -32,7 +32,8 @@ Partial Public Class ImageButton
     <System.ComponentModel.Description("Text that appears in the button."), System.ComponentModel.Browsable(True), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Visible)> _
     Public Overrides Property Text() As String
         Get
-            Return _Text
+            ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
+            Return If(_Text, "")
         End Get
         Set(ByVal Value As String)
             _Text = Value

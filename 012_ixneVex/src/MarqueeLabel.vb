@@ -8,7 +8,8 @@ Partial Public Class MarqueeLabel
     <System.ComponentModel.Description("Text that appears in the marquee."), System.ComponentModel.Browsable(True)> _
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Visible)> Public Overrides Property Text() As String
         Get
-            Return Me._Text
+            ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
+            Return If(Me._Text, "")
         End Get
         Set(ByVal Value As String)
             Me._Text = Value

@@ -20,7 +20,8 @@ Imports System.ComponentModel
 
     <Browsable(True), Description("Sets button text."), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)> Public Overrides Property Text() As String
         Get
-            Return _Text
+            ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
+            Return If(_Text, "")
         End Get
         Set(ByVal Value As String)
             ' The text is kept here and also copied to lblSplit, which is what actually shows it.

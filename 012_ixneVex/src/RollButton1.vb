@@ -33,7 +33,8 @@ Public Class RollButton1
             Invalidate()
         End Set
         Get
-            Return _Text
+            ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
+            Return If(_Text, "")
         End Get
     End Property
 
