@@ -67,9 +67,10 @@ Public Class dlgLogin
     ''' Reads the splits of the agent and device in the text boxes into strSplits, strSkills and
     ''' strPriority and lists them, all ticked. GroupList holds the record count in characters 8 to
     ''' 11 and one 44-character record per split from character 12: a 42-character group key, a
-    ''' skill digit and a priority digit. At most eight splits are kept.
+    ''' skill digit and a priority digit. At most eight splits are kept. bShowError False reports a
+    ''' refusal in the status bar instead of a message box.
     ''' </summary>
-    Private Function getAgentSplits() As Boolean
+    Private Function getAgentSplits(Optional ByVal bShowError As Boolean = True) As Boolean
         Dim strRet As String
         Dim strList As String
         Dim nCount As Integer
@@ -85,7 +86,7 @@ Public Class dlgLogin
             CType(Owner, frmACDAgent).AxSCall1.ServerIP = strServerIP
             CType(Owner, frmACDAgent).AxSCall1.CtiSetServerIP()
             strRet = CType(Owner, frmACDAgent).AxSCall1.CtiGetAgentSplits(Trim(txtAgentID.Text), Trim(txtDevice.Text))
-            CType(Owner, frmACDAgent).ShowLastErrorMsg("GetAgentSplits", "dlgLogin::getAgentSplits", True, True, True, False, False)
+            CType(Owner, frmACDAgent).ShowLastErrorMsg("GetAgentSplits", "dlgLogin::getAgentSplits", True, bShowError, True, False, False)
             If strRet <> "0" Then Return False
 
             strList = CType(Owner, frmACDAgent).AxSCall1.GroupList
@@ -123,6 +124,9 @@ Public Class dlgLogin
             MsgBox("The split list has been read for the new Agent ID and Extension. Select the splits and log in again.", MsgBoxStyle.Information)
             Exit Sub
         End If
+
+        ' A login to all splits still lists them by their group keys in the split list.
+        If Not bSelect Then getAgentSplits(False)
 
         ' "I" plus the slot logs into the split, "O" plus the slot lists it logged out, "Z" marks
         ' an empty slot. In select mode only ticked splits are logged into.
