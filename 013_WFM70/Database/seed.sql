@@ -28,3 +28,16 @@ INSERT INTO SMC_AGENT_SECULEVEL (FUNC_CODE, FUNC_DESC) VALUES
   ('005', 'Extend Wrap-up'), ('006', 'No-Answer Action'), ('007', 'DND'), ('008', 'Split Login'),
   ('009', 'Server Address'), ('010', 'Login ID'), ('011', 'Agent Station'), ('012', 'Assign Completion Code'),
   ('013', 'Cancel Completion Code'), ('014', 'Split Statistics'), ('015', 'Agent Statistics');
+
+-- System parameters (ICR_Info): each keyword the page lists, off until set; DEFAULTGROUP (centre, area, group, split
+-- joined) names the first split, where calls go that no routing takes.
+INSERT INTO SMC_INI (CENTER_ID, SECTION, KEYWORD, USECHK, VALUE, REMARK) VALUES
+  ('00', 'ICDINFO', 'AUTOANSWER', 'N', '1000', ''),
+  ('00', 'BREAKINFO', 'BREAKTYPE1', 'Y', '1', 'Break 1'), ('00', 'BREAKINFO', 'BREAKTYPE2', 'Y', '2', 'Break 2'),
+  ('00', 'BREAKINFO', 'BREAKTYPE3', 'N', '3', ''), ('00', 'BREAKINFO', 'BREAKTYPE4', 'N', '4', ''),
+  ('00', 'BREAKINFO', 'BREAKTYPE5', 'N', '5', ''), ('00', 'BREAKINFO', 'BREAKTYPE6', 'N', '6', ''),
+  ('00', 'BREAKINFO', 'BREAKTYPE7', 'N', '7', ''), ('00', 'BREAKINFO', 'BREAKTYPE8', 'N', '8', ''),
+  ('00', 'ICDINFO', 'DEFAULTGROUP', 'Y', '00A1P1100S1110', 'A1:P1100:S1110'),
+  ('00', 'IPADDRESS', 'EMERGENCYRECORD', 'N', '-', ''),
+  ('00', 'ICDINFO', 'VIPCUSTLEVEL', 'N', '1', ''),
+  ('00', 'ICDINFO', 'SUPERVISOR_NUM', 'N', '0', '');
