@@ -7,10 +7,11 @@
 // agents, the supervisor's number and result codes come from SCall.ini beside this assembly.
 // What a switch gets from outside (a customer ringing in or hanging up, an abandoned call, a
 // callback request, a broadcast message) arrives as one-line commands on a loopback port set in
-// the desktop's SmartCall.ini ([Switch] Command Port), answered "OK ..." or "ERR ...":
+// the desktop's SmartCall.ini ([Switch] Command Port; one port per process, serving the control
+// that read it last), answered "OK ..." or "ERR ...":
 //   CALL <number> [split=<group code>] [cust=<customer id>] [grade=<g>] [dnis=<number>] [data=<text to the end>]
-//   HANGUP [<number>]            ABANDON <number> [cust=<id>]      CALLBACK <number> [cust=<id>]
-//   MESSAGE <text>
+//   HANGUP [<number>]  (the caller hangs up; a call still ringing counts as abandoned)
+//   ABANDON <number> [cust=<id>]      CALLBACK <number> [cust=<id>]      MESSAGE <text>
 // Events are raised on the thread that created the control (its SynchronizationContext), after
 // the request that caused them has returned.
 using System;
@@ -67,7 +68,8 @@ namespace ControlStandIns
         private readonly List<Entry> abandoned = new List<Entry>(), callbacks = new List<Entry>();
         private readonly Queue<string> letters = new Queue<string>();
         private readonly List<string> resultsRegistered = new List<string>();
-        private TcpListener listener;
+        private static TcpListener listener;   // one port per process; it serves the control that last read its settings
+        private static SCall commandTarget;
         private bool serverSet;
         private Agent me;               // the agent logged in here, or null
         private string myDevice = "";
@@ -556,20 +558,34 @@ namespace ControlStandIns
         {
         }
 
-        /// <summary>Reads the loopback command port from ConfigFile ([Switch] Command Port) and listens on it.</summary>
+        /// <summary>
+        /// Reads the loopback command port from ConfigFile ([Switch] Command Port) and listens on it;
+        /// from now on its commands reach this control.
+        /// </summary>
         public virtual void ReloadConfig()
         {
             string port = ReadIni(ConfigFile).Where(s => s.Key == "Switch").SelectMany(s => s.Value)
                 .Where(k => k.Key == "Command Port").Select(k => k.Value).FirstOrDefault();
             int n;
-            if (listener != null || !int.TryParse(port, out n))
+            if (!int.TryParse(port, out n))
             {
                 return;
             }
-            listener = new TcpListener(IPAddress.Loopback, n);
-            listener.Start();
-            Thread thread = new Thread(Listen) { IsBackground = true, Name = "SCall switch port " + n };
-            thread.Start();
+            commandTarget = this;
+            if (listener == null)
+            {
+                try
+                {
+                    listener = new TcpListener(IPAddress.Loopback, n);
+                    listener.Start();
+                }
+                catch (SocketException)
+                {
+                    listener = null;    // the port is taken (another desktop): no calls from outside
+                    return;
+                }
+                new Thread(Listen) { IsBackground = true, Name = "SCall switch port " + n }.Start();
+            }
         }
 
         #endregion
@@ -982,7 +998,7 @@ namespace ControlStandIns
 
         #region The switch's command port
 
-        private void Listen()
+        private static void Listen()
         {
             while (true)
             {
@@ -1005,7 +1021,8 @@ namespace ControlStandIns
                         while ((line = reader.ReadLine()) != null)
                         {
                             string reply = null;
-                            Run(() => reply = Command(line.Trim()));
+                            SCall target = commandTarget;
+                            target.Run(() => reply = target.Command(line.Trim()));
                             writer.WriteLine(reply);
                         }
                     }
