@@ -39,6 +39,7 @@ namespace WFM70.Conductor
                 this.Btn_Delete.Text = m_sManager.GetStringRes("Btn_Delete");
                 this.Btn_Save.Text = m_sManager.GetStringRes("Btn_Save");
                 chk_use.Text = m_sManager.GetStringRes("Word_Use");
+                ShowCodeList();
 
                 // Both handlers return false, so these buttons never post the form back.
                 this.Btn_Save.Attributes.Add("onclick", "cSave(); return false;");

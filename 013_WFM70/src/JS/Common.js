@@ -25,3 +25,12 @@ function axRequest(url, params, callback) {
   };
   xhr.send(body);
 }
+
+// Date boxes hold yyyy-mm-dd: today less offset days in that form, and a box's date as the yyyymmdd the ax pages take (sdt, edt).
+function dayText(offset) {
+  var d = new Date(new Date().getTime() - (offset || 0) * 86400000);
+  return d.getFullYear() + '-' + ('0' + (d.getMonth() + 1)).slice(-2) + '-' + ('0' + d.getDate()).slice(-2);
+}
+function ymd(id) {
+  return gEi(id).value.replace(/\D/g, '');
+}
