@@ -147,7 +147,7 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}'
             this.Img_Chart.ImageUrl = "../Lib/Chart.aspx?type=pie3d&width=" + Img_Chart.Width.Value.ToString() +
                 "&height=" + Img_Chart.Height.Value.ToString() +
 "&title=&dinlegend=f&legendcnt=3" +
-    "&l0label=" + Trans_Conv("Time_Wait") + "&l1label=" + Trans_Conv("Agent_TalkTime") + "&l2label=" + Trans_Conv("Time_Wait") +
+    "&l0label=" + Trans_Conv("Time_Wait") + "&l1label=" + Trans_Conv("Agent_TalkTime") + "&l2label=" + Trans_Conv("Status_Wrapup") +
     "&l0color=Blue&l1color=Lime&l2color=Yellow&seriescnt=1" +
     "&s0l0=" + strWaitTime.ToString() + "&s0l1=" + nBusyTime.ToString() + "&s0l2=" + strSaveTime.ToString() +
     "&depth=0.04";

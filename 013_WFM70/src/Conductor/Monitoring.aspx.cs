@@ -13,10 +13,17 @@ namespace WFM70.Conductor
     public class Monitoring : ConBasePage
     {
         protected System.Web.UI.HtmlControls.HtmlImage imgChart;
+        protected WFM70.Conductor.UserContorl.FolderTree uftList;
 
         private void Page_Load(object sender, System.EventArgs e)
         {
-
+            if (!IsPostBack)
+            {
+                // The splits whose agents AxGroupAgt lists (it takes area;group;split).
+                uftList.DbConnStr = ConnectString;
+                uftList.BuildSplitTree();
+                DrawChart();
+            }
         }
 
         #region 웹 폼 디자이너에서 생성한 코드
