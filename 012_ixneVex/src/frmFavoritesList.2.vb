@@ -22,7 +22,7 @@ Partial Public Class frmFavoritesList
         '------------------------------------------------------------------------------
         Try
             ' Delete the existing Favorite List tree for this Agent
-            faveKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, "")
+            faveKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, Microsoft.Win32.RegistryView.Default)
             ' Opened writable so its values can be deleted. Nothing here only means no list was
             ' saved yet for this agent, and the save still goes on. This path must match the one
             ' written below.
