@@ -1,0 +1,101 @@
+Imports Xunit
+Imports ixneVex
+Imports System.Windows.Forms
+
+''' <summary>
+''' File > Options, Hotkeys tab: a key given to an action reaches the agent's hotkey list, its menu
+''' and Data\HotKeyList.xml; a key another action already has is refused and nothing changes.
+''' </summary>
+Public Class OptionsDialogTests
+
+    ''' <summary>Closes each message box as it opens and counts them.</summary>
+    Private Class BoxCloser
+        Inherits Timer
+        Friend Shown As Integer
+        Private ReadOnly frmKnown As New List(Of Form)
+
+        Public Sub New()
+            For Each frm As Form In Application.OpenForms
+                frmKnown.Add(frm)
+            Next
+            Interval = 100
+            Start()
+        End Sub
+
+        Protected Overrides Sub OnTick(ByVal e As EventArgs)
+            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                If Not frmKnown.Contains(frm) AndAlso frm.Modal Then
+                    Shown += 1
+                    frm.Close()
+                End If
+            Next
+        End Sub
+    End Class
+
+    Private Shared Function HotkeyInFile(ByVal strFile As String, ByVal strAction As String) As String
+        Dim dt As New DataTable
+        dt.ReadXml(strFile)
+        For Each row As DataRow In dt.Rows
+            If row.Item(0).ToString = strAction Then Return row.Item(1).ToString
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function HotkeyInList(ByVal frm As frmACDAgent, ByVal strAction As String) As String
+        For Each hky As HotkeyList In frm.hkyShortcuts
+            If hky IsNot Nothing AndAlso hky.Action = strAction Then Return hky.Hotkey
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Sub Assign(ByVal dlg As dlgOptions, ByVal strAction As String, ByVal strKey As String)
+        dlg.lblAction.Text = strAction
+        dlg.chkCtrl.Checked = True
+        dlg.chkAlt.Checked = False
+        dlg.chkShift.Checked = False
+        dlg.cboKey.Text = strKey
+        CType(dlg.btnAssign, IButtonControl).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact> Public Sub AssignedHotkeyIsSavedAndOneInUseIsRefused()
+        modCommon.objRes = New AgentStateDisplayTests.IdText()
+        Dim frm As New frmACDAgent()
+        Dim strFile As String = frm.strxmlFilePath.Replace("\", IO.Path.DirectorySeparatorChar)
+        Dim strSaved As String = IO.File.ReadAllText(strFile)
+        Try
+            frm.Show()
+            Application.DoEvents()
+            Dim dlg As dlgOptions = frm.dlgOpt
+            dlg.Show()
+            Application.DoEvents()
+            dlg.vstType.SelectedTab = dlg.tabHotkey
+            Application.DoEvents()
+            Assert.Equal(frm.dtHotKeys.Rows.Count, dlg.dgvHotkeys.Rows.Count)
+
+            Assign(dlg, "Make Call", "D")
+
+            Assert.Equal("Ctrl+D", HotkeyInList(frm, "Make Call"))
+            Assert.Equal("Ctrl+D", HotkeyInFile(strFile, "Make Call"))
+            Assert.Equal(Keys.Control Or Keys.D, frm.mnuDial.ShortcutKeys)
+
+            Dim closer As New BoxCloser()
+            Assign(dlg, "Answer Call", "D")
+            For i As Integer = 1 To 20
+                If closer.Shown > 0 Then Exit For
+                Threading.Thread.Sleep(50)
+                Application.DoEvents()
+            Next
+            closer.Stop()
+
+            Assert.Equal(1, closer.Shown)
+            Assert.Equal("", HotkeyInList(frm, "Answer Call"))
+            Assert.Equal("", HotkeyInFile(strFile, "Answer Call"))
+            Assert.Equal("Ctrl+D", HotkeyInFile(strFile, "Make Call"))
+        Finally
+            IO.File.WriteAllText(strFile, strSaved)
+            frm.Dispose()
+        End Try
+    End Sub
+
+End Class
