@@ -344,7 +344,7 @@ Partial Class dlgLogin
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents clbSplits As System.Windows.Forms.CheckedListBox
     Friend WithEvents lblSplits As System.Windows.Forms.Label
-    Friend WithEvents mskPassword As System.Windows.Forms.MaskedTextBox
+    Public WithEvents mskPassword As System.Windows.Forms.MaskedTextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtDevice As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label

@@ -20,12 +20,12 @@ Public Class dlgLogin
     ''' <summary>
     ''' True while a login started here is running; performLogin clears it on every outcome.
     ''' </summary>
-    Friend bLoginPrsd As Boolean = False
+    Public bLoginPrsd As Boolean = False
     ''' <summary>
     ''' The agent's splits as GroupList gives them, eight slots 0 to 7: the 12-character group code
     ''' followed by the split name (42 characters). Empty slots are Nothing.
     ''' </summary>
-    Friend strSplits(7) As String
+    Public strSplits(7) As String
     Private strSkills(7) As String
     Private strPriority(7) As String
     Private strSplitsFor As String = Nothing

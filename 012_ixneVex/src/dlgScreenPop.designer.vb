@@ -698,8 +698,8 @@ Partial Class dlgScreenPop
     Friend WithEvents picTitleBar As System.Windows.Forms.PictureBox
     Friend WithEvents pnlPlatform As System.Windows.Forms.Panel
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents btnSave As ImageButton
-    Friend WithEvents btnCancel As ImageButton
+    Public WithEvents btnSave As ImageButton
+    Public WithEvents btnCancel As ImageButton
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnClose As ImageButton
     Friend WithEvents gbxBasic As System.Windows.Forms.GroupBox

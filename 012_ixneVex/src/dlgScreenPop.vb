@@ -8,11 +8,11 @@ Public Class dlgScreenPop
     Private pntY As Integer ' Form's y coordinate. 
     Private blnDragging As Boolean ' Keeps track of whether form is being dragged.
     Friend callinfo As CallData
-    Friend strCode As String
-    Friend bCCode As Boolean = False
-    Friend dteDisconnect As String = ""
+    Public strCode As String
+    Public bCCode As Boolean = False
+    Public dteDisconnect As String = ""
     Friend bAnswered As Boolean = False
-    Friend bIsXfer As Boolean = False
+    Public bIsXfer As Boolean = False
     Private bAnsPrs As Boolean = False
 
     ''' <summary>
@@ -730,7 +730,7 @@ Public Class dlgScreenPop
 
     End Sub
 
-    Friend Sub EnableCompCodeCancel()
+    Public Sub EnableCompCodeCancel()
         ' Both Close buttons follow the owner's setting, so the agent can be forced to finish with
         ' a save.
         btnCancel.Enabled = CType(Owner, frmACDAgent).bEnbCompCancel

@@ -152,7 +152,7 @@ Public Class frmMessage
     ''' <summary>
     ''' Puts a message from the server at the head of the list and scrolls it.
     ''' </summary>
-    Friend Sub NewMessage(ByVal strMessage As String)
+    Public Sub NewMessage(ByVal strMessage As String)
         If strMessage Is Nothing OrElse Trim(strMessage) = "" Then Exit Sub
         lstMessages.Insert(0, New MessageList(False, Now.ToString, Trim(strMessage)))
         If lstMessages.Count > MAX_MESSAGES Then lstMessages.RemoveAt(lstMessages.Count - 1)
@@ -240,7 +240,7 @@ Public Class frmMessage
     ''' <summary>
     ''' The abandoned calls changed: read them again and show the count.
     ''' </summary>
-    Friend Sub UpdateAbdList()
+    Public Sub UpdateAbdList()
         LoadAbandonList()
     End Sub
 
@@ -248,7 +248,7 @@ Public Class frmMessage
     ''' The callback requests changed: read them again; more than before make the call log open on
     ''' the callback tab.
     ''' </summary>
-    Friend Sub UpdateCbkList()
+    Public Sub UpdateCbkList()
         Dim nOld As Integer = CountOf(cbkCalls)
         If LoadCallbackList() > nOld Then blnNewCBK = True
     End Sub

@@ -57,7 +57,7 @@ Public Class frmSplitList
     End Sub
 
 
-    Friend Function DataInit() As Boolean
+    Public Function DataInit() As Boolean
         Dim strTmp3(7) As String
         Dim states As String = CType(Owner, frmACDAgent).AxSCall1.CtiGetAgentSplits(strAgentStructure(1), strAgentStructure(0))
         Dim temp As String
