@@ -518,12 +518,12 @@ namespace ControlStandIns
             }
         }
 
-        /// <summary>The rows: the splits the agent has joined, in order; without the CTI control, the agent's splits in SCall.ini.</summary>
+        /// <summary>The rows: the splits the agent has joined, in order; with none joined through the CTI control, the agent's splits in SCall.ini.</summary>
         private void Rows()
         {
             rows.Clear();
             IDictionary joined = cti == null ? null : CtiField("joined") as IDictionary;
-            if (joined != null)
+            if (joined != null && joined.Count > 0)
             {
                 rows.AddRange(joined.Keys.Cast<string>());
                 return;
