@@ -515,6 +515,13 @@ namespace AxSCALLLib {
             return ocx.CtiGetAgentsList(nOption);
         }
 
+        public virtual int CtiCallbackCount() {
+            if (ocx == null) {
+                throw new AxHost.InvalidActiveXStateException("CtiCallbackCount", AxHost.ActiveXInvokeKind.MethodInvoke);
+            }
+            return ocx.CtiCallbackCount();
+        }
+
         public virtual int CtiCallbackDone() {
             if (ocx == null) {
                 throw new AxHost.InvalidActiveXStateException("CtiCallbackDone", AxHost.ActiveXInvokeKind.MethodInvoke);
@@ -522,11 +529,32 @@ namespace AxSCALLLib {
             return ocx.CtiCallbackDone();
         }
 
+        public virtual int CtiCallbackList(int nCount) {
+            if (ocx == null) {
+                throw new AxHost.InvalidActiveXStateException("CtiCallbackList", AxHost.ActiveXInvokeKind.MethodInvoke);
+            }
+            return ocx.CtiCallbackList(nCount);
+        }
+
         public virtual int CtiAbandonedDone() {
             if (ocx == null) {
                 throw new AxHost.InvalidActiveXStateException("CtiAbandonedDone", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return ocx.CtiAbandonedDone();
+        }
+
+        public virtual int CtiAbandonedCount() {
+            if (ocx == null) {
+                throw new AxHost.InvalidActiveXStateException("CtiAbandonedCount", AxHost.ActiveXInvokeKind.MethodInvoke);
+            }
+            return ocx.CtiAbandonedCount();
+        }
+
+        public virtual int CtiAbandonedList(int nCount) {
+            if (ocx == null) {
+                throw new AxHost.InvalidActiveXStateException("CtiAbandonedList", AxHost.ActiveXInvokeKind.MethodInvoke);
+            }
+            return ocx.CtiAbandonedList(nCount);
         }
 
         public virtual string ArrivedMessage() {

@@ -99,10 +99,18 @@ namespace SCALLLib
 		int CtiReceiveMessage();
 		[global::System.Runtime.InteropServices.DispId(103), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
 		int CtiGetAgentsList([global::System.Runtime.InteropServices.In] int nOption);
+		[global::System.Runtime.InteropServices.DispId(107), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
+		int CtiCallbackCount();
 		[global::System.Runtime.InteropServices.DispId(108), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
 		int CtiCallbackDone();
+		[global::System.Runtime.InteropServices.DispId(111), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
+		int CtiCallbackList([global::System.Runtime.InteropServices.In] int nCount);
 		[global::System.Runtime.InteropServices.DispId(113), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
 		int CtiAbandonedDone();
+		[global::System.Runtime.InteropServices.DispId(114), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
+		int CtiAbandonedCount();
+		[global::System.Runtime.InteropServices.DispId(115), global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
+		int CtiAbandonedList([global::System.Runtime.InteropServices.In] int nCount);
 		[global::System.Runtime.InteropServices.DispId(135)][return: global::System.Runtime.InteropServices.MarshalAs(UnmanagedType.BStr)][global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]
 		string ArrivedMessage();
 		[global::System.Runtime.InteropServices.DispId(136)][return: global::System.Runtime.InteropServices.MarshalAs(UnmanagedType.BStr)][global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), global::System.Runtime.InteropServices.PreserveSig]

@@ -443,91 +443,91 @@ Partial Public Class frmFavoritesList
     ''' to skip itself. All thirteen buttons must be direct children of the form, because this
     ''' lookup by name searches only the form's own collection.
     ''' </summary>
-    Private Sub btnFave1_MyMouseEnter()
+    Private Sub btnFave1_MyMouseEnter() Handles btnFave1.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 2 To 13
             CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave2_MyMouseEnter()
+    Private Sub btnFave2_MyMouseEnter() Handles btnFave2.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 2 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave3_MyMouseEnter()
+    Private Sub btnFave3_MyMouseEnter() Handles btnFave3.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 3 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave4_MyMouseEnter()
+    Private Sub btnFave4_MyMouseEnter() Handles btnFave4.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 4 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave5_MyMouseEnter()
+    Private Sub btnFave5_MyMouseEnter() Handles btnFave5.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 5 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave6_MyMouseEnter()
+    Private Sub btnFave6_MyMouseEnter() Handles btnFave6.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 6 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave7_MyMouseEnter()
+    Private Sub btnFave7_MyMouseEnter() Handles btnFave7.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 7 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave8_MyMouseEnter()
+    Private Sub btnFave8_MyMouseEnter() Handles btnFave8.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 8 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave9_MyMouseEnter()
+    Private Sub btnFave9_MyMouseEnter() Handles btnFave9.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 9 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave10_MyMouseEnter()
+    Private Sub btnFave10_MyMouseEnter() Handles btnFave10.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 10 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave11_MyMouseEnter()
+    Private Sub btnFave11_MyMouseEnter() Handles btnFave11.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 11 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave12_MyMouseEnter()
+    Private Sub btnFave12_MyMouseEnter() Handles btnFave12.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13
             If li <> 12 Then CType(Me.Controls("btnFave" & CStr(li)), RollButton1).SetCurrent(False)
         Next li
     End Sub
-    Private Sub btnFave13_MyMouseEnter()
+    Private Sub btnFave13_MyMouseEnter() Handles btnFave13.MyMouseEnter
         ' Determine which Button is Current and Reset all others
         Dim li As Integer
         For li = 1 To 13

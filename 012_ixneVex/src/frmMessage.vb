@@ -97,18 +97,17 @@ Public Class frmMessage
     End Sub
 
     ''' <summary>
-    ''' The dialog is kept once made: Close in it only hides it, so its loaded lists survive.
+    ''' A dialog reads the server's lists once, when it loads: each opening makes a new one.
     ''' </summary>
     Private Sub ShowCallLog()
         Try
-            If childDlgCallLog Is Nothing OrElse CType(childDlgCallLog, Form).IsDisposed Then
-                childDlgCallLog = New dlgCallLog
-                Me.AddOwnedForm(childDlgCallLog)
-            End If
-            If CType(childDlgCallLog, Form).Visible Then
+            If childDlgCallLog IsNot Nothing AndAlso CType(childDlgCallLog, Form).Visible Then
                 CType(childDlgCallLog, Form).Activate()
                 Exit Sub
             End If
+            If childDlgCallLog IsNot Nothing Then CType(childDlgCallLog, Form).Dispose()
+            childDlgCallLog = New dlgCallLog
+            Me.AddOwnedForm(childDlgCallLog)
             If CType(Owner, frmACDAgent).pntCallLogPos.X <> -100 And CType(Owner, frmACDAgent).pntCallLogPos.Y <> -100 Then
                 CType(childDlgCallLog, Form).StartPosition = FormStartPosition.Manual
                 CType(childDlgCallLog, Form).Location = CType(Owner, frmACDAgent).pntCallLogPos
@@ -175,218 +174,167 @@ Public Class frmMessage
 #Region " Abandoned Calls and Callback Requests "
 
     ''' <summary>
-    ''' The abandoned calls and callback requests are kept per agent under these keys, one value
-    ''' per entry ("yyyyMMddHHmmssfff^customer ID^number", callbacks with "^information" added), so
-    ''' they stay until the agent closes them in the call log.
+    ''' The CTI server keeps this agent's abandoned calls and callback requests. The ticker shows
+    ''' their counts; the call log reads the entries (LoadAbandonList, LoadCallbackList) and closes
+    ''' each by its time (CtiAbandonedDone, CtiCallbackDone).
     ''' </summary>
-    Private Const REG_KEY_ABANDONED As String = "Software\ACD\Agent\Abandoned List\"
-    Private Const REG_KEY_CALLBACK As String = "Software\ACD\Agent\Callback List\"
-    Private Const STAMP_FORMAT As String = "yyyyMMddHHmmssfff"
+    Private nAbdCount As Integer = 0
+    Private nCbkCount As Integer = 0
 
     ''' <summary>
-    ''' Adds an abandoned call reported now, keeps it and counts it.
+    ''' Development menu: a sample abandoned call, reported to the switch on its command port; the
+    ''' server's count event then reaches the ticker.
     ''' </summary>
     Friend Sub NewABD(ByVal strCustID As String, ByVal strCallerID As String)
-        Dim objAbd As New AbandonedCallList
-        objAbd.blnCombo = False
-        objAbd.dteDate = Now
-        objAbd.strCustID = strCustID
-        objAbd.strCID = strCallerID
-        ReDim Preserve abdCalls(abdCalls.Length)
-        abdCalls(abdCalls.Length - 1) = objAbd
-        Array.Sort(abdCalls)
-        SaveAbdList()
-        ShowCounts()
-        NewMessage("Abandoned call: " & strCallerID)
+        SwitchCommand("ABANDON " & Replace(strCallerID, " ", "") & " cust=" & strCustID)
     End Sub
 
     ''' <summary>
-    ''' Adds a callback request received now, keeps it and counts it; the call log then opens on
-    ''' the callback tab.
+    ''' Development menu: a sample callback request, as NewABD; the call log then opens on the
+    ''' callback tab.
     ''' </summary>
     Friend Sub NewCBK(ByVal strCustID As String, ByVal strCallback As String, ByVal strInfo As String)
-        Dim objCbk As New CallbackRequestList
-        objCbk.blnCombo = False
-        objCbk.dteDate = Now
-        objCbk.strCustID = strCustID
-        objCbk.strCBK = strCallback
-        objCbk.strInfo = strInfo
-        ReDim Preserve cbkCalls(cbkCalls.Length)
-        cbkCalls(cbkCalls.Length - 1) = objCbk
-        Array.Sort(cbkCalls)
         blnNewCBK = True
-        SaveCbkList()
-        ShowCounts()
-        NewMessage("Callback request: " & strCallback)
+        SwitchCommand("CALLBACK " & Replace(strCallback, " ", "") & " cust=" & strCustID)
     End Sub
 
     ''' <summary>
-    ''' The call log closed an abandoned call: it has already emptied its slot, so what is kept
-    ''' is written again without it.
+    ''' Sends one line to the switch's loopback command port, [Switch] Command Port of the file the
+    ''' CTI control was given. The reply is not awaited: the control answers it on this thread.
+    ''' </summary>
+    Private Sub SwitchCommand(ByVal strLine As String)
+        Dim bytLine() As Byte = System.Text.Encoding.ASCII.GetBytes(strLine & vbLf)
+        Try
+            Dim nPort As Integer = CInt(Val(INIRead(CType(Owner, frmACDAgent).AxSCall1.ConfigFile, "Switch", "Command Port", "0")))
+            Using tcpSwitch As New System.Net.Sockets.TcpClient("127.0.0.1", nPort)
+                tcpSwitch.GetStream().Write(bytLine, 0, bytLine.Length)
+            End Using
+        Catch ex As Exception
+            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::SwitchCommand", 0, ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The call log closed an abandoned call (its slot is already empty): show the new count.
     ''' </summary>
     Friend Sub CompleteABD()
-        SaveAbdList()
-        ShowCounts()
+        UpdateAbdList()
     End Sub
 
     ''' <summary>
     ''' The call log closed a callback request (its slot is already empty).
     ''' </summary>
     Friend Sub CompleteCBK()
-        SaveCbkList()
+        UpdateCbkList()
+    End Sub
+
+    ''' <summary>
+    ''' The abandoned calls changed: show the server's count.
+    ''' </summary>
+    Public Sub UpdateAbdList()
+        nAbdCount = CType(Owner, frmACDAgent).AxSCall1.CtiAbandonedCount()
         ShowCounts()
     End Sub
 
     ''' <summary>
-    ''' The abandoned calls changed: read them again and show the count.
-    ''' </summary>
-    Public Sub UpdateAbdList()
-        LoadAbandonList()
-    End Sub
-
-    ''' <summary>
-    ''' The callback requests changed: read them again; more than before make the call log open on
-    ''' the callback tab.
+    ''' The callback requests changed: show the server's count; more than before make the call log
+    ''' open on the callback tab.
     ''' </summary>
     Public Sub UpdateCbkList()
-        Dim nOld As Integer = CountOf(cbkCalls)
-        If LoadCallbackList() > nOld Then blnNewCBK = True
+        Dim nOld As Integer = nCbkCount
+        nCbkCount = CType(Owner, frmACDAgent).AxSCall1.CtiCallbackCount()
+        If nCbkCount > nOld Then blnNewCBK = True
+        ShowCounts()
     End Sub
-
-    Private Function CountOf(ByVal arr As Array) As Integer
-        Dim n As Integer = 0
-        For Each obj As Object In arr
-            If obj IsNot Nothing Then n = n + 1
-        Next
-        Return n
-    End Function
 
     Private Sub ShowCounts()
         Dim strAbd As String = "Abandoned Calls"
         Dim strCbk As String = "Callback Requests"
-        Dim nAbd As Integer = CountOf(abdCalls)
-        Dim nCbk As Integer = CountOf(cbkCalls)
         Try
             strAbd = objRes.LoadString(1469)
             strCbk = objRes.LoadString(1470)
         Catch ex As Exception
         End Try
-        lnkAbandon.Text = strAbd & ": " & nAbd
-        lnkCallback.Text = strCbk & ": " & nCbk
-        lnkAbandon.LinkColor = IIf(nAbd > 0, Color.DarkRed, Color.Gray)
-        lnkCallback.LinkColor = IIf(nCbk > 0, Color.DarkRed, Color.Gray)
+        lnkAbandon.Text = strAbd & ": " & nAbdCount
+        lnkCallback.Text = strCbk & ": " & nCbkCount
+        lnkAbandon.LinkColor = IIf(nAbdCount > 0, Color.DarkRed, Color.Gray)
+        lnkCallback.LinkColor = IIf(nCbkCount > 0, Color.DarkRed, Color.Gray)
     End Sub
 
     ''' <summary>
-    ''' Reads this agent's abandoned calls into abdCalls, newest first, and returns how many there
-    ''' are, or -1 when they cannot be read.
+    ''' Reads this agent's abandoned calls from the server into abdCalls, newest first, and
+    ''' returns how many there are, or -1 when they cannot be read.
     ''' </summary>
-    Friend Function LoadAbandonList() As Integer
-        Dim lstAbd As New List(Of AbandonedCallList)
+    Public Function LoadAbandonList() As Integer
+        Dim lstItems As List(Of String) = ReadList(False, MAX_ABANDONED_LIST_COUNT, LEN_ABANDONED_ITEM)
         Dim objAbd As AbandonedCallList
-        Dim strParts() As String
-        Try
-            For Each strParts In ReadEntries(REG_KEY_ABANDONED, MAX_ABANDONED_LIST_COUNT)
-                objAbd = New AbandonedCallList
-                objAbd.blnCombo = False
-                objAbd.dteDate = Date.ParseExact(strParts(0), STAMP_FORMAT, Globalization.CultureInfo.InvariantCulture)
-                objAbd.strCustID = strParts(1)
-                objAbd.strCID = strParts(2)
-                lstAbd.Add(objAbd)
-            Next
-        Catch ex As Exception
-            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::LoadAbandonList", 0, ex.ToString)
-            Return -1
-        End Try
-        abdCalls = lstAbd.ToArray()
-        Array.Sort(abdCalls)
+        If lstItems Is Nothing Then Return -1
+        ReDim abdCalls(lstItems.Count - 1)
+        For i As Integer = 0 To lstItems.Count - 1
+            objAbd = New AbandonedCallList
+            objAbd.blnCombo = False
+            objAbd.dteDate = ParseStamp(lstItems(i))
+            objAbd.strCustID = Trim(lstItems(i).Substring(17, 24))
+            objAbd.strCID = Trim(lstItems(i).Substring(41, 32))
+            abdCalls(i) = objAbd
+        Next
+        nAbdCount = abdCalls.Length
         ShowCounts()
         Return abdCalls.Length
     End Function
 
     ''' <summary>
-    ''' Reads up to nCount of this agent's callback requests into cbkCalls, newest first, and
-    ''' returns how many there are, or -1 when they cannot be read.
+    ''' Reads up to nCount of this agent's callback requests from the server into cbkCalls,
+    ''' newest first, and returns how many there are, or -1 when they cannot be read.
     ''' </summary>
-    Friend Function LoadCallbackList(Optional ByVal nCount As Integer = MAX_CALLBACK_LIST_COUNT) As Integer
-        Dim lstCbk As New List(Of CallbackRequestList)
+    Public Function LoadCallbackList(Optional ByVal nCount As Integer = MAX_CALLBACK_LIST_COUNT) As Integer
+        Dim lstItems As List(Of String) = ReadList(True, nCount, LEN_CALLBACK_ITEM)
         Dim objCbk As CallbackRequestList
-        Dim strParts() As String
-        Try
-            For Each strParts In ReadEntries(REG_KEY_CALLBACK, nCount)
-                objCbk = New CallbackRequestList
-                objCbk.blnCombo = False
-                objCbk.dteDate = Date.ParseExact(strParts(0), STAMP_FORMAT, Globalization.CultureInfo.InvariantCulture)
-                objCbk.strCustID = strParts(1)
-                objCbk.strCBK = strParts(2)
-                objCbk.strInfo = IIf(strParts.Length > 3, strParts(3), "")
-                lstCbk.Add(objCbk)
-            Next
-        Catch ex As Exception
-            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::LoadCallbackList", 0, ex.ToString)
-            Return -1
-        End Try
-        cbkCalls = lstCbk.ToArray()
-        Array.Sort(cbkCalls)
+        If lstItems Is Nothing Then Return -1
+        ReDim cbkCalls(lstItems.Count - 1)
+        For i As Integer = 0 To lstItems.Count - 1
+            objCbk = New CallbackRequestList
+            objCbk.blnCombo = False
+            objCbk.dteDate = ParseStamp(lstItems(i))
+            objCbk.strCustID = Trim(lstItems(i).Substring(17, 24))
+            objCbk.strCBK = Trim(lstItems(i).Substring(41, 32))
+            objCbk.strInfo = ""
+            cbkCalls(i) = objCbk
+        Next
+        nCbkCount = cbkCalls.Length
         ShowCounts()
         Return cbkCalls.Length
     End Function
 
     ''' <summary>
-    ''' The newest nCount entries under strKey for this agent, each split on "^".
+    ''' The server's list in Message: a 2-digit count, then per entry nLen characters, its time
+    ''' (yyyyMMddHHmmssfff) first. Nothing when it cannot be read.
     ''' </summary>
-    Private Function ReadEntries(ByVal strKey As String, ByVal nCount As Integer) As List(Of String())
-        Dim lstEntries As New List(Of String())
-        Dim regKey As Microsoft.Win32.RegistryKey
-        regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strKey & strAgentStructure(1))
-        If regKey Is Nothing Then Return lstEntries
+    Private Function ReadList(ByVal bCallback As Boolean, ByVal nCount As Integer, ByVal nLen As Integer) As List(Of String)
+        Dim lstItems As New List(Of String)
+        Dim strList As String
+        Dim nRet As Integer
         Try
-            For Each strName As String In regKey.GetValueNames()
-                lstEntries.Add(Split(CStr(regKey.GetValue(strName, "")), "^"))
+            If bCallback Then
+                nRet = CType(Owner, frmACDAgent).AxSCall1.CtiCallbackList(nCount)
+            Else
+                nRet = CType(Owner, frmACDAgent).AxSCall1.CtiAbandonedList(nCount)
+            End If
+            If nRet <> 0 Then Return Nothing
+            strList = CType(Owner, frmACDAgent).AxSCall1.Message
+            For i As Integer = 0 To CInt(strList.Substring(0, 2)) - 1
+                lstItems.Add(strList.Substring(2 + i * nLen, nLen))
             Next
-        Finally
-            regKey.Close()
+            Return lstItems
+        Catch ex As Exception
+            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::ReadList", 0, ex.ToString)
+            Return Nothing
         End Try
-        ' Stamps sort as text in time order; the newest come first.
-        lstEntries.Sort(Function(a As String(), b As String()) String.CompareOrdinal(b(0), a(0)))
-        If lstEntries.Count > nCount Then lstEntries.RemoveRange(nCount, lstEntries.Count - nCount)
-        Return lstEntries
     End Function
 
-    Private Sub SaveAbdList()
-        Dim lstValues As New List(Of String)
-        For Each objAbd As AbandonedCallList In abdCalls
-            If objAbd IsNot Nothing Then
-                lstValues.Add(objAbd.dteDate.ToString(STAMP_FORMAT) & "^" & objAbd.strCustID & "^" & objAbd.strCID)
-            End If
-        Next
-        WriteEntries(REG_KEY_ABANDONED, "ABD", lstValues)
-    End Sub
-
-    Private Sub SaveCbkList()
-        Dim lstValues As New List(Of String)
-        For Each objCbk As CallbackRequestList In cbkCalls
-            If objCbk IsNot Nothing Then
-                lstValues.Add(objCbk.dteDate.ToString(STAMP_FORMAT) & "^" & objCbk.strCustID & "^" & objCbk.strCBK & "^" & objCbk.strInfo)
-            End If
-        Next
-        WriteEntries(REG_KEY_CALLBACK, "CBK", lstValues)
-    End Sub
-
-    ''' <summary>
-    ''' Replaces this agent's entries under strKey with lstValues (value names strPrefix1 ...).
-    ''' </summary>
-    Private Sub WriteEntries(ByVal strKey As String, ByVal strPrefix As String, ByVal lstValues As List(Of String))
-        Dim i As Integer
-        Try
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(strKey & strAgentStructure(1), False)
-            For i = 0 To lstValues.Count - 1
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & strKey & strAgentStructure(1), strPrefix & CStr(i + 1), lstValues(i))
-            Next
-        Catch ex As Exception
-            If CType(Owner, frmACDAgent).nLogLevel > 0 Then modUtil.Log(5, 1, "ERR", "", "", "frmMessage::WriteEntries", 0, ex.ToString)
-        End Try
-    End Sub
+    Private Function ParseStamp(ByVal strItem As String) As Date
+        Return Date.ParseExact(strItem.Substring(0, 17), "yyyyMMddHHmmssfff", Globalization.CultureInfo.InvariantCulture)
+    End Function
 
 #End Region
 

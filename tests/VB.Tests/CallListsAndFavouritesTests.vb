@@ -1,0 +1,165 @@
+Imports Xunit
+Imports ixneVex
+Imports System.Windows.Forms
+
+''' <summary>
+''' The message ticker's call log closes an abandoned call and a callback request: the entry
+''' leaves the list and the CTI control (the SCall stand-in) drops it. The entries are made from
+''' the hidden Development menu, which reports them to the stand-in's switch port. A favourite
+''' added in dlgAddFave is read back from the registry by a new Favorites window.
+''' </summary>
+Public Class CallListsAndFavouritesTests
+
+    ''' <summary>Answers Yes to each message box as it opens.</summary>
+    Private Class BoxAnswerer
+        Inherits Timer
+        Private ReadOnly frmKnown As New List(Of Form)
+
+        Public Sub New()
+            For Each frm As Form In Application.OpenForms
+                frmKnown.Add(frm)
+            Next
+            Interval = 100
+            Start()
+        End Sub
+
+        Protected Overrides Sub OnTick(ByVal e As EventArgs)
+            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                If Not frmKnown.Contains(frm) AndAlso frm.Modal Then frm.DialogResult = DialogResult.Yes
+            Next
+        End Sub
+    End Class
+
+    Private Shared Function PumpUntil(ByVal bDone As Func(Of Boolean)) As Boolean
+        For i As Integer = 1 To 100
+            If bDone() Then Return True
+            Threading.Thread.Sleep(50)
+            Application.DoEvents()
+        Next
+        Return bDone()
+    End Function
+
+    ''' <summary>The main window with its message ticker shown, as the login leaves them.</summary>
+    Private Shared Function NewAgentWindow() As frmACDAgent
+        modCommon.objRes = New AgentStateDisplayTests.IdText()
+        modCommon.CallInfoList = New List(Of modCommon.CallDetails)
+        modCommon.strAgentStructure(1) = "1001"
+        Dim frm As New frmACDAgent()
+        frm.Show()
+        Application.DoEvents()
+        frm.AxSCall1.ConfigFile = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SmartCall.ini")
+        frm.AxSCall1.ReloadConfig()
+        frm.childFrmMsgTicker = New frmMessage()
+        frm.AddOwnedForm(frm.childFrmMsgTicker)
+        frm.childFrmMsgTicker.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Function OpenCallLog(ByVal ticker As frmMessage) As dlgCallLog
+        ticker.mnuCallLog.PerformClick()
+        Application.DoEvents()
+        Return CType(ticker.childDlgCallLog, dlgCallLog)
+    End Function
+
+    ''' <summary>Ticks the first row as a click on its check box does, then Close Call, answered Yes.</summary>
+    Private Shared Sub CloseFirstCall(ByVal dlg As dlgCallLog, ByVal grid As DataGridView)
+        grid.Rows(0).Cells(0).Value = True
+        dlg.nSelCnt = 1
+        dlg.EnableDialBtn()
+        Dim answerer As New BoxAnswerer()
+        Try
+            CType(dlg.btnCallClose, IButtonControl).PerformClick()
+        Finally
+            answerer.Stop()
+        End Try
+        Application.DoEvents()
+    End Sub
+
+    <Fact> Public Sub ClosingAnAbandonedCallDropsItFromTheListAndTheServer()
+        Dim frm As frmACDAgent = NewAgentWindow()
+        Try
+            Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
+            Dim nBefore As Integer = frm.AxSCall1.CtiAbandonedCount()
+            frm.NewAbandonedCallToolStripMenuItem.PerformClick()
+            Assert.True(PumpUntil(Function() ticker.lnkAbandon.Text.EndsWith(": " & (nBefore + 1))))
+
+            Dim dlg As dlgCallLog = OpenCallLog(ticker)
+            Assert.Equal(0, dlg.vstType.SelectedIndex)
+            Assert.Equal(nBefore + 1, dlg.dgvAbandon.Rows.Count)
+            Assert.Equal("(800)555-0100", ticker.abdCalls(0).Caller)
+            Assert.Equal("18152207", ticker.abdCalls(0).CustID)
+            Dim dteClosed As Date = ticker.abdCalls(0).DateRec
+
+            CloseFirstCall(dlg, dlg.dgvAbandon)
+
+            Assert.Equal(nBefore, frm.AxSCall1.CtiAbandonedCount())
+            Assert.DoesNotContain(ticker.abdCalls, Function(a) a.DateRec = dteClosed)
+            Assert.Equal(nBefore, dlg.dgvAbandon.Rows.Count)
+            Assert.True(PumpUntil(Function() ticker.lnkAbandon.Text.EndsWith(": " & nBefore)))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact> Public Sub ClosingACallbackRequestDropsItFromTheListAndTheServer()
+        Dim frm As frmACDAgent = NewAgentWindow()
+        Try
+            Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
+            Dim nBefore As Integer = frm.AxSCall1.CtiCallbackCount()
+            frm.NewCallbackRequestToolStripMenuItem.PerformClick()
+            Assert.True(PumpUntil(Function() ticker.lnkCallback.Text.EndsWith(": " & (nBefore + 1))))
+
+            Dim dlg As dlgCallLog = OpenCallLog(ticker)
+            Assert.Equal(1, dlg.vstType.SelectedIndex)
+            Assert.Equal(nBefore + 1, dlg.dgvCallback.Rows.Count)
+            Assert.Equal("(800)555-0101", ticker.cbkCalls(0).Callback)
+            Dim dteClosed As Date = ticker.cbkCalls(0).DateRec
+
+            CloseFirstCall(dlg, dlg.dgvCallback)
+
+            Assert.Equal(nBefore, frm.AxSCall1.CtiCallbackCount())
+            Assert.DoesNotContain(ticker.cbkCalls, Function(c) c.DateRec = dteClosed)
+            Assert.Equal(nBefore, dlg.dgvCallback.Rows.Count)
+            Assert.True(PumpUntil(Function() ticker.lnkCallback.Text.EndsWith(": " & nBefore)))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact> Public Sub FavouriteAddedIsReadBackWhenTheWindowOpensAgain()
+        Dim frm As frmACDAgent = NewAgentWindow()
+        modCommon.strAgentStructure(1) = "FAVTEST"
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Favorite List\FAVTEST", False)
+        Try
+            Dim fav As New frmFavoritesList()
+            frm.AddOwnedForm(fav)
+            fav.Show()
+            Application.DoEvents()
+            fav.mnuAddExternal.PerformClick()
+            Application.DoEvents()
+            Dim dlg As dlgAddFave = fav.OwnedForms.OfType(Of dlgAddFave)().First()
+            dlg.txtLabelName.Text = "Front desk"
+            dlg.txtNumber.Text = "5551234"
+            CType(dlg.btnSave, IButtonControl).PerformClick()
+            Application.DoEvents()
+            fav.Dispose()
+
+            fav = New frmFavoritesList()
+            frm.AddOwnedForm(fav)
+            fav.Show()
+            Application.DoEvents()
+            Assert.Equal("Front desk", fav.strFaves(0))
+            Assert.Equal("5551234", fav.strDests(0))
+            Assert.Equal("External", fav.strTypes(0))
+            Assert.Equal("Front desk", fav.btnFave1.Text)
+            Assert.True(fav.btnFave1.Visible)
+            Assert.False(fav.btnFave2.Visible)
+            fav.Dispose()
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Favorite List\FAVTEST", False)
+            frm.Dispose()
+        End Try
+    End Sub
+
+End Class
