@@ -356,6 +356,8 @@ Partial Friend Class frmACDAgent
 
                 childFrmFavList = New frmFavoritesList()
                 Me.AddOwnedForm(childFrmFavList)
+                ' The dial, transfer and conference dialogs read the list even while its window is closed.
+                CType(childFrmFavList, frmFavoritesList).LoadFavesList()
                 If mnuFavorites.Checked Then
                     Try
                         childFrmFavList.Show()

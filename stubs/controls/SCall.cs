@@ -415,7 +415,8 @@ namespace ControlStandIns
 
         /// <summary>
         /// 0: the switch settings (auto answer at 4, wrap-up time at 10, supervisor at 14, recorder at 46);
-        /// 1: the break reasons; 2: the agents; 3: the splits.
+        /// 1: the break reasons; 2: the agents; 3: the groups: each area (primary and secondary id *****),
+        /// each primary group (secondary id *****), then the splits.
         /// </summary>
         public virtual string CtiGetSystemWideParameter(int nOption)
         {
@@ -442,10 +443,21 @@ namespace ControlStandIns
                     }
                     break;
                 case 3:
-                    s.Append(Section("Splits").Count.ToString("D4"));
-                    foreach (KeyValuePair<string, string> split in Section("Splits"))
+                    List<string> codes = Section("Splits").Select(c => c.Key).ToList();
+                    List<string> areas = codes.Select(c => c.Substring(0, 2)).Distinct().ToList();
+                    List<string> groups = codes.Select(c => c.Substring(0, 7)).Distinct().ToList();
+                    s.Append((areas.Count + groups.Count + codes.Count).ToString("D4"));
+                    foreach (string area in areas)
                     {
-                        s.Append(split.Key).Append('Y').Append(Pad(SplitName(split.Key), 30));
+                        s.Append(area).Append("**********").Append('Y').Append(Pad("Area " + area, 30));
+                    }
+                    foreach (string group in groups)
+                    {
+                        s.Append(group).Append("*****").Append('Y').Append(Pad("Group " + group.Substring(2), 30));
+                    }
+                    foreach (string split in codes)
+                    {
+                        s.Append(split).Append('Y').Append(Pad(SplitName(split), 30));
                     }
                     break;
                 default:
@@ -559,8 +571,8 @@ namespace ControlStandIns
         }
 
         /// <summary>
-        /// Reads the loopback command port from ConfigFile ([Switch] Command Port) and listens on it;
-        /// from now on its commands reach this control.
+        /// Reads the loopback command port from ConfigFile ([Switch] Command Port) and listens on it
+        /// (leaving the port read before, if another); from now on its commands reach this control.
         /// </summary>
         public virtual void ReloadConfig()
         {
@@ -572,6 +584,11 @@ namespace ControlStandIns
                 return;
             }
             commandTarget = this;
+            if (listener != null && ((IPEndPoint)listener.LocalEndpoint).Port != n)
+            {
+                listener.Stop();    // another port set: the switch moves to it
+                listener = null;
+            }
             if (listener == null)
             {
                 try
