@@ -98,7 +98,10 @@ Partial Public Class dlgOptions
 
             lblAction.Text = CStr(dgvHotkeys.Rows(e.RowIndex).Cells(0).Value)
             Dim cnvKeys As System.Windows.Forms.KeysConverter = New System.Windows.Forms.KeysConverter()
-            mCodes = cnvKeys.ConvertFromString(CStr(dgvHotkeys.Rows(e.RowIndex).Cells(1).Value))
+            ' An action with no hotkey has an empty cell, which the converter does not take.
+            If Trim(CStr(dgvHotkeys.Rows(e.RowIndex).Cells(1).Value)) <> "" Then
+                mCodes = cnvKeys.ConvertFromString(CStr(dgvHotkeys.Rows(e.RowIndex).Cells(1).Value))
+            End If
 
             btnAssign.Enabled = True
             ' A zero key value means the action has no hotkey, so there is nothing to remove.

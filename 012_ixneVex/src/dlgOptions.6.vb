@@ -79,6 +79,16 @@ Partial Public Class dlgOptions
         dgvHotkeys.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Centred on the short main window, the dialog's title bar and tabs could sit above the
+    ''' screen, where nothing can reach them; its top is kept on the screen.
+    ''' </summary>
+    Private Sub KeepOnScreen(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Me.Visible AndAlso Me.Top < Screen.FromControl(Me).WorkingArea.Top Then
+            Me.Top = Screen.FromControl(Me).WorkingArea.Top
+        End If
+    End Sub
+
 #Region " Window drag "
     Private Function StoreLocation() As Boolean
         Try
