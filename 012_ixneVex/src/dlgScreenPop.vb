@@ -74,9 +74,9 @@ Public Class dlgScreenPop
         Dim iCnt As Integer = 0
         Dim strTmpGID As String
 
-        ' strGId must hold at least 12 characters. Only its last 12 are compared with each split's
-        ' area code, primary and secondary group IDs joined together.
-        Dim sG As String = strGId.Substring(strGId.Length - 12, 12)
+        ' Only the last 12 characters of strGId are compared with each split's area code, primary
+        ' and secondary group IDs joined together; a call not routed to a split has none.
+        Dim sG As String = Strings.Right(strGId, 12)
 
         Log(5, 1, "LOG", "", "ScreenPop_New", "", 0, "strTmpGID:" & sG)
 
