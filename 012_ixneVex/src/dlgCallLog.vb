@@ -874,6 +874,13 @@ Public Class dlgCallLog
     End Sub
 
 
+    ''' <summary>
+    ''' Mono binds the columns of an array read-only; the tick column must stay editable.
+    ''' </summary>
+    Private Sub dgv_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvAbandon.DataBindingComplete, dgvCallback.DataBindingComplete
+        If CType(sender, DataGridView).Columns.Count > 0 Then CType(sender, DataGridView).Columns(0).ReadOnly = False
+    End Sub
+
     Private Sub dgvCallback_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCallback.CellContentClick
 
         Try
