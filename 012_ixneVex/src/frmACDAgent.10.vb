@@ -128,7 +128,7 @@ Partial Friend Class frmACDAgent
 
                 ' When the agent may not edit the delay, any saved override is removed. This makes
                 ' later logins fall back to the switch value.
-                registrykey = RegistryKey.OpenRemoteBaseKey(RegistryHive.CurrentUser, "")
+                registrykey = RegistryKey.OpenBaseKey(RegistryHive.CurrentUser, RegistryView.Default)
                 subKey = registrykey.OpenSubKey("Software\ACD\Agent\Environments\View\" & strAgentStructure(1), True)
                 If subKey IsNot Nothing Then
                     valueNames = subKey.GetValueNames()

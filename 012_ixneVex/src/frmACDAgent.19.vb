@@ -372,8 +372,8 @@ Partial Friend Class frmACDAgent
         Dim regRoot, regKey As Microsoft.Win32.RegistryKey
         Dim nStat As Integer
         Try
-            ' An empty machine name opens the local CurrentUser hive.
-            regRoot = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, "")
+            ' Opens the local CurrentUser hive.
+            regRoot = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, Microsoft.Win32.RegistryView.Default)
 
             regKey = regRoot.OpenSubKey("Software\ACD\Agent\Wallboard List\" & strAgentStructure(1), True)
             If Not regKey Is Nothing Then

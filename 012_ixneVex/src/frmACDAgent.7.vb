@@ -153,7 +153,7 @@ Partial Friend Class frmACDAgent
             Dim j As Integer
 
             'remove all Breaks 2-dec-2012
-            bKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, "")
+            bKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, Microsoft.Win32.RegistryView.Default)
             ' Deletes Break1 to BreakN by name, where N is the value count read once when the loop
             ' starts, so breaks dropped from strBreaks do not remain after the save below.
             newKey = bKey.OpenSubKey("Software\ACD\Agent\Breaks List", True)
