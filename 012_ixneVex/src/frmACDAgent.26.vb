@@ -71,6 +71,8 @@ Partial Friend Class frmACDAgent
                     lblStatusTime.ForeColor = Color.Gray
                 End If
                 AgentStateTimer.Enabled = bLoggedIn
+                ' Wrap-up after a call ends by itself after strAutoWrapupTime seconds, unless extended.
+                AUtoEndWrapUpTimer.Enabled = bLoggedIn AndAlso strAgentState = "S" AndAlso Not bExWrap
             End If
 
             ' A break keeps the status button in cancel mode; leaving it for available or wrap-up
