@@ -201,8 +201,8 @@ Partial Public Class frmFavoritesList
 
     '------------------------------------------------------------------------------
     ' Asks the server for the agents' states and colours each agent favourite by its state.
-    ' AgentsList: a 14-character header, a 4-digit count, then 49-character records of agent
-    ' ID (8), device (8), name (30) and state (1). An agent is found by its ID or its number.
+    ' AgentsList: a 14-character header, a 4-digit count, then 49-character records of two
+    ' 8-character keys, name (30) and state (1). An agent is found by its ID or its number.
     '------------------------------------------------------------------------------
     Friend Sub RefreshFavAgtState()
         Dim strList As String
@@ -221,18 +221,26 @@ Partial Public Class frmFavoritesList
         If Not bAgents Then Exit Sub
 
         Try
-            If CType(Me.Owner, frmACDAgent).AxSCall1.CtiGetAgentsList(10) <> 0 Then Exit Sub
-            strList = CType(Me.Owner, frmACDAgent).AxSCall1.AgentsList
-            nCount = CInt(strList.Substring(14, 4))
+            ' One request per split ("00" and its code in OptionData); the records of all are joined.
+            strList = ""
+            For Each oGrp As Group In grpList
+                If oGrp IsNot Nothing AndAlso oGrp.strPriGID <> "*****" And oGrp.strSecGID <> "*****" Then
+                    CType(Me.Owner, frmACDAgent).AxSCall1.OptionData = "00" & oGrp.strAreaCode & oGrp.strPriGID & oGrp.strSecGID
+                    If CType(Me.Owner, frmACDAgent).AxSCall1.CtiGetAgentsList(10) = 0 AndAlso CType(Me.Owner, frmACDAgent).AxSCall1.AgentsList.Length > 18 Then
+                        strList = strList & CType(Me.Owner, frmACDAgent).AxSCall1.AgentsList.Substring(18)
+                    End If
+                End If
+            Next
+            nCount = strList.Length \ 49
             For i = 0 To MAX_FAVES - 1
                 If strTypes(i).StartsWith("Agent") Then
                     strStates(i) = "Z"
                     strParts = Split(strDests(i), "$")
                     For j = 0 To nCount - 1
-                        strID = Trim(strList.Substring(18 + 49 * j, 8))
-                        strDev = Trim(strList.Substring(18 + 8 + 49 * j, 8))
+                        strID = Trim(strList.Substring(49 * j, 8))
+                        strDev = Trim(strList.Substring(8 + 49 * j, 8))
                         If strID = Trim(strParts(0)) Or (strParts.Length > 1 AndAlso strDev = Trim(strParts(1))) Or strID = strFaves(i) Then
-                            strStates(i) = strList.Substring(18 + 8 + 8 + 30 + 49 * j, 1)
+                            strStates(i) = strList.Substring(8 + 8 + 30 + 49 * j, 1)
                             Exit For
                         End If
                     Next
