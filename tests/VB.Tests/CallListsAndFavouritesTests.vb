@@ -39,6 +39,28 @@ Public Class CallListsAndFavouritesTests
         Return bDone()
     End Function
 
+    ''' <summary>
+    ''' The stand-in serves one switch port per process, the first one a control was given: the
+    ''' control's settings file names that port, or a free one when none is open yet.
+    ''' </summary>
+    Private Shared Sub PointAtSwitchPort(ByVal frm As frmACDAgent)
+        Dim fld As Reflection.FieldInfo = Type.GetType("ControlStandIns.SCall, ControlStandIns").GetField("listener", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lsn As Net.Sockets.TcpListener = CType(fld.GetValue(Nothing), Net.Sockets.TcpListener)
+        Dim nPort As Integer
+        If lsn Is Nothing Then
+            lsn = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            lsn.Start()
+            nPort = CType(lsn.LocalEndpoint, Net.IPEndPoint).Port
+            lsn.Stop()
+        Else
+            nPort = CType(lsn.LocalEndpoint, Net.IPEndPoint).Port
+        End If
+        Dim strIni As String = IO.Path.Combine(IO.Path.GetTempPath(), "CallListsAndFavouritesTests.ini")
+        IO.File.WriteAllText(strIni, "[Switch]" & vbLf & "Command Port=" & nPort & vbLf)
+        frm.AxSCall1.ConfigFile = strIni
+        frm.AxSCall1.ReloadConfig()
+    End Sub
+
     ''' <summary>The main window with its message ticker shown, as the login leaves them.</summary>
     Private Shared Function NewAgentWindow() As frmACDAgent
         modCommon.objRes = New AgentStateDisplayTests.IdText()
@@ -47,8 +69,7 @@ Public Class CallListsAndFavouritesTests
         Dim frm As New frmACDAgent()
         frm.Show()
         Application.DoEvents()
-        frm.AxSCall1.ConfigFile = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SmartCall.ini")
-        frm.AxSCall1.ReloadConfig()
+        PointAtSwitchPort(frm)
         frm.childFrmMsgTicker = New frmMessage()
         frm.AddOwnedForm(frm.childFrmMsgTicker)
         frm.childFrmMsgTicker.Show()
@@ -76,6 +97,15 @@ Public Class CallListsAndFavouritesTests
         Application.DoEvents()
     End Sub
 
+    Private Shared Sub CloseAll(ByVal frm As frmACDAgent)
+        Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
+        If ticker.childDlgCallLog IsNot Nothing Then CType(ticker.childDlgCallLog, Form).Dispose()
+        ticker.bClosedByMain = True
+        ticker.Dispose()
+        frm.Dispose()
+        Application.DoEvents()
+    End Sub
+
     <Fact> Public Sub ClosingAnAbandonedCallDropsItFromTheListAndTheServer()
         Dim frm As frmACDAgent = NewAgentWindow()
         Try
@@ -98,7 +128,7 @@ Public Class CallListsAndFavouritesTests
             Assert.Equal(nBefore, dlg.dgvAbandon.Rows.Count)
             Assert.True(PumpUntil(Function() ticker.lnkAbandon.Text.EndsWith(": " & nBefore)))
         Finally
-            frm.Dispose()
+            CloseAll(frm)
         End Try
     End Sub
 
@@ -123,7 +153,7 @@ Public Class CallListsAndFavouritesTests
             Assert.Equal(nBefore, dlg.dgvCallback.Rows.Count)
             Assert.True(PumpUntil(Function() ticker.lnkCallback.Text.EndsWith(": " & nBefore)))
         Finally
-            frm.Dispose()
+            CloseAll(frm)
         End Try
     End Sub
 
