@@ -6,7 +6,8 @@ Partial Public Class dlgOptions
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Fills what the designer leaves empty on the first showing: the hotkey grid shows the owner's
+    ''' Fills what the designer leaves empty on the first showing: the General and Screen Pop tabs
+    ''' show the owner's settings as btnClose_Click puts them back, the hotkey grid the owner's
     ''' hotkey table, the Debug tab the log folder and level of SmartCall.ini, and the tab pages that
     ''' dlgOptions_VisibleChanged takes out and puts back are kept by name.
     ''' </summary>
@@ -14,7 +15,18 @@ Partial Public Class dlgOptions
         tabSplitStat = tabWallboard
         tabAgtStat = TabStats
         tabCIM = TabPage1
-        dgvHotkeys.DataSource = CType(Owner, frmACDAgent).dtHotKeys
+        With CType(Owner, frmACDAgent)
+            txtServer.Text = strServerIP
+            txtAgtID.Text = .strAgtIDchg
+            txtDevice.Text = .strAgtDevChg
+            cboLanguage.SelectedItem = .strLanguage
+            chkPop.Checked = .blnScreenPop
+            chkSound.Checked = .blnPlaySound
+            chkOpen.Checked = .blnBringToFore
+            chkTopMost.Checked = .blnScreenPopTop
+            TextBoxWav.Text = .strRing
+            dgvHotkeys.DataSource = .dtHotKeys
+        End With
         strPath = Trim(INIRead(Application.StartupPath & "\SmartCall.ini", "Common", "Directory", ""))
         txtPath.Text = strPath
         cboLevel.SelectedItem = CType(Owner, frmACDAgent).nLogLevel.ToString
