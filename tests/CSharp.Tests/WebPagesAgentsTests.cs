@@ -37,7 +37,14 @@ public class WebPagesAgentsTests : IDisposable
 		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
 			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
 
-		// The pages read the first licence row: this case's is the only one while it runs.
+		try { Setup(); }
+		catch { Dispose(); throw; }
+	}
+
+	void Setup()
+	{
+		// The pages read the first licence row: this case's is the only one while it runs (its count
+		// leaves room for the supervisors other cases left logged in).
 		using (SqlConnection c = new SqlConnection(conn))
 		using (SqlCommand cmd = new SqlCommand("SELECT SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE FROM SMC_LICENSE_INFO", c))
 		{
@@ -47,8 +54,8 @@ public class WebPagesAgentsTests : IDisposable
 					Later("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", rd[0], rd[1], rd[2]);
 		}
 		Exec("DELETE FROM SMC_LICENSE_INFO");
-		Later("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 13");
-		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (13, 0, '2')");
+		Later("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 913");
+		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (913, 0, '2')");
 		Later("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = @p0", SupId);
 		Later("DELETE FROM SMC_ADMIN_LOG WHERE AGENT_ID = @p0", SupId);
 		Exec("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = @p0", SupId);
@@ -206,7 +213,7 @@ public class WebPagesAgentsTests : IDisposable
 		Assert.Contains("\"phno\":\"t13-5002\",\"skill\":\"9\",\"noans\":\"W\",\"gid\":\"A1:P1100:S1120\",\"gname\":\"Outbound\"", rec);
 
 		// Without a server IVR (IVR_TYPE other than 2) the VIP box is disabled.
-		Exec("UPDATE SMC_LICENSE_INFO SET IVR_TYPE = '0' WHERE SUPERVISOR_COUNT = 13");
+		Exec("UPDATE SMC_LICENSE_INFO SET IVR_TYPE = '0' WHERE SUPERVISOR_COUNT = 913");
 		Assert.Contains("<input id=\"chk_hndv\" type=\"checkbox\" name=\"chk_hndv\" disabled=\"disabled\" />", Send("Conductor/PclessAgent_Info.aspx", null));
 
 		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axPclessAgent_Info.aspx", "tp=d&id=t13pc1&gid=A1:P1100:S1120"));
