@@ -191,6 +191,7 @@ Public Class dlgAddFave
                     strDetail = Split(CType(Me.Owner, frmFavoritesList).strDests(intExisting), "$")
 
                     Me.txtNumber.Text = strDetail(0)
+                    strTarget = strDetail(UBound(strDetail))
                     txtNumber.ReadOnly = True
                     txtLabelName.Text = CType(Me.Owner, frmFavoritesList).strFaves(intExisting)
 
@@ -300,6 +301,7 @@ Public Class dlgAddFave
                     strDetail = Split(CType(Me.Owner, frmFavoritesList).strDests(intExisting), "$")
 
                     Me.txtNumber.Text = strDetail(0)
+                    strTarget = strDetail(UBound(strDetail))
                     txtNumber.ReadOnly = True
                     Me.txtLabelName.Text = CType(Me.Owner, frmFavoritesList).strFaves(intExisting)
 
@@ -410,6 +412,7 @@ Public Class dlgAddFave
                     strDetail = Split(CType(Me.Owner, frmFavoritesList).strDests(intExisting), "$")
 
                     Me.txtNumber.Text = strDetail(0)
+                    strTarget = strDetail(UBound(strDetail))
                     txtNumber.ReadOnly = True
                     Me.txtLabelName.Text = CType(Me.Owner, frmFavoritesList).strFaves(intExisting)
 
