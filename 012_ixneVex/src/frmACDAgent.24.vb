@@ -640,6 +640,11 @@ Partial Friend Class frmACDAgent
                 AgentLogout()
 
             Case WM_CLOSE  ' *** Logout and exit application
+                ' Mono's Application.Exit closes each form with WM_CLOSE; once exiting, the form closes.
+                If bAppExit Then
+                    MyBase.WndProc(m)
+                    Exit Sub
+                End If
                 ' WM_CLOSE is acted on only while the Exit menu is enabled. In both branches the
                 ' sub returns below without reaching MyBase.WndProc, so a close request from the
                 ' tray never reaches the form's own close handling.
@@ -671,6 +676,7 @@ Partial Friend Class frmACDAgent
                         AgentLogout()
                     End If
 
+                    bAppExit = True
                     Application.Exit()
 
 

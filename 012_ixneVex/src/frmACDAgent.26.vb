@@ -25,6 +25,11 @@ Partial Friend Class frmACDAgent
     ''' </summary>
     Private strShownAgtState As String = Nothing
 
+    ''' <summary>
+    ''' Set by WndProc's WM_CLOSE once the logout is done and the program exits.
+    ''' </summary>
+    Private bAppExit As Boolean = False
+
 #End Region
 
 #Region " DisplayAgtState "
