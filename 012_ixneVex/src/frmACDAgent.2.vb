@@ -119,6 +119,7 @@ Partial Friend Class frmACDAgent
     ''' Declared as Object, so calls on it are late-bound; Option Strict Off allows this.
     ''' </summary>
     Shared dlgPwd As Object
+    Shared dlgAbout As Object
 
     Friend nLoginSplits As Integer = 0
     Dim strMode As String = "0"
