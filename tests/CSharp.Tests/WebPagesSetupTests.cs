@@ -38,8 +38,20 @@ public class WebPagesSetupTests : IDisposable
 		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
 			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
 
-		cleanup.Add("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 14");
-		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", 14, 0, "2");
+		// The site reads the first licence row: this case's is the only one while it runs (its count leaves room for
+		// the supervisors other cases left logged in); the rows that were there are put back afterwards.
+		cleanup.Add("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 914");
+		using (SqlConnection c = new SqlConnection(conn))
+		using (SqlCommand cmd = new SqlCommand("SELECT SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE FROM SMC_LICENSE_INFO", c))
+		{
+			c.Open();
+			using (SqlDataReader rd = cmd.ExecuteReader())
+				while (rd.Read())
+					cleanup.Add(string.Format("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES ({0}, {1}, {2})",
+						Literal(rd[0]), Literal(rd[1]), Literal(rd[2])));
+		}
+		Exec("DELETE FROM SMC_LICENSE_INFO");
+		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", 914, 0, "2");
 		cleanup.Add("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = '" + Supervisor + "'");
 		cleanup.Add("DELETE FROM SMC_ADMIN_LOG WHERE AGENT_ID = '" + Supervisor + "'");
 		Exec("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = @p0", Supervisor);
@@ -54,6 +66,11 @@ public class WebPagesSetupTests : IDisposable
 	{
 		foreach (string sql in cleanup)
 			Exec(sql);
+	}
+
+	static string Literal(object value)
+	{
+		return value is DBNull ? "NULL" : "'" + value.ToString().Replace("'", "''") + "'";
 	}
 
 	void Exec(string sql, params object[] args)
