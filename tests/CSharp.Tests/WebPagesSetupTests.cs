@@ -38,6 +38,14 @@ public class WebPagesSetupTests : IDisposable
 		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
 			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
 
+		try { Setup(); }
+		catch { Dispose(); throw; }
+		ctiLog = Path.Combine(RepoDir(), "stubs/CtiServer/CtiServer.log");
+		ctiLogStart = File.Exists(ctiLog) ? new FileInfo(ctiLog).Length : 0;
+	}
+
+	void Setup()
+	{
 		// The site reads the first licence row: this case's is the only one while it runs (its count leaves room for
 		// the supervisors other cases left logged in); the rows that were there are put back afterwards.
 		cleanup.Add("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 914");
@@ -57,9 +65,6 @@ public class WebPagesSetupTests : IDisposable
 		Exec("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = @p0", Supervisor);
 		Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, PASSWORD, AGENT_LEVEL, AGENT_SKILL, USE_CHK, AREA_CODE) " +
 			"VALUES ('00', @p0, @p0, @p1, '1', '999', 'Y', 'A1')", Supervisor, new MyBase64Code().Base64Encode(Password));
-
-		ctiLog = Path.Combine(RepoDir(), "stubs/CtiServer/CtiServer.log");
-		ctiLogStart = File.Exists(ctiLog) ? new FileInfo(ctiLog).Length : 0;
 	}
 
 	public void Dispose()
