@@ -42,7 +42,8 @@ public class WebPagesOperationsTests : IDisposable
 		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
 			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
 
-		// The pages read the first licence row: this case's is the only one while it runs.
+		// The pages read the first licence row: this case's is the only one while it runs, with room for the
+		// sessions earlier logins of the run left in the site's user pool.
 		using (SqlConnection c = new SqlConnection(conn))
 		using (SqlCommand cmd = new SqlCommand("SELECT SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE FROM SMC_LICENSE_INFO", c))
 		{
@@ -52,8 +53,8 @@ public class WebPagesOperationsTests : IDisposable
 					Later("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", rd[0], rd[1], rd[2]);
 		}
 		Exec("DELETE FROM SMC_LICENSE_INFO");
-		Later("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 15");
-		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (15, 0, '0')");
+		Later("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 915");
+		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (915, 0, '0')");
 
 		// Every row of the test's area, agents and codes, now and afterwards.
 		foreach (string sql in new[] {
