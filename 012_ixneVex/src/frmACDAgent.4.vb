@@ -213,7 +213,7 @@ Partial Friend Class frmACDAgent
 
 #Region "DND Menu"
 
-    Private Sub mnuDND_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDND.Click
+    Private Sub mnuDND_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDND.Click, ToolStripMenuItem28.Click
         Dim sMeName As String
         Dim lReturn As Long
 
@@ -333,7 +333,7 @@ Partial Friend Class frmACDAgent
     ''' Only the new checked state is passed on, so either check item leads to the same auto-answer
     ''' change.
     ''' </summary>
-    Private Sub mnuAutoAns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoAns.Click
+    Private Sub mnuAutoAns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoAns.Click, ToolStripMenuItem29.Click
         Dim sMeName As String
 
         sMeName = CType(sender, ToolStripMenuItem).Name
