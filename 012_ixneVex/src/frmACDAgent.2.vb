@@ -625,7 +625,7 @@ Partial Friend Class frmACDAgent
     End Sub
     '****** HELP MENU
 
-    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click, ToolStripMenuItem31.Click
         ' A visible About dialog is left as it is. Otherwise a new instance is created each time.
         If Not dlgAbout Is Nothing Then
             If CType(dlgAbout, Form).Visible Then
