@@ -32,7 +32,9 @@ Partial Friend Class frmACDAgent
                     sndRinger = New System.Media.SoundPlayer(My.Resources.Ring)
                 End If
 
-                sndRinger.LoadAsync()
+                ' Loaded before PlayLooping: Mono's PlayLooping loads the sound itself while a LoadAsync
+                ' still reads the same stream, and the clash ends the program.
+                sndRinger.Load()
 
                 ' Keeps ringing until Stop is called on sndRinger.
                 sndRinger.PlayLooping()
