@@ -541,8 +541,8 @@ Partial Friend Class frmACDAgent
         Try
 
 
-            ' Letters use the Windows virtual-key codes, which equal their uppercase character
-            ' codes; for example, "A" maps to 65.
+            ' Letters and digits use the Windows virtual-key codes, which equal their character
+            ' codes; for example, "A" maps to 65 and "0" to 48.
             hkyAsciVaues.Add("A", "65")
             hkyAsciVaues.Add("B", "66")
             hkyAsciVaues.Add("C", "67")
@@ -569,16 +569,16 @@ Partial Friend Class frmACDAgent
             hkyAsciVaues.Add("X", "88")
             hkyAsciVaues.Add("Y", "89")
             hkyAsciVaues.Add("Z", "90")
-            hkyAsciVaues.Add("0", "91")
-            hkyAsciVaues.Add("1", "92")
-            hkyAsciVaues.Add("2", "93")
-            hkyAsciVaues.Add("3", "94")
-            hkyAsciVaues.Add("4", "95")
-            hkyAsciVaues.Add("5", "96")
-            hkyAsciVaues.Add("6", "97")
-            hkyAsciVaues.Add("7", "98")
-            hkyAsciVaues.Add("8", "99")
-            hkyAsciVaues.Add("9", "100")
+            hkyAsciVaues.Add("0", "48")
+            hkyAsciVaues.Add("1", "49")
+            hkyAsciVaues.Add("2", "50")
+            hkyAsciVaues.Add("3", "51")
+            hkyAsciVaues.Add("4", "52")
+            hkyAsciVaues.Add("5", "53")
+            hkyAsciVaues.Add("6", "54")
+            hkyAsciVaues.Add("7", "55")
+            hkyAsciVaues.Add("8", "56")
+            hkyAsciVaues.Add("9", "57")
 
             ' NumPad keys, function keys, arrows and the editing keys below use the same codes as
             ' the matching System.Windows.Forms.Keys values; for example, F1 maps to 112.
