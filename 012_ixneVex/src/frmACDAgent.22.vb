@@ -186,13 +186,13 @@ Partial Friend Class frmACDAgent
     Private Sub mnuDial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDial.Click, ToolStripMenuItem17.Click
         Dial()
     End Sub
-    Private Sub mnuAnswer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnswer.Click, ToolStripMenuItem18.Click
+    Private Sub mnuAnswer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnswer.Click, ToolStripMenuItem18.Click, cbtAnswer.Click
         Answer()
     End Sub
-    Private Sub mnuDisconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisconnect.Click, ToolStripMenuItem19.Click
+    Private Sub mnuDisconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisconnect.Click, ToolStripMenuItem19.Click, cbtRelease.Click
         Disconnect()
     End Sub
-    Private Sub mnuHold_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHold.Click, ToolStripMenuItem21.Click
+    Private Sub mnuHold_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHold.Click, ToolStripMenuItem21.Click, cbtHold.Click, cbtPickup.Click
         Hold()
     End Sub
     Private Sub mnuRedial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRedial.Click, ToolStripMenuItem20.Click

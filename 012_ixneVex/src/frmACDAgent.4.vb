@@ -169,7 +169,7 @@ Partial Friend Class frmACDAgent
     ''' <summary>
     ''' Unlock is the only handler here that re-enables dialing and restores the dial tooltip.
     ''' </summary>
-    Private Sub mnuUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnlock.Click
+    Private Sub mnuUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnlock.Click, ToolStripMenuItem25.Click
         lblStatusLockState.Text = objRes.LoadString(1592)
         mnuDial.Enabled = True
         tbtDial.Enabled = True
@@ -184,7 +184,7 @@ Partial Friend Class frmACDAgent
     ''' <summary>
     ''' Outgoing lock leaves mnuDial and tbtDial as they were, so after Lock they stay disabled.
     ''' </summary>
-    Private Sub mnuOutLock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOutLock.Click
+    Private Sub mnuOutLock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOutLock.Click, ToolStripMenuItem26.Click
         lblStatusLockState.Text = objRes.LoadString(1598)
         mnuUnlock.Checked = False
         mnuLock.Checked = False
@@ -196,7 +196,7 @@ Partial Friend Class frmACDAgent
     ''' Full lock disables dialing from both the menu and the toolbar and clears the tooltip so a
     ''' disabled button shows no hint.
     ''' </summary>
-    Private Sub mnuLock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLock.Click
+    Private Sub mnuLock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLock.Click, ToolStripMenuItem27.Click
         lblStatusLockState.Text = objRes.LoadString(1599)
         mnuDial.Enabled = False
         tbtDial.Enabled = False

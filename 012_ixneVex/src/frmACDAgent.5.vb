@@ -318,7 +318,7 @@ Partial Friend Class frmACDAgent
     End Sub
 
 
-    Private Sub tbtTransfer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tbtTransfer.Click, mnuTransfer.Click
+    Private Sub tbtTransfer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tbtTransfer.Click, mnuTransfer.Click, ToolStripMenuItem22.Click, cbtTransfer.Click
 
 
         Dim sgtx As Long

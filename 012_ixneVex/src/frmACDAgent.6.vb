@@ -211,7 +211,7 @@ Partial Friend Class frmACDAgent
         bXferPrsd = False
     End Sub
 
-    Private Sub tbtConference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbtConference.Click, mnuConference.Click
+    Private Sub tbtConference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbtConference.Click, mnuConference.Click, ToolStripMenuItem23.Click
         ' Single-line guard. A second click while one is still being handled is dropped.
         If bConfPrsd = True Then Exit Sub Else bConfPrsd = True
 
