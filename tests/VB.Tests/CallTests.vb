@@ -44,7 +44,7 @@ Public Class CallTests
     End Sub
 
     ''' <summary>Pumps until the condition holds, 5 seconds at most.</summary>
-    Private Shared Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
+    Friend Shared Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
         Dim dteEnd As Date = Now.AddSeconds(5)
         Do
             Application.DoEvents()
@@ -55,7 +55,7 @@ Public Class CallTests
     End Function
 
     ''' <summary>One line to the switch's loopback port, answered once the desktop has run it.</summary>
-    Private Shared Function Switch(ByVal strLine As String) As String
+    Friend Shared Function Switch(ByVal strLine As String) As String
         Using client As New Net.Sockets.TcpClient("127.0.0.1", CommandPort)
             Dim stream As Net.Sockets.NetworkStream = client.GetStream()
             Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes(strLine & vbLf)
@@ -65,7 +65,7 @@ Public Class CallTests
         End Using
     End Function
 
-    Private Shared Function NewAgentWindow() As frmACDAgent
+    Friend Shared Function NewAgentWindow() As frmACDAgent
         modCommon.objRes = New AgentStateDisplayTests.IdText()
         Dim frm As New frmACDAgent()
         frm.Show()
@@ -82,7 +82,7 @@ Public Class CallTests
     End Function
 
     ''' <summary>Login from the toolbar: agent 1001, extension 2001, password 4321; then ready.</summary>
-    Private Shared Sub LogInReady(ByVal frm As frmACDAgent)
+    Friend Shared Sub LogInReady(ByVal frm As frmACDAgent)
         modCommon.strServerIP = "127.0.0.1"
         frm.tbtLogin.PerformClick()
         Application.DoEvents()
@@ -96,7 +96,7 @@ Public Class CallTests
         Assert.True(WaitFor(Function() modCommon.strAgentState = "W"))
     End Sub
 
-    Private Shared Function CallsShown() As String
+    Friend Shared Function CallsShown() As String
         Dim str As String = ""
         For Each c As modCommon.CallDetails In modCommon.CallInfoList
             str &= c.DeviceState & " " & c.DestTel & ";"
