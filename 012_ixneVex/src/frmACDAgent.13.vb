@@ -296,16 +296,16 @@ Partial Friend Class frmACDAgent
                 End If
             End If
             ' Labels are named by slot number, and the slot after the remaining calls is the one
-            ' just freed. With one call left, "lblcall2" and "LblStatusCall2" are reset and
+            ' just freed. With one call left, "lblCall2" and "LblStatusCall2" are reset and
             ' greyed. If no item has that name, Items returns Nothing and the status shows
             ' "Disconnect Error".
-            Dim tsVal As ToolStripItem = str1.Items("lblcall" + CStr(CallInfoList.Count + 1))
+            Dim tsVal As ToolStripItem = str1.Items("lblCall" + CStr(CallInfoList.Count + 1))
             tsVal.Text = CStr(CallInfoList.Count + 1) + "-" & objRes.LoadString(1411)
-            str1.Items("lblcall" + CStr(CallInfoList.Count + 1)).ForeColor = Color.DarkGray
+            str1.Items("lblCall" + CStr(CallInfoList.Count + 1)).ForeColor = Color.DarkGray
             Dim tsVal1 As ToolStripItem = strStatus.Items("LblStatusCall" + CStr(CallInfoList.Count + 1))
             tsVal1.Text = CStr(CallInfoList.Count + 1) + "-" & objRes.LoadString(1411)
             strStatus.Items("LblStatusCall" + CStr(CallInfoList.Count + 1)).ForeColor = Color.DarkGray
-            str1.Items("lblcall" + CStr(CallInfoList.Count + 1)).Visible = True
+            str1.Items("lblCall" + CStr(CallInfoList.Count + 1)).Visible = True
             lblStatusCallState.Text = objRes.LoadString(145)
         Catch ex As Exception
             lblStatusCallState.Text = "Disconnect Error"
