@@ -9,7 +9,7 @@ site_start() {
   [ -f "$site/bin/WFM70.dll" ] || dotnet build "$root/013_WFM70/WFM70.csproj" -nologo -v q -clp:ErrorsOnly >/dev/null || return 1
   if ! (exec 3<>/dev/tcp/127.0.0.1/9070) 2>/dev/null; then
     (cd "$site" && MONO_IOMAP=all setsid nohup fastcgi-mono-server4 --applications=/:"$site" --socket=tcp:127.0.0.1:9070 \
-      --logfile=/tmp/wfm70-site/fastcgi.log --loglevels=Standard >/tmp/wfm70-site/fastcgi.out 2>&1 </dev/null &)
+      --logfile=/tmp/wfm70-site/fastcgi.log --loglevels=Standard >/tmp/wfm70-site/fastcgi.out 2>&1 </dev/null &) >/dev/null 2>&1 </dev/null
   fi
   if ! { [ -f /tmp/wfm70-site/nginx.pid ] && kill -0 "$(cat /tmp/wfm70-site/nginx.pid)" 2>/dev/null; }; then
     nginx -p "$root/013_WFM70/" -c host/nginx.conf 2>>/tmp/wfm70-site/nginx-error.log || return 1
