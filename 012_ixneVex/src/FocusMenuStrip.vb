@@ -9,6 +9,11 @@ Public Class FocusMenuStrip
         Case &H200 ' WM_MOUSEMOVE
           ' Swallowed so hovering never highlights items while the form lacks focus.
           Exit Select
+        Case &H201 ' WM_LBUTTONDOWN
+          ' Mono's strip clicks the item the last mouse move found, so the click's point is
+          ' moved to first.
+          MyBase.WndProc(Message.Create(m.HWnd, &H200, IntPtr.Zero, m.LParam))
+          MyBase.WndProc(m)
         Case Else
           MyBase.WndProc(m)
       End Select

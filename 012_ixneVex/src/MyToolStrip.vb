@@ -14,6 +14,11 @@ Public Class MyToolStrip
         If Application.OpenForms.Count > 0 AndAlso Not Application.OpenForms(0).ContainsFocus AndAlso m.Msg = &H200 Then
             Return 'This will ignore the MouseMove message while the form has no focus
         End If
+        ' Mono's strip clicks the item the last mouse move found, so a click while the form has
+        ' no focus moves to its point first.
+        If Application.OpenForms.Count > 0 AndAlso Not Application.OpenForms(0).ContainsFocus AndAlso m.Msg = &H201 Then
+            MyBase.WndProc(Message.Create(m.HWnd, &H200, IntPtr.Zero, m.LParam))
+        End If
 
         MyBase.WndProc(m)
     End Sub
