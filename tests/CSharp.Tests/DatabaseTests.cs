@@ -22,7 +22,7 @@ public class DatabaseTests : IDisposable
 	public DatabaseTests()
 	{
 		// The application paths a hosted site has (HttpRuntime reads them from the domain).
-		string site = Path.Combine(RepoDir(), "013_WFM70/src") + "/";
+		string site = Path.Combine(SiteSession.RepoDir(), "013_WFM70/src") + "/";
 		AppDomain.CurrentDomain.SetData(".appVPath", "/");
 		AppDomain.CurrentDomain.SetData(".appPath", site);
 		HttpContext.Current = new HttpContext(new SiteRequest(site, output));
@@ -131,7 +131,7 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}'
 	[Fact]
 	public void SqlError_BecomesMyDbException_WhichSendsTheAjaxCallerToDbError()
 	{
-		string logFile = Path.Combine(RepoDir(), "013_WFM70/src/Log", "Supervisor_" + DateTime.Today.ToString("yyyyMMdd") + ".log");
+		string logFile = Path.Combine(SiteSession.RepoDir(), "013_WFM70/src/Log", "Supervisor_" + DateTime.Today.ToString("yyyyMMdd") + ".log");
 		long before = File.Exists(logFile) ? new FileInfo(logFile).Length : 0;
 
 		MyDbException e = Assert.Throws<MyDbException>(() => WfmDbHelper.WfmExecuteReader(Conn, "SELECT AGENT_ID FROM SMC_NO_SUCH_TABLE"));
@@ -155,13 +155,5 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}'
 		readonly string site;
 		public SiteRequest(string site, TextWriter output) : base("/", site, "Conductor/axTest.aspx", "ws=ajax", output) { this.site = site; }
 		public override string MapPath(string virtualPath) { return Path.Combine(site, virtualPath.TrimStart('/')); }
-	}
-
-	static string RepoDir()
-	{
-		string dir = AppDomain.CurrentDomain.BaseDirectory;
-		while (!File.Exists(Path.Combine(dir, "ixneVex.sln")))
-			dir = Path.GetDirectoryName(dir.TrimEnd('/'));
-		return dir;
 	}
 }

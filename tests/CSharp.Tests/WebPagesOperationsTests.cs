@@ -1,14 +1,8 @@
 using System;
-using System.Collections.Generic;
-using System.Data.SqlClient;
-using System.IO;
-using System.Net;
 using System.Text;
 using System.Text.RegularExpressions;
 using System.Threading;
 using System.Web;
-using WFM70;
-using WFM70.Lib;
 using Xunit;
 
 // The web site's pages for completion codes, callbacks, traces and the administrator log, blending,
@@ -19,45 +13,22 @@ using Xunit;
 // afterwards. What reaches the CTI server is read from the stand-in's log.
 public class WebPagesOperationsTests : IDisposable
 {
-	const string SiteUrl = "http://127.0.0.1:8080/";
 	const string SupId = "t15sup";
 	const string SupPassword = "t15pw";
 	const string Split = "ds=Q5&gp=P1500&sp=S1510";
 
-	readonly string conn;
+	readonly SiteDatabase db = new SiteDatabase();
+	readonly SiteSession site;
 	readonly string today = DateTime.Today.ToString("yyyyMMdd");
-	readonly List<string> cleanup = new List<string>();
-	readonly List<object[]> cleanupArgs = new List<object[]>();
-	readonly CookieContainer cookies = new CookieContainer();
-	string lastType, lastDisposition;
 
 	public WebPagesOperationsTests()
 	{
-		// The connection string as Default.aspx builds it from the CTI server's DBS reply.
-		S_PACKET dbs = new S_PACKET("DBS", "1", "00000", "S", "00000", "");
-		dbs.Data = "";
-		string reply = SockLib.SendAndGet(dbs.PacketStream, "127.0.0.1", 2555);
-		Assert.True(reply != null && reply.Length > 113, "no DBS reply from the CTI server stand-in");
-		string inst = reply.Substring(94, 20).Trim();
-		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
-			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
-
-		// The pages read the first licence row: this case's is the only one while it runs, with room for the
-		// sessions earlier logins of the run left in the site's user pool.
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand("SELECT SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE FROM SMC_LICENSE_INFO", c))
-		{
-			c.Open();
-			using (SqlDataReader rd = cmd.ExecuteReader())
-				while (rd.Read())
-					Later("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", rd[0], rd[1], rd[2]);
-		}
 		// xunit calls no Dispose when the constructor throws: what was changed so far is put back here.
 		try
 		{
-			Exec("DELETE FROM SMC_LICENSE_INFO");
-			Later("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 915");
-			Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (915, 0, '0')");
+			// The pages read the first licence row: this case's is the only one while it runs, with room for the
+			// sessions earlier logins of the run left in the site's user pool.
+			db.OnlyLicence(915, "0");
 
 			// Every row of the test's area, agents and codes, now and afterwards.
 			foreach (string sql in new[] {
@@ -68,15 +39,14 @@ public class WebPagesOperationsTests : IDisposable
 				"DELETE FROM SMC_CALL_RESULT_DETAIL WHERE AGENT_ID LIKE 't15%'", "DELETE FROM SMC_CALL_BACK WHERE AREA_CODE = 'Q5'",
 				"DELETE FROM SMC_VMS_CALL_LOG WHERE AREA_CODE = 'Q5'", "DELETE FROM SMC_CALL_MASTER WHERE AREA_CODE = 'Q5'" })
 			{
-				Exec(sql);
-				Later(sql);
+				db.Exec(sql);
+				db.Later(sql);
 			}
-			Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, PASSWORD, AREA_CODE, AGENT_LEVEL, AGENT_SKILL, USE_CHK, AGENT_LEVEL1, AGENT_LEVEL2) " +
-				"VALUES ('00', @p0, 'Test Supervisor', @p1, 'Q5', '1', '999', 'Y', 'Y', 'Y')", SupId, new MyBase64Code().Base64Encode(SupPassword));
-			Exec("INSERT INTO SMC_AREA_CODE_INFO (CENTER_ID, AREA_CODE, AREA_NAME) VALUES ('00', 'Q5', 'Test Area')");
-			Exec("INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, IO_TYPE) " +
+			db.AddSupervisor(SupId, SupPassword, 1, "Q5", "Test Supervisor");
+			db.Exec("INSERT INTO SMC_AREA_CODE_INFO (CENTER_ID, AREA_CODE, AREA_NAME) VALUES ('00', 'Q5', 'Test Area')");
+			db.Exec("INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, IO_TYPE) " +
 				"VALUES ('00', 'Q5', 'P1500', '*****', 'Test Group', 'Y', 'I'), ('00', 'Q5', 'P1500', 'S1510', 'Test Split', 'Y', 'I')");
-			Login(SupId, SupPassword);
+			site = SiteSession.LoggedIn(SupId, SupPassword);
 		}
 		catch
 		{
@@ -87,150 +57,28 @@ public class WebPagesOperationsTests : IDisposable
 
 	public void Dispose()
 	{
-		for (int i = cleanup.Count - 1; i >= 0; i--)
-			Exec(cleanup[i], cleanupArgs[i]);
-	}
-
-	void Later(string sql, params object[] args)
-	{
-		cleanup.Add(sql);
-		cleanupArgs.Add(args);
-	}
-
-	void Exec(string sql, params object[] args)
-	{
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand(sql, c))
-		{
-			for (int i = 0; i < args.Length; i++)
-				cmd.Parameters.AddWithValue("@p" + i, args[i]);
-			c.Open();
-			cmd.ExecuteNonQuery();
-		}
-	}
-
-	object Scalar(string sql, params object[] args)
-	{
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand(sql, c))
-		{
-			for (int i = 0; i < args.Length; i++)
-				cmd.Parameters.AddWithValue("@p" + i, args[i]);
-			c.Open();
-			return cmd.ExecuteScalar();
-		}
-	}
-
-	// One request of the logged-in browser (a POST of form when given); the body's bytes.
-	byte[] Fetch(string path, string form)
-	{
-		HttpWebRequest req = (HttpWebRequest)WebRequest.Create(SiteUrl + path);
-		req.CookieContainer = cookies;
-		req.AllowAutoRedirect = false;
-		req.Headers["Accept-Language"] = "en-US,en;q=0.9";
-		if (form != null)
-		{
-			byte[] body = Encoding.UTF8.GetBytes(form);
-			req.Method = "POST";
-			req.ContentType = "application/x-www-form-urlencoded";
-			using (Stream s = req.GetRequestStream())
-				s.Write(body, 0, body.Length);
-		}
-		HttpWebResponse res;
-		try { res = (HttpWebResponse)req.GetResponse(); }
-		catch (WebException ex) when (ex.Response != null) { res = (HttpWebResponse)ex.Response; }
-		using (res)
-		using (MemoryStream ms = new MemoryStream())
-		{
-			res.GetResponseStream().CopyTo(ms);
-			lastType = res.ContentType;
-			lastDisposition = res.Headers["content-disposition"];
-			Assert.True((int)res.StatusCode == 200, path + ": " + (int)res.StatusCode + " " + res.Headers["Location"] + " " + Encoding.UTF8.GetString(ms.ToArray()));
-			return ms.ToArray();
-		}
-	}
-
-	string Send(string path, string form)
-	{
-		return Encoding.UTF8.GetString(Fetch(path, form));
-	}
-
-	// A call of a page script to an ax page (Common.js axRequest): a POST with ws=ajax.
-	string Ax(string page, string parameters)
-	{
-		string text = Send(page, "ws=ajax&" + parameters);
-		Assert.DoesNotContain("location.href", text);
-		return text;
+		db.Dispose();
 	}
 
 	// An image the browser loads: a PNG of the given size.
 	void AssertPng(string path, int width, int height)
 	{
-		byte[] png = Fetch(path, null);
-		Assert.Equal("image/png", lastType);
+		byte[] png = site.Fetch(path, null);
+		Assert.Equal("image/png", site.ContentType);
 		Assert.Equal("PNG", Encoding.ASCII.GetString(png, 1, 3));
 		// the IHDR chunk: width and height, big-endian, at bytes 16 and 20
 		Assert.Equal(width, (png[16] << 24) | (png[17] << 16) | (png[18] << 8) | png[19]);
 		Assert.Equal(height, (png[20] << 24) | (png[21] << 16) | (png[22] << 8) | png[23]);
 	}
 
-	static string Hidden(string page)
-	{
-		StringBuilder form = new StringBuilder();
-		foreach (Match m in Regex.Matches(page, "<input[^>]*type=\"hidden\"[^>]*>"))
-		{
-			string name = Regex.Match(m.Value, "name=\"([^\"]*)\"").Groups[1].Value;
-			string value = Regex.Match(m.Value, "value=\"([^\"]*)\"").Groups[1].Value;
-			form.Append(HttpUtility.UrlEncode(name)).Append('=').Append(HttpUtility.UrlEncode(HttpUtility.HtmlDecode(value))).Append('&');
-		}
-		return form.ToString();
-	}
-
-	void Login(string id, string password)
-	{
-		string form = Hidden(Send("Default.aspx", null)) + "Edt_ID=" + E(id) + "&Edt_Pwd=" + E(password) + "&Btn_LoginOK.x=5&Btn_LoginOK.y=5";
-		HttpWebRequest req = (HttpWebRequest)WebRequest.Create(SiteUrl + "Default.aspx");
-		req.CookieContainer = cookies;
-		req.AllowAutoRedirect = false;
-		req.Headers["Accept-Language"] = "en-US,en;q=0.9";
-		req.Method = "POST";
-		req.ContentType = "application/x-www-form-urlencoded";
-		byte[] body = Encoding.ASCII.GetBytes(form);
-		using (Stream s = req.GetRequestStream())
-			s.Write(body, 0, body.Length);
-		using (HttpWebResponse res = (HttpWebResponse)req.GetResponse())
-			Assert.EndsWith("Conductor/Main.aspx", res.Headers["Location"]);
-	}
-
 	static string E(string s) { return HttpUtility.UrlEncode(s); }
-
-	// The CTI server stand-in's log (one line per packet), from the given length on, once it holds what
-	// is looked for (the stand-in writes a line when the site's connection closes).
-	static string CtiLog() { return Path.Combine(RepoDir(), "stubs/CtiServer/CtiServer.log"); }
-
-	static long CtiLogLength() { return new FileInfo(CtiLog()).Length; }
-
-	static string CtiLogSince(long from, string lookFor)
-	{
-		string added = "";
-		for (int i = 0; i < 50 && !added.Contains(lookFor); i++)
-		{
-			if (i > 0) Thread.Sleep(100);
-			using (FileStream fs = new FileStream(CtiLog(), FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-			{
-				fs.Seek(from, SeekOrigin.Begin);
-				added = new StreamReader(fs).ReadToEnd();
-			}
-		}
-		return added;
-	}
 
 	// An agent of the test split, in the monitoring table at this machine's address.
 	void AddAgent(string id, string name, string tel)
 	{
-		Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_SKILL, USE_CHK, BLEND_USE) " +
+		db.Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_SKILL, USE_CHK, BLEND_USE) " +
 			"VALUES ('00', @p0, @p1, 'Q5', 'P1500', 'S1510', '001', 'Y', 'Y')", id, name);
-		Exec("INSERT INTO SMC_AGENT_MONITORING (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, CURPRIMARY_GID, CURSECOND_GID, AGENT_TEL_NO, AGENT_IP, " +
+		db.Exec("INSERT INTO SMC_AGENT_MONITORING (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, CURPRIMARY_GID, CURSECOND_GID, AGENT_TEL_NO, AGENT_IP, " +
 			"AGENTSTATUS, BLENDCHGSTATUS, STATECHGDT) VALUES ('00', @p0, @p1, 'Q5', 'P1500', 'S1510', @p2, '127.0.0.1', 'W', '0', GETDATE())", id, name, tel);
 	}
 
@@ -238,48 +86,48 @@ public class WebPagesOperationsTests : IDisposable
 	// agent's own port (40000 + phone). The first SMC_ENV row gets its value back afterwards.
 	void AgentsOnAgentPort()
 	{
-		object wbt = Scalar("SELECT WBT FROM SMC_ENV");
-		Later("UPDATE SMC_ENV SET WBT = @p0", wbt);
-		Exec("UPDATE SMC_ENV SET WBT = '0'");
+		object wbt = db.Scalar("SELECT WBT FROM SMC_ENV");
+		db.Later("UPDATE SMC_ENV SET WBT = @p0", wbt);
+		db.Exec("UPDATE SMC_ENV SET WBT = '0'");
 	}
 
 	[Fact]
 	public void CompletionCodes_AddUpdateAssignAndHistory()
 	{
 		Assert.Contains("<li class=\"leaf\"><a id=\"Q5\" href=\"?uc=Q5\">Test Results</a><div class=\"NodeData\"></div></li>",
-			Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=u&id=Q5&name=Test+Results"));
+			site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=u&id=Q5&name=Test+Results"));
 		Assert.Contains("<a id=\"01:Y\" href=\"?uc=Q5&lc=01\" onclick=\"return getInf(this);\">Sold</a>",
-			Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=l&uc=Q5&id=01&name=Sold&use=Y"));
-		Assert.Equal("Completion Code already exists.", Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=l&uc=Q5&id=01&name=Again&use=Y"));
+			site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=l&uc=Q5&id=01&name=Sold&use=Y"));
+		Assert.Equal("Completion Code already exists.", site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=i&ctp=l&uc=Q5&id=01&name=Again&use=Y"));
 		Assert.Equal("{\"id\" : \"01\",\"name\" : \"Sold out\",\"use\" : \"N\"}",
-			Ax("Conductor/axGroupRltCode_Input.ashx", "tp=u&ctp=l&uc=Q5&lc=01&id=01&name=Sold+out&use=N"));
+			site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=u&ctp=l&uc=Q5&lc=01&id=01&name=Sold+out&use=N"));
 		// The page lists the major codes itself; the update is in the administrator log.
-		Assert.Contains("<a id=\"UN_Q5\" href=\"?ctp=l&uc=Q5\">Test Results</a>", Send("Conductor/GroupRltCode_Input.aspx", null));
-		Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM SMC_ADMIN_LOG WHERE AGENT_ID = @p0 AND REMARK = 'Code - Q5/01 [Description:Use] -> Sold out:N'", SupId)));
+		Assert.Contains("<a id=\"UN_Q5\" href=\"?ctp=l&uc=Q5\">Test Results</a>", site.Send("Conductor/GroupRltCode_Input.aspx", null));
+		Assert.Equal(1L, Convert.ToInt64(db.Scalar("SELECT COUNT(*) FROM SMC_ADMIN_LOG WHERE AGENT_ID = @p0 AND REMARK = 'Code - Q5/01 [Description:Use] -> Sold out:N'", SupId)));
 
 		// Assigned to the split, the code is checked for it and can't be deleted.
-		Exec("UPDATE SMC_GROUP_RESULT_CODE_INFO SET USE_CHK = 'Y' WHERE RESULT_CODE1 = 'Q5'");
-		Assert.Contains("<input id=\"Q5;01\" type=\"checkbox\" />Sold out", Send("Conductor/GroupRlt_Code_Assign.aspx", null));
-		Assert.Equal("SUCC", Ax("Conductor/axGroupRlt_Code_Assign.ashx", Split + "&codes=" + E("Q5;01")));
-		Assert.Equal("{ \"codes\":[\"Q5;01\",\"\"] }", Ax("Conductor/axGroupRlt_Code_Assign.ashx", "tp=s&" + Split));
-		Assert.Equal("Cannot delete this code because it's being used by Split", Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=l&uc=Q5&lc=01"));
+		db.Exec("UPDATE SMC_GROUP_RESULT_CODE_INFO SET USE_CHK = 'Y' WHERE RESULT_CODE1 = 'Q5'");
+		Assert.Contains("<input id=\"Q5;01\" type=\"checkbox\" />Sold out", site.Send("Conductor/GroupRlt_Code_Assign.aspx", null));
+		Assert.Equal("SUCC", site.Ax("Conductor/axGroupRlt_Code_Assign.ashx", Split + "&codes=" + E("Q5;01")));
+		Assert.Equal("{ \"codes\":[\"Q5;01\",\"\"] }", site.Ax("Conductor/axGroupRlt_Code_Assign.ashx", "tp=s&" + Split));
+		Assert.Equal("Cannot delete this code because it's being used by Split", site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=l&uc=Q5&lc=01"));
 
 		// History by code and by agent.
-		Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, AGENT_SKILL, USE_CHK) VALUES ('00', 't15cc', 'Code Agent', 'Q5', '001', 'Y')");
-		Exec("INSERT INTO SMC_CALL_RESULT_DETAIL (CENTER_ID, AGENT_ID, AGENT_TEL_NO, CUST_ID, CUST_TEL_NO, START_DT, END_DT, RESULT_CODE1, RESULT_CODE2, RESULT_DESC) " +
+		db.Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, AGENT_SKILL, USE_CHK) VALUES ('00', 't15cc', 'Code Agent', 'Q5', '001', 'Y')");
+		db.Exec("INSERT INTO SMC_CALL_RESULT_DETAIL (CENTER_ID, AGENT_ID, AGENT_TEL_NO, CUST_ID, CUST_TEL_NO, START_DT, END_DT, RESULT_CODE1, RESULT_CODE2, RESULT_DESC) " +
 			"VALUES ('00', 't15cc', '2001', 'C77', '0101234567', @p0, @p1, 'Q5', '01', 'called back')", DateTime.Today.AddHours(9), DateTime.Today.AddHours(9).AddSeconds(185));
-		Assert.Contains("<a href=\"?tp=c&c1=Q5&c2=01\">Sold out</a>", Send("Conductor/CallResultDetail.aspx", null));
+		Assert.Contains("<a href=\"?tp=c&c1=Q5&c2=01\">Sold out</a>", site.Send("Conductor/CallResultDetail.aspx", null));
 		Assert.Contains("<td>t15cc</td><td>Code Agent</td><td>C77</td><td>0101234567</td><td>" + DateTime.Today.ToString("dd/MM/yyyy") + "  09:00:00</td><td>00:03:05</td><td>called back</td>",
-			Ax("Conductor/axCompCodeHistory.aspx", "tp=c&c1=Q5&c2=01&sdt=" + today + "&edt=" + today));
-		Assert.Contains("<a href=\"?tp=a&amp;aid=t15cc\">Code Agent</a>", Send("Conductor/CodeDetail_ByAgt.aspx", null));
+			site.Ax("Conductor/axCompCodeHistory.aspx", "tp=c&c1=Q5&c2=01&sdt=" + today + "&edt=" + today));
+		Assert.Contains("<a href=\"?tp=a&amp;aid=t15cc\">Code Agent</a>", site.Send("Conductor/CodeDetail_ByAgt.aspx", null));
 		Assert.Contains("<td>00:03:05</td><td>Sold out</td><td>called back</td>",
-			Ax("Conductor/axCompCodeHistory.aspx", "tp=a&aid=t15cc&sdt=" + today + "&edt=" + today));
-		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axCompCodeHistory.aspx", "tp=a&aid=t15cc&sdt=20000101&edt=20000102"));
+			site.Ax("Conductor/axCompCodeHistory.aspx", "tp=a&aid=t15cc&sdt=" + today + "&edt=" + today));
+		Assert.Equal("<div class=\"noList\">No data found.</div>", site.Ax("Conductor/axCompCodeHistory.aspx", "tp=a&aid=t15cc&sdt=20000101&edt=20000102"));
 
 		// Unassigned, the major code goes with its minor codes.
-		Assert.Equal("SUCC", Ax("Conductor/axGroupRlt_Code_Assign.ashx", Split + "&codes=" + E("Q5;99")));
-		Assert.DoesNotContain("id=\"Q5\"", Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=u&uc=Q5"));
-		Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM SMC_GROUP_RESULT_CODE_INFO WHERE RESULT_CODE1 = 'Q5'")));
+		Assert.Equal("SUCC", site.Ax("Conductor/axGroupRlt_Code_Assign.ashx", Split + "&codes=" + E("Q5;99")));
+		Assert.DoesNotContain("id=\"Q5\"", site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=u&uc=Q5"));
+		Assert.Equal(0L, Convert.ToInt64(db.Scalar("SELECT COUNT(*) FROM SMC_GROUP_RESULT_CODE_INFO WHERE RESULT_CODE1 = 'Q5'")));
 	}
 
 	[Fact]
@@ -287,41 +135,41 @@ public class WebPagesOperationsTests : IDisposable
 	{
 		AgentsOnAgentPort();
 		AddAgent("t15cb", "Callback Agent", "2015");
-		Exec("INSERT INTO SMC_CALL_BACK (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_LOGID, CALL_TYPE, CALL_STATE, CALL_DT, START_DT, CUST_TELNO, CUST_ID2) " +
+		db.Exec("INSERT INTO SMC_CALL_BACK (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_LOGID, CALL_TYPE, CALL_STATE, CALL_DT, START_DT, CUST_TELNO, CUST_ID2) " +
 			"VALUES ('00', 'Q5', 'P1500', 'S1510', 't15cb1', '4', '0', @p0, @p0, '0109998888', 'NONE'), ('00', 'Q5', 'P1500', 'S1510', 't15ab1', '9', '0', @p0, @p1, '0107776666', '1588')",
 			DateTime.Today.AddHours(10), DateTime.Today.AddHours(10).AddSeconds(-40));
 		string list = "&" + Split + "&sdt=" + today + "&edt=" + today + "&sts=%25";
 
 		Assert.Contains("value=\"t15cb1\" onclick=\"onCheckBoxClick(this);\" /></td><td>" + DateTime.Today.ToString("dd/MM/yyyy") + "  10:00:00</td><td>0109998888</td><td>&nbsp;</td>",
-			Ax("Conductor/axCallBack.aspx", "ctp=cbc" + list));
-		Assert.Contains("<td>0107776666</td><td>1588</td>", Ax("Conductor/axCallBack.aspx", "ctp=abd" + list + "&thv=30"));
-		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axCallBack.aspx", "ctp=abd" + list + "&thv=60"));
-		Assert.Contains("<td>0109998888</td>", Send("Conductor/axCallBack.aspx?toxl=xl&ctp=cbc" + list, null));
-		Assert.Equal("attachment;filename=Callback_List.xls", lastDisposition);
-		Assert.StartsWith("application/vnd.ms-excel", lastType);
+			site.Ax("Conductor/axCallBack.aspx", "ctp=cbc" + list));
+		Assert.Contains("<td>0107776666</td><td>1588</td>", site.Ax("Conductor/axCallBack.aspx", "ctp=abd" + list + "&thv=30"));
+		Assert.Equal("<div class=\"noList\">No data found.</div>", site.Ax("Conductor/axCallBack.aspx", "ctp=abd" + list + "&thv=60"));
+		Assert.Contains("<td>0109998888</td>", site.Send("Conductor/axCallBack.aspx?toxl=xl&ctp=cbc" + list, null));
+		Assert.Equal("attachment;filename=Callback_List.xls", site.Disposition);
+		Assert.StartsWith("application/vnd.ms-excel", site.ContentType);
 
 		// The page's agents of the split, assigned the callback: the agent is told (MSG on its port), the server (CUC).
-		string page = Send("Conductor/CallBack.aspx", null);
+		string page = site.Send("Conductor/CallBack.aspx", null);
 		string wbt = Regex.Match(page, "id=\"hd_wbt\" type=\"hidden\" value=\"([^\"]*)\"").Groups[1].Value;
 		Assert.Equal("Y;0", wbt);
-		Assert.Contains("<tr id=\"t15cb:2015:127.0.0.1\">", Ax("Conductor/axMsg_Send.aspx", Split));
-		long from = CtiLogLength();
-		Assert.Contains("<td>0109998888</td><td>Callback Agent</td>", Ax("Conductor/axCallBack.aspx", "tp=q&ctp=cbc" + list +
+		Assert.Contains("<tr id=\"t15cb:2015:127.0.0.1\">", site.Ax("Conductor/axMsg_Send.aspx", Split));
+		long from = SiteSession.CtiLogLength();
+		Assert.Contains("<td>0109998888</td><td>Callback Agent</td>", site.Ax("Conductor/axCallBack.aspx", "tp=q&ctp=cbc" + list +
 			"&id=" + E("[\"t15cb1\"]") + "&agt=" + E("[\"t15cb:2015:127.0.0.1\"]") + "&wbt=" + E(wbt)));
-		string log = CtiLogSince(from, " CUC ");
+		string log = SiteSession.CtiLogSince(from, " CUC ");
 		Assert.Matches("7001 127.0.0.1 MSG .* data=\\[ACC\\d\\d:\\d\\d\\]", log);
 		Assert.Contains("18828 127.0.0.1 CUC seq=0 tel= flag=S err=00000 rsv=00001 data=[********]", log);
-		Assert.Equal("t15cb", Scalar("SELECT AGENT_ID FROM SMC_CALL_BACK WHERE CALL_LOGID = 't15cb1'"));
+		Assert.Equal("t15cb", db.Scalar("SELECT AGENT_ID FROM SMC_CALL_BACK WHERE CALL_LOGID = 't15cb1'"));
 
 		// CallBack_Del: the callbacks of the day go, the abandoned call stays.
-		page = Send("Conductor/CallBack_Del.aspx?dt=CB&gid=" + E("Q5;P1500;S1510"), null);
+		page = site.Send("Conductor/CallBack_Del.aspx?dt=CB&gid=" + E("Q5;P1500;S1510"), null);
 		Assert.Contains("<input name=\"hd_selgroup\" id=\"hd_selgroup\" type=\"hidden\" value=\"Q5;P1500;S1510\" />", page);
 		string day = DateTime.Today.ToString("dd/MM/yyyy");
 		string group = Regex.Match(page, "name=\"tb_selgroup\" id=\"tb_selgroup\"|value=\"([^\"]*)\" readonly=\"ReadOnly\" name=\"tb_selgroup\"").Groups[1].Value;
-		page = Send("Conductor/CallBack_Del.aspx", Hidden(page) + "tb_selgroup=" + E(group) + "&td_sdate=" + E(day) +
+		page = site.Send("Conductor/CallBack_Del.aspx", SiteSession.Hidden(page) + "tb_selgroup=" + E(group) + "&td_sdate=" + E(day) +
 			"&td_edate=" + E(day) + "&rbl_result=%25&Btn_Ok=Delete");
 		Assert.Contains("<span id=\"lb_delresult\">Delete Count : [ 1 ]</span>", page);
-		Assert.Equal("t15ab1", Scalar("SELECT CALL_LOGID FROM SMC_CALL_BACK WHERE AREA_CODE = 'Q5'"));
+		Assert.Equal("t15ab1", db.Scalar("SELECT CALL_LOGID FROM SMC_CALL_BACK WHERE AREA_CODE = 'Q5'"));
 	}
 
 	[Fact]
@@ -329,28 +177,28 @@ public class WebPagesOperationsTests : IDisposable
 	{
 		AddAgent("t15tr", "Trace Agent", "2016");
 		DateTime ivr = DateTime.Today.AddHours(11);
-		Exec("INSERT INTO SMC_VMS_CALL_LOG (CENTER_ID, CALL_UNI_ID, SVC_DT, ANI_INFO, CUST_ID1, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_TYPE, AGT_CTIME, USE_STIME) " +
+		db.Exec("INSERT INTO SMC_VMS_CALL_LOG (CENTER_ID, CALL_UNI_ID, SVC_DT, ANI_INFO, CUST_ID1, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_TYPE, AGT_CTIME, USE_STIME) " +
 			"VALUES ('00', 't15call1', @p0, '0105551234', 'NONE', 'Q5', 'P1500', 'S1510', '3', @p1, @p2)", ivr, ivr.AddSeconds(60), ivr.AddSeconds(90));
-		Exec("INSERT INTO SMC_CALL_MASTER (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_ID, CALL_UNI_ID, CALL_MODE, ANI_INFO, CONNECT_DT, DISCONNECT_DT) " +
+		db.Exec("INSERT INTO SMC_CALL_MASTER (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_ID, CALL_UNI_ID, CALL_MODE, ANI_INFO, CONNECT_DT, DISCONNECT_DT) " +
 			"VALUES ('00', 'Q5', 'P1500', 'S1510', 't15tr', 't15call1', '61', '0105551234', @p0, @p1)", ivr.AddSeconds(60), ivr.AddSeconds(240));
 
 		string d = DateTime.Today.ToString("dd/MM/yyyy");
 		Assert.Contains("<a href=\"?tp=p&id=t15call1\" onclick=\"goP(this);return false;\">" + d + "  11:00:00</a></td><td>0105551234</td><td>" + d +
 			"  11:01:00</td><td>11:01:30</td><td>Connected</td><td title=\"Test Area / Test Group / Test Split\">Test Split</td>",
-			Ax("Conductor/axCall_Trace.aspx", "tp=i&id=0105551&sdt=" + today + "&edt=" + today));
-		Assert.Contains("<td>" + d + "  11:04:00</td><td>00:03:00</td><td>Answered</td><td>Trace Agent</td>", Ax("Conductor/axCall_Trace.aspx", "tp=p&id=t15call1"));
-		Assert.Contains("<td>Connected</td><td>Test Split</td>", Ax("Conductor/axCall_Trace.aspx", "tp=q&id=t15call1"));
+			site.Ax("Conductor/axCall_Trace.aspx", "tp=i&id=0105551&sdt=" + today + "&edt=" + today));
+		Assert.Contains("<td>" + d + "  11:04:00</td><td>00:03:00</td><td>Answered</td><td>Trace Agent</td>", site.Ax("Conductor/axCall_Trace.aspx", "tp=p&id=t15call1"));
+		Assert.Contains("<td>Connected</td><td>Test Split</td>", site.Ax("Conductor/axCall_Trace.aspx", "tp=q&id=t15call1"));
 		Assert.Contains("<td>11:01:00</td><td>11:04:00</td><td>00:03:00</td><td>ACD In</td><td>0105551234</td>",
-			Ax("Conductor/axAgent_Trace.aspx", "id=t15tr&sdt=" + today + "&ctp=0"));
-		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axAgent_Trace.aspx", "id=t15tr&sdt=" + today + "&ctp=" + E("80:81")));
+			site.Ax("Conductor/axAgent_Trace.aspx", "id=t15tr&sdt=" + today + "&ctp=0"));
+		Assert.Equal("<div class=\"noList\">No data found.</div>", site.Ax("Conductor/axAgent_Trace.aspx", "id=t15tr&sdt=" + today + "&ctp=" + E("80:81")));
 
 		// What the supervisor did (here: a completion code removed) by type, and for Excel.
-		Assert.Contains("<a href=\"?id=t15sup\">Test Supervisor</a>", Send("Conductor/Admin_Log.aspx", null));
-		Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=l&uc=Q5&lc=77");
-		Assert.Contains("[Remove] Completion Code : Q5 / 77", Ax("Conductor/axAdminLog.aspx", "id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=2"));
-		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axAdminLog.aspx", "id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=1"));
-		Assert.Contains("[Remove] Completion Code : Q5 / 77", Send("Conductor/axAdminLog.aspx?toxl=xl&id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=0", null));
-		Assert.Equal("attachment;filename=Supervisor_Login_History.xls", lastDisposition);
+		Assert.Contains("<a href=\"?id=t15sup\">Test Supervisor</a>", site.Send("Conductor/Admin_Log.aspx", null));
+		site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=l&uc=Q5&lc=77");
+		Assert.Contains("[Remove] Completion Code : Q5 / 77", site.Ax("Conductor/axAdminLog.aspx", "id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=2"));
+		Assert.Equal("<div class=\"noList\">No data found.</div>", site.Ax("Conductor/axAdminLog.aspx", "id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=1"));
+		Assert.Contains("[Remove] Completion Code : Q5 / 77", site.Send("Conductor/axAdminLog.aspx?toxl=xl&id=t15sup&sdt=" + today + "&edt=" + today + "&wtp=0", null));
+		Assert.Equal("attachment;filename=Supervisor_Login_History.xls", site.Disposition);
 	}
 
 	[Fact]
@@ -358,32 +206,32 @@ public class WebPagesOperationsTests : IDisposable
 	{
 		AddAgent("t15bl", "Blend Agent", "2017");
 		Assert.Contains("<td><input type=\"checkbox\" id=\"t15bl\" /></td><td>t15bl</td><td>Blend Agent</td><td>Available</td>",
-			Ax("Conductor/axAdmin_Blending.aspx", Split));
-		long from = CtiLogLength();
-		Assert.Equal("SUCC", Ax("Conductor/axAdmin_Blending.aspx", "tp=q&lst=t15bl&bds=" + E("Q5;P1500;S1520")));
-		Assert.Contains("18828 127.0.0.1 MCB seq=0 tel= flag=S err=00000 rsv=      data=[00Q5P1500S1520            01t15bl   ]", CtiLogSince(from, " MCB "));
-		Assert.Equal("S1520", Scalar("SELECT BLEND_SECOND_GID FROM SMC_AGENT_INFO WHERE AGENT_ID = 't15bl'"));
-		from = CtiLogLength();
-		Assert.Equal("SUCC", Ax("Conductor/AxPacketWork.aspx", "cls=cc&an=t15bl&gid=" + E("Q5;P1500;S1510")));
-		Assert.Contains("data=[00Q5P1500S1510************01t15bl   ]", CtiLogSince(from, " MCB "));
-		Assert.Equal("Error", Ax("Conductor/AxPacketWork.aspx", "cls=bd&an=t15bl&gid=Q5"));
+			site.Ax("Conductor/axAdmin_Blending.aspx", Split));
+		long from = SiteSession.CtiLogLength();
+		Assert.Equal("SUCC", site.Ax("Conductor/axAdmin_Blending.aspx", "tp=q&lst=t15bl&bds=" + E("Q5;P1500;S1520")));
+		Assert.Contains("18828 127.0.0.1 MCB seq=0 tel= flag=S err=00000 rsv=      data=[00Q5P1500S1520            01t15bl   ]", SiteSession.CtiLogSince(from, " MCB "));
+		Assert.Equal("S1520", db.Scalar("SELECT BLEND_SECOND_GID FROM SMC_AGENT_INFO WHERE AGENT_ID = 't15bl'"));
+		from = SiteSession.CtiLogLength();
+		Assert.Equal("SUCC", site.Ax("Conductor/AxPacketWork.aspx", "cls=cc&an=t15bl&gid=" + E("Q5;P1500;S1510")));
+		Assert.Contains("data=[00Q5P1500S1510************01t15bl   ]", SiteSession.CtiLogSince(from, " MCB "));
+		Assert.Equal("Error", site.Ax("Conductor/AxPacketWork.aspx", "cls=bd&an=t15bl&gid=Q5"));
 
 		// A PC-less agent: login waits for the server's answer (PLI), a break and the wrap-up time go as PLB and PLW.
-		Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_SKILL, USE_CHK, PCLESS_AGENT_FLAG, PCLESS_AGENT_TELNO) " +
+		db.Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_SKILL, USE_CHK, PCLESS_AGENT_FLAG, PCLESS_AGENT_TELNO) " +
 			"VALUES ('00', 't15pc', 'Phone Agent', 'Q5', 'P1500', 'S1510', '001', 'Y', 'Y', '2018')");
 		Assert.Contains("<td>2018</td><td>t15pc</td><td>Phone Agent</td><td>-</td><td><a href=\"?#dv_bktype\" id=\"slnk_t15pc;2018\" onclick=\"ppSts(this,'t15pc;2018','Z'); return false;\">Logged Out</a>",
-			Ax("Conductor/axPclessAgentCtl.aspx", "tp=s&" + Split));
-		from = CtiLogLength();
-		Assert.Equal("SUCC", Ax("Conductor/AxPacketWork.aspx", "cls=po&cmd=I&an=" + E("t15pc:2018")));
-		Assert.Contains("18828 127.0.0.1 PLI seq=0 tel= flag=S err=00000 rsv=00000 data=[1   t15pc   2018    ] replied", CtiLogSince(from, " PLI "));
-		Assert.Equal("WRONG_PARAMETER", Ax("Conductor/AxPacketWork.aspx", "cls=po&cmd=I&an=t15pc"));
-		from = CtiLogLength();
-		Assert.Equal("{\"result\":\"SUCC\",\"sts\":\"Logged Out\",\"wtime\":\"0\"}", Ax("Conductor/axPclessAgentCtl.aspx", "tp=STS&stp=W&id=" + E("t15pc;2018")));
-		Assert.Contains("PLB seq=0 tel= flag=S err=00000 rsv=00000 data=[O  1   t15pc   2018    ]", CtiLogSince(from, " PLB "));
-		from = CtiLogLength();
-		Ax("Conductor/axPclessAgentCtl.aspx", "tp=WTM&pm=25&id=" + E("t15pc;2018"));
-		Assert.Contains("PLW seq=0 tel= flag=S err=00000 rsv=00000 data=[25  1   t15pc   2018    ]", CtiLogSince(from, " PLW "));
-		Assert.Equal(25, Convert.ToInt32(Scalar("SELECT PCLESS_AGENT_WRAPUP_TIME FROM SMC_AGENT_INFO WHERE AGENT_ID = 't15pc'")));
+			site.Ax("Conductor/axPclessAgentCtl.aspx", "tp=s&" + Split));
+		from = SiteSession.CtiLogLength();
+		Assert.Equal("SUCC", site.Ax("Conductor/AxPacketWork.aspx", "cls=po&cmd=I&an=" + E("t15pc:2018")));
+		Assert.Contains("18828 127.0.0.1 PLI seq=0 tel= flag=S err=00000 rsv=00000 data=[1   t15pc   2018    ] replied", SiteSession.CtiLogSince(from, " PLI "));
+		Assert.Equal("WRONG_PARAMETER", site.Ax("Conductor/AxPacketWork.aspx", "cls=po&cmd=I&an=t15pc"));
+		from = SiteSession.CtiLogLength();
+		Assert.Equal("{\"result\":\"SUCC\",\"sts\":\"Logged Out\",\"wtime\":\"0\"}", site.Ax("Conductor/axPclessAgentCtl.aspx", "tp=STS&stp=W&id=" + E("t15pc;2018")));
+		Assert.Contains("PLB seq=0 tel= flag=S err=00000 rsv=00000 data=[O  1   t15pc   2018    ]", SiteSession.CtiLogSince(from, " PLB "));
+		from = SiteSession.CtiLogLength();
+		site.Ax("Conductor/axPclessAgentCtl.aspx", "tp=WTM&pm=25&id=" + E("t15pc;2018"));
+		Assert.Contains("PLW seq=0 tel= flag=S err=00000 rsv=00000 data=[25  1   t15pc   2018    ]", SiteSession.CtiLogSince(from, " PLW "));
+		Assert.Equal(25, Convert.ToInt32(db.Scalar("SELECT PCLESS_AGENT_WRAPUP_TIME FROM SMC_AGENT_INFO WHERE AGENT_ID = 't15pc'")));
 	}
 
 	[Fact]
@@ -391,14 +239,14 @@ public class WebPagesOperationsTests : IDisposable
 	{
 		AgentsOnAgentPort();
 		AddAgent("t15ms", "Message Agent", "2019");
-		string page = Send("Conductor/Msg_Send.aspx", null);
+		string page = site.Send("Conductor/Msg_Send.aspx", null);
 		string wbt = Regex.Match(page, "id=\"hd_wbt\" type=\"hidden\" value=\"([^\"]*)\"").Groups[1].Value;
-		Assert.Contains("<td><input type=\"checkbox\" /></td><td>t15ms</td><td>Message Agent</td><td>1</td>", Ax("Conductor/axMsg_Send.aspx", Split));
+		Assert.Contains("<td><input type=\"checkbox\" /></td><td>t15ms</td><td>Message Agent</td><td>1</td>", site.Ax("Conductor/axMsg_Send.aspx", Split));
 
-		long from = CtiLogLength();
+		long from = SiteSession.CtiLogLength();
 		Assert.Equal("{ \"agent\":[{\"id\":\"t15ms:2019:127.0.0.1\",\"result\":\"success\"},{\"id\":\"t15nobody:1:127.0.0.1\",\"result\":\"fail\"},{\"id\":\"\",\"result\":\"\"}] }",
-			Ax("Conductor/axMsg_Send.aspx", "tp=q&lst=" + E("t15ms:2019:127.0.0.1;t15nobody:1:127.0.0.1") + "&wbt=" + E(wbt) + "&msg=" + E("Team meeting at 3")));
-		Assert.Contains("7001 127.0.0.1 MSG seq=1 tel=00000 flag=S err=00000 rsv=      data=[Team meeting at 3]", CtiLogSince(from, "Team meeting"));
+			site.Ax("Conductor/axMsg_Send.aspx", "tp=q&lst=" + E("t15ms:2019:127.0.0.1;t15nobody:1:127.0.0.1") + "&wbt=" + E(wbt) + "&msg=" + E("Team meeting at 3")));
+		Assert.Contains("7001 127.0.0.1 MSG seq=1 tel=00000 flag=S err=00000 rsv=      data=[Team meeting at 3]", SiteSession.CtiLogSince(from, "Team meeting"));
 	}
 
 	[Fact]
@@ -409,41 +257,33 @@ public class WebPagesOperationsTests : IDisposable
 		for (int i = 0; i < 30 && !board.StartsWith("{"); i++)
 		{
 			if (i > 0) Thread.Sleep(300);
-			board = Ax("Conductor/axMonitoring.aspx", "svl=5");
+			board = site.Ax("Conductor/axMonitoring.aspx", "svl=5");
 		}
 		Assert.StartsWith("{\"Data\":{\"Server\":{\"WaitTime\":\"00:02:05\",\"AnsRate\":\"95\",\"WaitCalls\":\"3\",\"LoginCnt\":\"12\",\"SvcLvl\":\"80\"},\"Splits\":[{\"GID\":\"00001\",\"Val\":[\"00:00:40\",\"2\"", board);
 
 		// The page script's chart of waiting calls by split, and the page's own chart of the day's calls.
-		string src = Ax("Conductor/axChart.aspx", "tp=5&nm=" + E("00001;00002") + "&val=" + E("2;0"));
+		string src = site.Ax("Conductor/axChart.aspx", "tp=5&nm=" + E("00001;00002") + "&val=" + E("2;0"));
 		Assert.StartsWith("../Lib/OWC_Handler.ashx?", src);
 		AssertPng("Lib/" + src.Substring(7), 500, 250);
-		Exec("DELETE FROM SMC_VMS_CALL_MONI WHERE SVC_DT = @p0 AND SVC_HH = 't5'", DateTime.Today);
-		Later("DELETE FROM SMC_VMS_CALL_MONI WHERE SVC_DT = @p0 AND SVC_HH = 't5'", DateTime.Today);
-		Exec("INSERT INTO SMC_VMS_CALL_MONI (SVC_DT, SVC_HH, AGT_CNT, ABD_CNT) VALUES (@p0, 't5', 10, 2)", DateTime.Today);
-		string img = Regex.Match(Send("Conductor/Monitoring.aspx", null), "<img src=\"\\.\\./Lib/(OWC_Handler\\.ashx\\?[^\"]*)\" id=\"imgChart\"").Groups[1].Value;
+		db.Exec("DELETE FROM SMC_VMS_CALL_MONI WHERE SVC_DT = @p0 AND SVC_HH = 't5'", DateTime.Today);
+		db.Later("DELETE FROM SMC_VMS_CALL_MONI WHERE SVC_DT = @p0 AND SVC_HH = 't5'", DateTime.Today);
+		db.Exec("INSERT INTO SMC_VMS_CALL_MONI (SVC_DT, SVC_HH, AGT_CNT, ABD_CNT) VALUES (@p0, 't5', 10, 2)", DateTime.Today);
+		string img = Regex.Match(site.Send("Conductor/Monitoring.aspx", null), "<img src=\"\\.\\./Lib/(OWC_Handler\\.ashx\\?[^\"]*)\" id=\"imgChart\"").Groups[1].Value;
 		Assert.NotEqual("", img);
 		AssertPng("Lib/" + img, 500, 300);
 
 		// The split's agents, one agent's calls today and results with their pie chart.
 		AddAgent("t15mo", "Monitored Agent", "2020");
 		Assert.Contains("<td>2020</td><td><a id=\"t15mo:2020:N\" href=\"#dvAgtFunc\" onclick=\"showPop(); return false;\">t15mo</a></td><td>Monitored Agent</td><td>-</td><td>Available</td>",
-			Ax("Conductor/AxGroupAgt.ashx", "sts=%25&gid=" + E("Q5;P1500;S1510")));
-		Assert.Equal("<div class=\"noList\">No data found.</div>", Ax("Conductor/axAgent_Trace.aspx", "id=t15mo&sdt=" + today + "&ctp=0"));
-		Exec("INSERT INTO SMC_AGENT_ACTUAL_MONI (CENTER_ID, AGENT_ID, WORK_DT, IB_CALL_CNT1, OB_CALL_CNT1, OB_CALL_CNT3, OB_CALL_CNT6, OB_CALL_CNT7, BUSY_TIME61, " +
+			site.Ax("Conductor/AxGroupAgt.ashx", "sts=%25&gid=" + E("Q5;P1500;S1510")));
+		Assert.Equal("<div class=\"noList\">No data found.</div>", site.Ax("Conductor/axAgent_Trace.aspx", "id=t15mo&sdt=" + today + "&ctp=0"));
+		db.Exec("INSERT INTO SMC_AGENT_ACTUAL_MONI (CENTER_ID, AGENT_ID, WORK_DT, IB_CALL_CNT1, OB_CALL_CNT1, OB_CALL_CNT3, OB_CALL_CNT6, OB_CALL_CNT7, BUSY_TIME61, " +
 			"BUSY_TIME81, BUSY_TIME83, BUSY_TIME86, BUSY_TIME87, LOGIN_TIME, WAIT_TIME, SAVE_TIME) VALUES ('00', 't15mo', @p0, 4, 1, 0, 0, 0, 600, 120, 0, 0, 0, 3600, 1800, 300)", DateTime.Today);
-		string result = Send("Conductor/GroupAgent_Result.aspx?aid=t15mo", null);
+		string result = site.Send("Conductor/GroupAgent_Result.aspx?aid=t15mo", null);
 		Assert.Contains("<h4>Monitored Agent [t15mo]</h4>", result);
 		Assert.Contains("<span id=\"Lbl_BusyTime\">00:12:00</span>", result);
 		string chart = HttpUtility.HtmlDecode(Regex.Match(result, "<img id=\"Img_Chart\" src=\"\\.\\./(Lib/Chart\\.aspx\\?[^\"]*)\"").Groups[1].Value);
 		Assert.Contains("&s0l0=1800&s0l1=720&s0l2=300", chart);
 		AssertPng(chart.Replace(" ", "%20"), 300, 200);
-	}
-
-	static string RepoDir()
-	{
-		string dir = AppDomain.CurrentDomain.BaseDirectory;
-		while (!File.Exists(Path.Combine(dir, "ixneVex.sln")))
-			dir = Path.GetDirectoryName(dir.TrimEnd('/'));
-		return dir;
 	}
 }

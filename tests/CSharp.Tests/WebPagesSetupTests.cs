@@ -1,13 +1,7 @@
 using System;
-using System.Collections.Generic;
-using System.Data.SqlClient;
-using System.IO;
-using System.Net;
 using System.Text;
 using System.Text.RegularExpressions;
-using System.Threading;
 using System.Web;
-using WFM70;
 using WFM70.Lib;
 using Xunit;
 
@@ -18,131 +12,48 @@ using Xunit;
 // supervisor and every row a case writes are removed afterwards.
 public class WebPagesSetupTests : IDisposable
 {
-	const string SiteUrl = "http://127.0.0.1:8080/";
 	const string Supervisor = "t14sup";
 	const string Password = "pw14";
 
-	readonly string conn;
-	readonly List<string> cleanup = new List<string>();
-	readonly string ctiLog;
-	long ctiLogStart;
+	readonly SiteDatabase db = new SiteDatabase();
+	readonly long ctiLogStart;
 
 	public WebPagesSetupTests()
 	{
-		// The connection string as Default.aspx builds it from the CTI server's DBS reply.
-		S_PACKET dbs = new S_PACKET("DBS", "1", "00000", "S", "00000", "");
-		dbs.Data = "";
-		string reply = SockLib.SendAndGet(dbs.PacketStream, "127.0.0.1", 2555);
-		Assert.True(reply != null && reply.Length > 113, "no DBS reply from the CTI server stand-in");
-		string inst = reply.Substring(94, 20).Trim();
-		conn = string.Format("server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;",
-			reply.Substring(74, 20).Trim(), inst.Length == 0 ? "" : "\\" + inst);
-
-		try { Setup(); }
-		catch { Dispose(); throw; }
-		ctiLog = Path.Combine(RepoDir(), "stubs/CtiServer/CtiServer.log");
-		ctiLogStart = File.Exists(ctiLog) ? new FileInfo(ctiLog).Length : 0;
-	}
-
-	void Setup()
-	{
 		// The site reads the first licence row: this case's is the only one while it runs (its count leaves room for
 		// the supervisors other cases left logged in); the rows that were there are put back afterwards.
-		cleanup.Add("DELETE FROM SMC_LICENSE_INFO WHERE SUPERVISOR_COUNT = 914");
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand("SELECT SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE FROM SMC_LICENSE_INFO", c))
+		try
 		{
-			c.Open();
-			using (SqlDataReader rd = cmd.ExecuteReader())
-				while (rd.Read())
-					cleanup.Add(string.Format("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES ({0}, {1}, {2})",
-						Literal(rd[0]), Literal(rd[1]), Literal(rd[2])));
+			db.OnlyLicence(914, "2");
+			db.AddSupervisor(Supervisor, Password, 1, "A1");
 		}
-		Exec("DELETE FROM SMC_LICENSE_INFO");
-		Exec("INSERT INTO SMC_LICENSE_INFO (SUPERVISOR_COUNT, REPORTING_COUNT, IVR_TYPE) VALUES (@p0, @p1, @p2)", 914, 0, "2");
-		cleanup.Add("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = '" + Supervisor + "'");
-		cleanup.Add("DELETE FROM SMC_ADMIN_LOG WHERE AGENT_ID = '" + Supervisor + "'");
-		Exec("DELETE FROM SMC_AGENT_INFO WHERE AGENT_ID = @p0", Supervisor);
-		Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, PASSWORD, AGENT_LEVEL, AGENT_SKILL, USE_CHK, AREA_CODE) " +
-			"VALUES ('00', @p0, @p0, @p1, '1', '999', 'Y', 'A1')", Supervisor, new MyBase64Code().Base64Encode(Password));
+		catch { Dispose(); throw; }
+		ctiLogStart = SiteSession.CtiLogLength();
 	}
 
 	public void Dispose()
 	{
-		foreach (string sql in cleanup)
-			Exec(sql);
+		db.Dispose();
 	}
 
-	static string Literal(object value)
+	string Scalar(string sql)
 	{
-		return value is DBNull ? "NULL" : "'" + value.ToString().Replace("'", "''") + "'";
-	}
-
-	void Exec(string sql, params object[] args)
-	{
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand(sql, c))
-		{
-			for (int i = 0; i < args.Length; i++)
-				cmd.Parameters.AddWithValue("@p" + i, args[i]);
-			c.Open();
-			cmd.ExecuteNonQuery();
-		}
-	}
-
-	string Scalar(string sql, params object[] args)
-	{
-		using (SqlConnection c = new SqlConnection(conn))
-		using (SqlCommand cmd = new SqlCommand(sql, c))
-		{
-			for (int i = 0; i < args.Length; i++)
-				cmd.Parameters.AddWithValue("@p" + i, args[i]);
-			c.Open();
-			object o = cmd.ExecuteScalar();
-			return o == null || o is DBNull ? null : o.ToString();
-		}
+		object o = db.Scalar(sql);
+		return o == null || o is DBNull ? null : o.ToString();
 	}
 
 	// The packets the CTI server stand-in logged since the case began, waiting a little for the text expected.
 	string CtiPackets(string expected)
 	{
-		string text = "";
-		for (int i = 0; i < 40; i++)
-		{
-			using (FileStream fs = new FileStream(ctiLog, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-			{
-				fs.Seek(ctiLogStart, SeekOrigin.Begin);
-				text = new StreamReader(fs, Encoding.UTF8).ReadToEnd();
-			}
-			if (text.Contains(expected))
-				break;
-			Thread.Sleep(100);
-		}
-		return text;
+		return SiteSession.CtiLogSince(ctiLogStart, expected);
 	}
 
 	// A logged-in browser session (cookies kept) that posts to the Conductor pages as their scripts do.
 	class Browser
 	{
-		readonly CookieContainer cookies = new CookieContainer();
-		public string Location;
+		readonly SiteSession site = SiteSession.LoggedIn(Supervisor, Password);
 
-		public Browser()
-		{
-			string page = Send("Default.aspx", null);
-			StringBuilder form = new StringBuilder();
-			foreach (Match m in Regex.Matches(page, "<input[^>]*type=\"hidden\"[^>]*>"))
-			{
-				string name = Regex.Match(m.Value, "name=\"([^\"]*)\"").Groups[1].Value;
-				string value = Regex.Match(m.Value, "value=\"([^\"]*)\"").Groups[1].Value;
-				form.Append(HttpUtility.UrlEncode(name)).Append('=').Append(HttpUtility.UrlEncode(HttpUtility.HtmlDecode(value))).Append('&');
-			}
-			form.Append("Edt_ID=" + Supervisor + "&Edt_Pwd=" + Password + "&Btn_LoginOK.x=5&Btn_LoginOK.y=5");
-			Send("Default.aspx", form.ToString());
-			Assert.EndsWith("Conductor/Main.aspx", Location);
-		}
-
-		public string Page(string page) { return Send("Conductor/" + page, null); }
+		public string Page(string page) { return NoError(site.Get("Conductor/" + page)); }
 
 		// One AJAX call: the fields are name, value, name, value, ...
 		public string Ax(string page, params string[] fields)
@@ -150,43 +61,21 @@ public class WebPagesSetupTests : IDisposable
 			StringBuilder form = new StringBuilder("ws=ajax");
 			for (int i = 0; i + 1 < fields.Length; i += 2)
 				form.Append('&').Append(fields[i]).Append('=').Append(HttpUtility.UrlEncode(fields[i + 1]));
-			return Send("Conductor/" + page, form.ToString());
+			return NoError(site.Request("Conductor/" + page, form.ToString()));
 		}
 
-		string Send(string path, string form)
+		static string NoError(string text)
 		{
-			HttpWebRequest req = (HttpWebRequest)WebRequest.Create(SiteUrl + path);
-			req.CookieContainer = cookies;
-			req.AllowAutoRedirect = false;
-			req.Headers["Accept-Language"] = "en-US,en;q=0.9";
-			if (form != null)
-			{
-				byte[] body = Encoding.ASCII.GetBytes(form);
-				req.Method = "POST";
-				req.ContentType = "application/x-www-form-urlencoded";
-				using (Stream s = req.GetRequestStream())
-					s.Write(body, 0, body.Length);
-			}
-			HttpWebResponse res;
-			try { res = (HttpWebResponse)req.GetResponse(); }
-			catch (WebException ex) when (ex.Response != null) { res = (HttpWebResponse)ex.Response; }
-			using (res)
-			using (StreamReader r = new StreamReader(res.GetResponseStream()))
-			{
-				Location = res.Headers["Location"];
-				string text = r.ReadToEnd();
-				Assert.True((int)res.StatusCode < 500, path + ": " + (int)res.StatusCode + " " + text);
-				Assert.DoesNotContain("ErrorPage.aspx", text);
-				return text;
-			}
+			Assert.DoesNotContain("ErrorPage.aspx", text);
+			return text;
 		}
 	}
 
 	// Adds a division, a group in it and a split in that group, as Pgid_Info's script does; returns their codes.
 	string[] AddOrganisation(Browser b, string tag)
 	{
-		cleanup.Add("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = '" + tag + " Div'");
-		cleanup.Add("DELETE FROM SMC_AGENT_GROUP_INFO WHERE GROUP_NAME IN ('" + tag + " Grp', '" + tag + " Split')");
+		db.Later("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = '" + tag + " Div'");
+		db.Later("DELETE FROM SMC_AGENT_GROUP_INFO WHERE GROUP_NAME IN ('" + tag + " Grp', '" + tag + " Split')");
 
 		string list = b.Ax("axArea_Info.aspx", "tp", "i", "name", tag + " Div", "desc", "made by a test");
 		string ds = Regex.Match(list, "href=\"\\?id=([^\"]*)\"[^>]*>" + tag + " Div<").Groups[1].Value;
@@ -215,7 +104,7 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains(">T14org Grp<", b.Ax("axPGID_Info.aspx", "ds", ds));
 
 		Assert.Contains("\"name\" : \"T14org Div2\"", b.Ax("axArea_Info.aspx", "tp", "u", "id", ds, "name", "T14org Div2", "desc", ""));
-		cleanup.Add("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = 'T14org Div2'");
+		db.Later("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = 'T14org Div2'");
 
 		string answer = b.Ax("axSGID_Info.aspx", "tp", "u", "ds", ds, "gp", gp, "sp", sp, "name", "T14org Split", "use", "Y", "io", "O",
 			"qatime", "20", "wutime", "5", "sctime", "3", "cuse", "Y", "ofuse", "Y", "oftype", "T", "ofdest", "5551234", "oftime", "60");
@@ -240,7 +129,7 @@ public class WebPagesSetupTests : IDisposable
 		string[] id = AddOrganisation(b, "T14use");
 		string ds = id[0], gp = id[1], sp = id[2];
 
-		cleanup.Add("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME = 'T14use Svc'");
+		db.Later("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME = 'T14use Svc'");
 		b.Ax("axIVR_Info.aspx", "tp", "i", "use", "Y", "name", "T14use Svc", "desc", "", "gid", ds + ":" + gp + ":" + sp);
 		string refused = b.Ax("axSGID_Info.aspx", "tp", "d", "ds", ds, "gp", gp, "sp", sp);
 		Assert.StartsWith("Can't make disable or delete this Split because it is referenced by", refused);
@@ -248,14 +137,14 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains("- IVR Service", b.Ax("axSGID_Info.aspx", "tp", "u", "ds", ds, "gp", gp, "sp", sp, "name", "T14use Split", "use", "N"));
 		Assert.Contains(">T14use Split<", b.Ax("axSGID_Info.aspx", "ds", ds, "gp", gp));
 
-		Exec("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME = 'T14use Svc'");
-		cleanup.Add("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = '" + sp + "'");
-		Exec("INSERT INTO SMC_ROUTE_DNIS_ANI (DEST_FLAG, DEST_CENTER_ID, DEST_AREA_CODE, DEST_PRIMARY_GID, DEST_SECOND_GID) VALUES ('G', '00', @p0, @p1, @p2)", ds, gp, sp);
+		db.Exec("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME = 'T14use Svc'");
+		db.Later("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = '" + sp + "'");
+		db.Exec("INSERT INTO SMC_ROUTE_DNIS_ANI (DEST_FLAG, DEST_CENTER_ID, DEST_AREA_CODE, DEST_PRIMARY_GID, DEST_SECOND_GID) VALUES ('G', '00', @p0, @p1, @p2)", ds, gp, sp);
 		refused = b.Ax("axSGID_Info.aspx", "tp", "d", "ds", ds, "gp", gp, "sp", sp);
 		Assert.Contains("- DID/CLI Routing", refused);
 		Assert.DoesNotContain("- IVR Service", refused);
 
-		Exec("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = @p0", sp);
+		db.Exec("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = @p0", sp);
 		Assert.Equal("<div class=\"noList\">No data found.</div>", b.Ax("axSGID_Info.aspx", "tp", "d", "ds", ds, "gp", gp, "sp", sp));
 		Assert.Contains("MCG seq=0 tel= flag=S err=00000 rsv=      data=[D00" + ds + gp + sp + "]", CtiPackets("[D00" + ds + gp + sp));
 	}
@@ -264,7 +153,7 @@ public class WebPagesSetupTests : IDisposable
 	public void IvrService_IsAddedToASplit_ListedThere_AndUpdated()
 	{
 		Browser b = new Browser();
-		cleanup.Add("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME IN ('T14 Svc', 'T14 Svc2')");
+		db.Later("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME IN ('T14 Svc', 'T14 Svc2')");
 		string list = b.Ax("axIVR_Info.aspx", "tp", "i", "use", "Y", "name", "T14 Svc", "desc", "menu", "gid", "A1:P1100:S1120");
 		string code = Regex.Match(list, "\\?id=([^&]*)&amp;ds=A1&amp;gp=P1100&sp=S1120\"[^>]*>T14 Svc<").Groups[1].Value;
 		Assert.StartsWith("CS1120", code);
@@ -283,8 +172,8 @@ public class WebPagesSetupTests : IDisposable
 	public void SkillRouting_OfASplit_IsSavedListedAndDeleted()
 	{
 		Browser b = new Browser();
-		cleanup.Add("DELETE FROM SMC_VMS_LEVEL_ROUTING WHERE CENTER_ID = '00' AND SECOND_GID = 'S1120'");
-		Exec("DELETE FROM SMC_VMS_LEVEL_ROUTING WHERE CENTER_ID = '00' AND SECOND_GID = 'S1120'");
+		db.Later("DELETE FROM SMC_VMS_LEVEL_ROUTING WHERE CENTER_ID = '00' AND SECOND_GID = 'S1120'");
+		db.Exec("DELETE FROM SMC_VMS_LEVEL_ROUTING WHERE CENTER_ID = '00' AND SECOND_GID = 'S1120'");
 
 		Assert.Equal("{\"use\":\"N\",\"min\":\"1\",\"max\":\"1\",\"stime\":\"0\"}", b.Ax("axSkillBasedRoute.aspx", "tp", "q", "ds", "A1", "gp", "P1100", "sp", "S1120"));
 		string one = b.Ax("axSkillBasedRoute.aspx", "tp", "u", "ds", "A1", "gp", "P1100", "sp", "S1120", "use", "Y", "min", "1", "max", "9", "stime", "30");
@@ -302,11 +191,11 @@ public class WebPagesSetupTests : IDisposable
 	public void SystemParameter_IsSavedReadBackAndSentToTheCtiServer_AndTheQueueOverflowAsAGroupChange()
 	{
 		Browser b = new Browser();
-		// the row as the seed ships it, put back afterwards
-		cleanup.Add("DELETE FROM SMC_INI WHERE CENTER_ID = '00' AND KEYWORD = 'SUPERVISOR_NUM'");
-		cleanup.Add("INSERT INTO SMC_INI (CENTER_ID, SECTION, KEYWORD, USECHK, VALUE, REMARK) VALUES ('00', 'ICDINFO', 'SUPERVISOR_NUM', 'N', '0', '')");
-		Exec("DELETE FROM SMC_INI WHERE CENTER_ID = '00' AND KEYWORD = 'SUPERVISOR_NUM'");
-		Exec("INSERT INTO SMC_INI (CENTER_ID, SECTION, KEYWORD, USECHK, VALUE, REMARK) VALUES ('00', 'ICDINFO', 'SUPERVISOR_NUM', 'N', '0', '')");
+		// the row as the seed ships it, put back afterwards (the later statements run last first)
+		db.Later("INSERT INTO SMC_INI (CENTER_ID, SECTION, KEYWORD, USECHK, VALUE, REMARK) VALUES ('00', 'ICDINFO', 'SUPERVISOR_NUM', 'N', '0', '')");
+		db.Later("DELETE FROM SMC_INI WHERE CENTER_ID = '00' AND KEYWORD = 'SUPERVISOR_NUM'");
+		db.Exec("DELETE FROM SMC_INI WHERE CENTER_ID = '00' AND KEYWORD = 'SUPERVISOR_NUM'");
+		db.Exec("INSERT INTO SMC_INI (CENTER_ID, SECTION, KEYWORD, USECHK, VALUE, REMARK) VALUES ('00', 'ICDINFO', 'SUPERVISOR_NUM', 'N', '0', '')");
 
 		Assert.Equal("{\"val\":\"2000 \",\"use\":\"avail\",\"desc\":\"night desk\"}",
 			b.Ax("axICR_Info_cs.aspx", "tp", "u", "key", "SUPERVISOR_NUM", "use", "Y", "val", "2000", "desc", "night desk"));
@@ -316,8 +205,8 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains("ICR seq=0 tel= flag=S err=00000 rsv=      data=[ICDINFO        SUPERVISOR_NUM Y2000      ]", CtiPackets("SUPERVISOR_NUM Y2000"));
 
 		// The IVR queue overflow is the group row 00000; its change goes to the CTI server as an MCG packet.
-		cleanup.Add("DELETE FROM SMC_AGENT_GROUP_INFO WHERE CENTER_ID = '00' AND SECOND_GID = '00000'");
-		Exec("INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, WAIT_STATE, WAIT_MAX_QUEUE_TIME, TABLE_ID) " +
+		db.Later("DELETE FROM SMC_AGENT_GROUP_INFO WHERE CENTER_ID = '00' AND SECOND_GID = '00000'");
+		db.Exec("INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, WAIT_STATE, WAIT_MAX_QUEUE_TIME, TABLE_ID) " +
 			"VALUES ('00', 'A1', 'P1100', '00000', 'IVR waiting', 'N', 'N', 120, 'V')");
 		Assert.Equal("{\"oftrg\":\"[S] A1:P1100:S1120\",\"qtm\":\"60 sec\",\"priority\":\"Queue Msg.\"}",
 			b.Ax("axICR_Info_cs.aspx", "tp", "u", "key", "IVROVERFLOW", "oftp", "G", "priority", "V", "val", "60", "gid", "A1:P1100:S1120", "oftrg", "A1:P1100:S1120"));
@@ -330,8 +219,8 @@ public class WebPagesSetupTests : IDisposable
 	public void Lines_ARangeOfPortsIsAdded_OneUpdated_AndOneDeleted()
 	{
 		Browser b = new Browser();
-		cleanup.Add("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
-		Exec("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
+		db.Later("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
+		db.Exec("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
 
 		string list = b.Ax("axLine_Info.aspx", "tp", "i", "ptp", "AGT", "node", "1", "snum", "91401", "enum", "91403", "use", "A", "sysip", "", "ivrtp", "2", "rrule", "---");
 		foreach (string num in new string[] { "91401", "91402", "91403" })
@@ -351,7 +240,7 @@ public class WebPagesSetupTests : IDisposable
 	public void Server_IsAdded_Listed_AndRefusedTwice()
 	{
 		Browser b = new Browser();
-		cleanup.Add("DELETE FROM SMC_DEVICE_INFO WHERE MAJOR_CD = 'IVR' AND REMARK1 = '127.0.0.14'");
+		db.Later("DELETE FROM SMC_DEVICE_INFO WHERE MAJOR_CD = 'IVR' AND REMARK1 = '127.0.0.14'");
 		string list = b.Ax("axCodeInfo_Add.aspx", "tp", "i", "name", "T14 IVR", "ip", "127.0.0.14", "use", "Y");
 		Assert.Contains("<td class=\"use\"><span class=\"hide\">Y</span></td><td><a href=\"?ip=127.0.0.14\" onclick=\"return getInf(this);\">T14 IVR</a></td><td>- 127.0.0.14</td>", list);
 		Assert.Equal("{\"name\" : \"T14 IVR\",\"use\" : \"Y\",\"ip\" : \"127.0.0.14\",\"preip\" : \"127.0.0.14\"}", b.Ax("axCodeInfo_Add.aspx", "tp", "q", "ip", "127.0.0.14"));
@@ -364,7 +253,7 @@ public class WebPagesSetupTests : IDisposable
 		Browser b = new Browser();
 		string[] cols = { "LINK_SERVER", "ACD_SERVER", "SQL_SERVER", "SUM_BATCH_TIME", "WBD_RESET_TIME", "RAW_DATA_LEN", "RAW_DATA_CLEAR_TIME" };
 		if (Scalar("SELECT COUNT(*) FROM SMC_SYSTEM_ENV") == "0")
-			cleanup.Add("DELETE FROM SMC_SYSTEM_ENV");
+			db.Later("DELETE FROM SMC_SYSTEM_ENV");
 		else
 		{
 			StringBuilder restore = new StringBuilder("UPDATE SMC_SYSTEM_ENV SET ");
@@ -373,7 +262,7 @@ public class WebPagesSetupTests : IDisposable
 				string v = Scalar("SELECT " + cols[i] + " FROM SMC_SYSTEM_ENV");
 				restore.Append(i == 0 ? "" : ", ").Append(cols[i]).Append(" = ").Append(v == null ? "NULL" : "'" + v.Replace("'", "''") + "'");
 			}
-			cleanup.Add(restore.ToString());
+			db.Later(restore.ToString());
 		}
 
 		Assert.Equal("SUCC", b.Ax("axSystem_AppSetting.aspx", "cmd", "0", "lnk", "127.0.0.2", "acd", "127.0.0.3", "sql", "127.0.0.4"));
@@ -384,13 +273,5 @@ public class WebPagesSetupTests : IDisposable
 
 		Assert.Contains("2555 127.0.0.1 APS seq=0 tel= flag=S err=00000 rsv=      data=[0127.0.0.2" + new string(' ', 23) + "127.0.0.3", CtiPackets("[0127.0.0.2"));
 		Assert.Contains("APS seq=0 tel= flag=S err=00000 rsv=      data=[1" + new string(' ', 96) + "60  0130" + "0015" + "0700" + "00000000]", CtiPackets("60  0130"));
-	}
-
-	static string RepoDir()
-	{
-		string dir = AppDomain.CurrentDomain.BaseDirectory;
-		while (!File.Exists(Path.Combine(dir, "ixneVex.sln")))
-			dir = Path.GetDirectoryName(dir.TrimEnd('/'));
-		return dir;
 	}
 }
