@@ -9,67 +9,6 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class AgentLoginTests
 
-    ''' <summary>Answers each message box as it opens and keeps its text.</summary>
-    Private Class BoxAnswerer
-        Inherits Timer
-        Friend ReadOnly Texts As New List(Of String)
-        Friend Answer As DialogResult = DialogResult.OK
-        Private ReadOnly frmKnown As New List(Of Form)
-
-        Public Sub New()
-            For Each frm As Form In Application.OpenForms
-                frmKnown.Add(frm)
-            Next
-            Interval = 100
-            Start()
-        End Sub
-
-        Protected Overrides Sub OnTick(ByVal e As EventArgs)
-            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                If Not frmKnown.Contains(frm) AndAlso frm.Modal AndAlso frm.DialogResult = DialogResult.None Then
-                    ' Mono's message box keeps its text in msgbox_text.
-                    Dim fld As Reflection.FieldInfo = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    Texts.Add(If(fld Is Nothing, frm.Text, CStr(fld.GetValue(frm))))
-                    frm.DialogResult = Answer
-                End If
-            Next
-        End Sub
-    End Class
-
-    Private Shared Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
-        Dim dteEnd As Date = Now.AddSeconds(5)
-        Do
-            Application.DoEvents()
-            If cond() Then Return True
-            Threading.Thread.Sleep(10)
-        Loop While Now < dteEnd
-        Return False
-    End Function
-
-    Private Shared Function NewAgentWindow() As frmACDAgent
-        ' A window disposed without a logout leaves its splits in the shared list.
-        Array.Clear(modCommon.strSplitList, 0, modCommon.strSplitList.Length)
-        modCommon.CallInfoList = New List(Of modCommon.CallDetails)
-        Dim frm As New frmACDAgent()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    ''' <summary>Toolbar Login, then the dialog's Login with these values.</summary>
-    Private Shared Function LogIn(ByVal frm As frmACDAgent, ByVal strID As String, ByVal strDevice As String, ByVal strPassword As String) As dlgLogin
-        modCommon.strServerIP = "127.0.0.1"
-        If frm.dlgLog Is Nothing OrElse Not CType(frm.dlgLog, Form).Visible Then frm.tbtLogin.PerformClick()
-        Application.DoEvents()
-        Dim dlg As dlgLogin = CType(frm.dlgLog, dlgLogin)
-        dlg.txtAgentID.Text = strID
-        dlg.txtDevice.Text = strDevice
-        dlg.mskPassword.Text = strPassword
-        CType(dlg.btnLogin, IButtonControl).PerformClick()
-        Application.DoEvents()
-        Return dlg
-    End Function
-
     <Fact> Public Sub WindowOpensLoggedOutWithItsTrayMenu()
         Using frm As frmACDAgent = NewAgentWindow()
             Assert.Equal("Logged Out", frm.lblStatusLogin.Text)
@@ -83,67 +22,55 @@ Public Class AgentLoginTests
     End Sub
 
     <Fact> Public Sub LoginRefusesAnEmptyOrWrongPasswordThenLogsInOnTheDefaultBreak()
-        Dim boxes As New BoxAnswerer()
-        Try
-            Using frm As frmACDAgent = NewAgentWindow()
-                Dim dlg As dlgLogin = LogIn(frm, "1001", "2001", "")
-                Assert.True(WaitFor(Function() boxes.Texts.Count = 1))
-                Assert.Equal(modCommon.objRes.LoadString(1602), boxes.Texts(0))
-                Assert.False(frm.bLoggedIn)
+        Using boxes As New BoxAnswerer(), frm As frmACDAgent = NewAgentWindow()
+            Dim dlg As dlgLogin = LogIn(frm, "1001", "2001", "")
+            Assert.True(WaitFor(Function() boxes.Texts.Count = 1))
+            Assert.Equal(modCommon.objRes.LoadString(1602), boxes.Texts(0))
+            Assert.False(frm.bLoggedIn)
 
-                LogIn(frm, "1001", "2001", "1111")
-                Assert.True(WaitFor(Function() boxes.Texts.Count = 2))
-                Assert.Equal(frm.AxSCall1.CtiErrorMessage(), boxes.Texts(1))
-                Assert.False(frm.bLoggedIn)
-                Assert.Equal("", dlg.mskPassword.Text)
-                Assert.False(dlg.bLoginPrsd)
-                Assert.Equal("Logged Out", frm.lblStatusLogin.Text)
+            LogIn(frm, "1001", "2001", "1111")
+            Assert.True(WaitFor(Function() boxes.Texts.Count = 2))
+            Assert.Equal(frm.AxSCall1.CtiErrorMessage(), boxes.Texts(1))
+            Assert.False(frm.bLoggedIn)
+            Assert.Equal("", dlg.mskPassword.Text)
+            Assert.False(dlg.bLoginPrsd)
+            Assert.Equal("Logged Out", frm.lblStatusLogin.Text)
 
-                LogIn(frm, "1001", "2001", "4321")
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
-                Assert.Equal(2, boxes.Texts.Count)
-                Assert.False(dlg.Visible)
-                Assert.Equal("Logout", frm.tbtLogin.Text)
-                Assert.Equal("CnclStatus", frm.tbtStatus.Text)
-                Assert.EndsWith("[Alice Kim(1001)][2001]", frm.lblTitle.Text)
-                Assert.Equal("1001", modCommon.INIRead(Application.StartupPath & "\SmartCall.ini", "Common", "Agent ID", ""))
-                Assert.Equal(2, frm.nLoginSplits)
-            End Using
-        Finally
-            boxes.Stop()
-        End Try
+            LogIn(frm, "1001", "2001", "4321")
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
+            Assert.Equal(2, boxes.Texts.Count)
+            Assert.False(dlg.Visible)
+            Assert.Equal("Logout", frm.tbtLogin.Text)
+            Assert.Equal("CnclStatus", frm.tbtStatus.Text)
+            Assert.EndsWith("[Alice Kim(1001)][2001]", frm.lblTitle.Text)
+            Assert.Equal("1001", modCommon.INIRead(Application.StartupPath & "\SmartCall.ini", "Common", "Agent ID", ""))
+            Assert.Equal(2, frm.nLoginSplits)
+        End Using
     End Sub
 
     <Fact> Public Sub BreakWithAReasonFromTheBreakDialogAndBackWithTheStatusButton()
-        Dim boxes As New BoxAnswerer()
-        Try
-            Using frm As frmACDAgent = NewAgentWindow()
-                LogIn(frm, "1001", "2001", "4321")
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
-                frm.tbtStatus.PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
-                Assert.Equal("Status", frm.tbtStatus.Text)
+        Using boxes As New BoxAnswerer(), frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
+            Assert.Equal("Available", frm.lblStatusLogin.Text)
+            Assert.Equal("Status", frm.tbtStatus.Text)
 
-                frm.tbtStatusSpec.PerformClick()
-                Application.DoEvents()
-                Dim dlg As dlgBreak = CType(frm.dlgBreak, dlgBreak)
-                ' Only the reasons the switch flags in use are offered (4 Meeting is not).
-                Assert.Equal({"1 - Personal Break", "2 - Meal Break", "3 - Training"}, dlg.cboType.Items.Cast(Of String)().ToArray())
-                dlg.cboType.SelectedIndex = 1
-                CType(dlg.btnSelect, IButtonControl).PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
-                Assert.Equal("CnclStatus", frm.tbtStatus.Text)
-                Assert.Equal("2", modCommon.strSelBreak)
-                Assert.StartsWith("P", frm.AxSCall1.CtiAgentCallState(0))
+            frm.tbtStatusSpec.PerformClick()
+            Application.DoEvents()
+            Dim dlg As dlgBreak = CType(frm.dlgBreak, dlgBreak)
+            ' Only the reasons the switch flags in use are offered (4 Meeting is not).
+            Assert.Equal({"1 - Personal Break", "2 - Meal Break", "3 - Training"}, dlg.cboType.Items.Cast(Of String)().ToArray())
+            dlg.cboType.SelectedIndex = 1
+            Click(dlg.btnSelect)
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
+            Assert.Equal("CnclStatus", frm.tbtStatus.Text)
+            Assert.Equal("2", modCommon.strSelBreak)
+            Assert.StartsWith("P", frm.AxSCall1.CtiAgentCallState(0))
 
-                frm.tbtStatus.PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
-                Assert.Equal("Status", frm.tbtStatus.Text)
-                Assert.Empty(boxes.Texts)
-            End Using
-        Finally
-            boxes.Stop()
-        End Try
+            frm.tbtStatus.PerformClick()
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
+            Assert.Equal("Status", frm.tbtStatus.Text)
+            Assert.Empty(boxes.Texts)
+        End Using
     End Sub
 
     Private Shared Function Connected() As Boolean
@@ -151,96 +78,79 @@ Public Class AgentLoginTests
     End Function
 
     <Fact> Public Sub WrapUpAfterACallEndsByItselfUnlessExtended()
-        Dim boxes As New BoxAnswerer()
-        Try
-            Using frm As frmACDAgent = NewAgentWindow()
-                LogIn(frm, "1001", "2001", "4321")
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
-                frm.tbtStatus.PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
-                frm.AUtoEndWrapUpTimer.Interval = 300
-                frm.nCallType = 1
+        Using boxes As New BoxAnswerer(), frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
+            Assert.Equal("Available", frm.lblStatusLogin.Text)
+            frm.AUtoEndWrapUpTimer.Interval = 300
+            frm.nCallType = 1
 
-                frm.MakeCall("2002")
-                Assert.True(WaitFor(AddressOf Connected))
-                Assert.Equal(0, frm.AxSCall1.CtiDisconnect())
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Wrap-Up"))
-                Assert.True(frm.AUtoEndWrapUpTimer.Enabled)
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
-                Assert.False(frm.AUtoEndWrapUpTimer.Enabled)
+            frm.MakeCall("2002")
+            Assert.True(WaitFor(AddressOf Connected))
+            Assert.Equal(0, frm.AxSCall1.CtiDisconnect())
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Wrap-Up"))
+            Assert.True(frm.AUtoEndWrapUpTimer.Enabled)
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
+            Assert.False(frm.AUtoEndWrapUpTimer.Enabled)
 
-                ' Extended from the wrap-up button's menu, it lasts until the button ends it.
-                frm.MakeCall("2002")
-                Assert.True(WaitFor(AddressOf Connected))
-                Assert.Equal(0, frm.AxSCall1.CtiDisconnect())
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Wrap-Up"))
-                frm.ExtendWrapUpToolStripMenuItem.PerformClick()
-                Assert.Equal("CnclWrapup", frm.tbtWrapup.Text)
-                Assert.False(WaitFor(Function() frm.lblStatusLogin.Text <> "Wrap-Up"))
-                frm.tbtWrapup.PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
-                Assert.Empty(boxes.Texts)
-            End Using
-        Finally
-            boxes.Stop()
-        End Try
+            ' Extended from the wrap-up button's menu, it lasts until the button ends it.
+            frm.MakeCall("2002")
+            Assert.True(WaitFor(AddressOf Connected))
+            Assert.Equal(0, frm.AxSCall1.CtiDisconnect())
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Wrap-Up"))
+            frm.ExtendWrapUpToolStripMenuItem.PerformClick()
+            Assert.Equal("CnclWrapup", frm.tbtWrapup.Text)
+            Assert.False(WaitFor(Function() frm.lblStatusLogin.Text <> "Wrap-Up"))
+            frm.tbtWrapup.PerformClick()
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Available"))
+            Assert.Empty(boxes.Texts)
+        End Using
     End Sub
 
     <Fact> Public Sub PasswordChangeRefusesAMismatchAndTheNewPasswordLogsIn()
-        Dim boxes As New BoxAnswerer()
-        Try
-            Using frm As frmACDAgent = NewAgentWindow()
-                LogIn(frm, "1003", "2003", "5678")
-                Assert.True(WaitFor(Function() frm.bLoggedIn))
-                frm.mnuPassword.PerformClick()
-                Application.DoEvents()
-                Dim dlg As dlgPassword = CType(Application.OpenForms.Cast(Of Form).First(Function(f) TypeOf f Is dlgPassword), dlgPassword)
-                dlg.mskOld.Text = "5678"
-                dlg.mskNew.Text = "8765"
-                dlg.mskConfirm.Text = "8766"
-                CType(dlg.btnSave, IButtonControl).PerformClick()
-                Assert.Equal({modCommon.objRes.LoadString(1687)}, boxes.Texts.ToArray())
+        Using boxes As New BoxAnswerer(), frm As frmACDAgent = NewAgentWindow()
+            LogIn(frm, "1003", "2003", "5678")
+            Assert.True(WaitFor(Function() frm.bLoggedIn))
+            frm.mnuPassword.PerformClick()
+            Application.DoEvents()
+            Dim dlg As dlgPassword = CType(Application.OpenForms.Cast(Of Form).First(Function(f) TypeOf f Is dlgPassword), dlgPassword)
+            dlg.mskOld.Text = "5678"
+            dlg.mskNew.Text = "8765"
+            dlg.mskConfirm.Text = "8766"
+            CType(dlg.btnSave, IButtonControl).PerformClick()
+            Assert.Equal({modCommon.objRes.LoadString(1687)}, boxes.Texts.ToArray())
 
-                dlg.mskConfirm.Text = "8765"
-                CType(dlg.btnSave, IButtonControl).PerformClick()
-                Assert.Equal(modCommon.objRes.LoadString(1688), boxes.Texts(1))
+            dlg.mskConfirm.Text = "8765"
+            CType(dlg.btnSave, IButtonControl).PerformClick()
+            Assert.Equal(modCommon.objRes.LoadString(1688), boxes.Texts(1))
 
-                ' The switch now takes only the new password.
-                frm.AxSCall1.CtiLogout()
-                frm.AxSCall1.AgentLoginPasswd = EnCrypt("5678")
-                Assert.NotEqual(0, frm.AxSCall1.CtiLogin())
-                frm.AxSCall1.AgentLoginPasswd = EnCrypt("8765")
-                Assert.Equal(0, frm.AxSCall1.CtiLogin())
-            End Using
-        Finally
-            boxes.Stop()
-        End Try
+            ' The switch now takes only the new password.
+            frm.AxSCall1.CtiLogout()
+            frm.AxSCall1.AgentLoginPasswd = EnCrypt("5678")
+            Assert.NotEqual(0, frm.AxSCall1.CtiLogin())
+            frm.AxSCall1.AgentLoginPasswd = EnCrypt("8765")
+            Assert.Equal(0, frm.AxSCall1.CtiLogin())
+        End Using
     End Sub
 
     <Fact> Public Sub LogoutFromTheToolbarAsksThenLogsOutOfTheSwitch()
-        Dim boxes As New BoxAnswerer()
-        Try
-            Using frm As frmACDAgent = NewAgentWindow()
-                LogIn(frm, "1001", "2001", "4321")
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
+        Using boxes As New BoxAnswerer(), frm As frmACDAgent = NewAgentWindow()
+            LogIn(frm, "1001", "2001", "4321")
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Break"))
 
-                ' No keeps the agent logged in.
-                boxes.Answer = DialogResult.No
-                frm.tbtLogin.PerformClick()
-                Assert.Equal({modCommon.objRes.LoadString(1600)}, boxes.Texts.ToArray())
-                Assert.True(frm.bLoggedIn)
-                Assert.Equal("Logout", frm.tbtLogin.Text)
+            ' No keeps the agent logged in.
+            boxes.Answer = DialogResult.No
+            frm.tbtLogin.PerformClick()
+            Assert.Equal({modCommon.objRes.LoadString(1600)}, boxes.Texts.ToArray())
+            Assert.True(frm.bLoggedIn)
+            Assert.Equal("Logout", frm.tbtLogin.Text)
 
-                boxes.Answer = DialogResult.Yes
-                frm.tbtLogin.PerformClick()
-                Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Logged Out"))
-                Assert.False(frm.bLoggedIn)
-                Assert.Equal("Login", frm.tbtLogin.Text)
-                Assert.StartsWith("Z", frm.AxSCall1.CtiAgentCallState(0))
-            End Using
-        Finally
-            boxes.Stop()
-        End Try
+            boxes.Answer = DialogResult.Yes
+            frm.tbtLogin.PerformClick()
+            Assert.True(WaitFor(Function() frm.lblStatusLogin.Text = "Logged Out"))
+            Assert.False(frm.bLoggedIn)
+            Assert.Equal("Login", frm.tbtLogin.Text)
+            Assert.StartsWith("Z", frm.AxSCall1.CtiAgentCallState(0))
+        End Using
     End Sub
 
 End Class

@@ -8,15 +8,6 @@ Imports ixneVex
 ''' </summary>
 Public Class AgentStateDisplayTests
 
-    ''' <summary>
-    ''' The string table: each id comes back as "[id]", so a test sees which text was chosen.
-    ''' </summary>
-    Public Class IdText
-        Public Function LoadString(ByVal id As Integer) As String
-            Return "[" & id & "]"
-        End Function
-    End Class
-
     Private Shared Function NewAgentWindow() As frmACDAgent
         modCommon.objRes = New IdText()
         modCommon.CallInfoList = New List(Of modCommon.CallDetails)

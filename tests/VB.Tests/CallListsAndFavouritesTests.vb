@@ -10,66 +10,10 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class CallListsAndFavouritesTests
 
-    ''' <summary>Answers Yes to each message box as it opens.</summary>
-    Private Class BoxAnswerer
-        Inherits Timer
-        Private ReadOnly frmKnown As New List(Of Form)
-
-        Public Sub New()
-            For Each frm As Form In Application.OpenForms
-                frmKnown.Add(frm)
-            Next
-            Interval = 100
-            Start()
-        End Sub
-
-        Protected Overrides Sub OnTick(ByVal e As EventArgs)
-            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                If Not frmKnown.Contains(frm) AndAlso frm.Modal Then frm.DialogResult = DialogResult.Yes
-            Next
-        End Sub
-    End Class
-
-    Private Shared Function PumpUntil(ByVal bDone As Func(Of Boolean)) As Boolean
-        For i As Integer = 1 To 100
-            If bDone() Then Return True
-            Threading.Thread.Sleep(50)
-            Application.DoEvents()
-        Next
-        Return bDone()
-    End Function
-
-    ''' <summary>
-    ''' The stand-in serves one switch port per process, the first one a control was given: the
-    ''' control's settings file names that port, or a free one when none is open yet.
-    ''' </summary>
-    Private Shared Sub PointAtSwitchPort(ByVal frm As frmACDAgent)
-        Dim fld As Reflection.FieldInfo = Type.GetType("ControlStandIns.SCall, ControlStandIns").GetField("listener", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim lsn As Net.Sockets.TcpListener = CType(fld.GetValue(Nothing), Net.Sockets.TcpListener)
-        Dim nPort As Integer
-        If lsn Is Nothing Then
-            lsn = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            lsn.Start()
-            nPort = CType(lsn.LocalEndpoint, Net.IPEndPoint).Port
-            lsn.Stop()
-        Else
-            nPort = CType(lsn.LocalEndpoint, Net.IPEndPoint).Port
-        End If
-        Dim strIni As String = IO.Path.Combine(IO.Path.GetTempPath(), "CallListsAndFavouritesTests.ini")
-        IO.File.WriteAllText(strIni, "[Switch]" & vbLf & "Command Port=" & nPort & vbLf)
-        frm.AxSCall1.ConfigFile = strIni
-        frm.AxSCall1.ReloadConfig()
-    End Sub
-
     ''' <summary>The main window with its message ticker shown, as the login leaves them.</summary>
-    Private Shared Function NewAgentWindow() As frmACDAgent
-        modCommon.objRes = New AgentStateDisplayTests.IdText()
-        modCommon.CallInfoList = New List(Of modCommon.CallDetails)
+    Private Shared Function NewTickerWindow() As frmACDAgent
         modCommon.strAgentStructure(1) = "1001"
-        Dim frm As New frmACDAgent()
-        frm.Show()
-        Application.DoEvents()
-        PointAtSwitchPort(frm)
+        Dim frm As frmACDAgent = NewAgentWindow()
         frm.childFrmMsgTicker = New frmMessage()
         frm.AddOwnedForm(frm.childFrmMsgTicker)
         frm.childFrmMsgTicker.Show()
@@ -89,6 +33,7 @@ Public Class CallListsAndFavouritesTests
         dlg.nSelCnt = 1
         dlg.EnableDialBtn()
         Dim answerer As New BoxAnswerer()
+        answerer.Answer = DialogResult.Yes
         Try
             CType(dlg.btnCallClose, IButtonControl).PerformClick()
         Finally
@@ -107,12 +52,12 @@ Public Class CallListsAndFavouritesTests
     End Sub
 
     <Fact> Public Sub ClosingAnAbandonedCallDropsItFromTheListAndTheServer()
-        Dim frm As frmACDAgent = NewAgentWindow()
+        Dim frm As frmACDAgent = NewTickerWindow()
         Try
             Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
             Dim nBefore As Integer = frm.AxSCall1.CtiAbandonedCount()
             frm.NewAbandonedCallToolStripMenuItem.PerformClick()
-            Assert.True(PumpUntil(Function() ticker.lnkAbandon.Text.EndsWith(": " & (nBefore + 1))))
+            Assert.True(WaitFor(Function() ticker.lnkAbandon.Text.EndsWith(": " & (nBefore + 1))))
 
             Dim dlg As dlgCallLog = OpenCallLog(ticker)
             Assert.Equal(0, dlg.vstType.SelectedIndex)
@@ -126,19 +71,19 @@ Public Class CallListsAndFavouritesTests
             Assert.Equal(nBefore, frm.AxSCall1.CtiAbandonedCount())
             Assert.DoesNotContain(ticker.abdCalls, Function(a) a.DateRec = dteClosed)
             Assert.Equal(nBefore, dlg.dgvAbandon.Rows.Count)
-            Assert.True(PumpUntil(Function() ticker.lnkAbandon.Text.EndsWith(": " & nBefore)))
+            Assert.True(WaitFor(Function() ticker.lnkAbandon.Text.EndsWith(": " & nBefore)))
         Finally
             CloseAll(frm)
         End Try
     End Sub
 
     <Fact> Public Sub ClosingACallbackRequestDropsItFromTheListAndTheServer()
-        Dim frm As frmACDAgent = NewAgentWindow()
+        Dim frm As frmACDAgent = NewTickerWindow()
         Try
             Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
             Dim nBefore As Integer = frm.AxSCall1.CtiCallbackCount()
             frm.NewCallbackRequestToolStripMenuItem.PerformClick()
-            Assert.True(PumpUntil(Function() ticker.lnkCallback.Text.EndsWith(": " & (nBefore + 1))))
+            Assert.True(WaitFor(Function() ticker.lnkCallback.Text.EndsWith(": " & (nBefore + 1))))
 
             Dim dlg As dlgCallLog = OpenCallLog(ticker)
             Assert.Equal(1, dlg.vstType.SelectedIndex)
@@ -151,14 +96,14 @@ Public Class CallListsAndFavouritesTests
             Assert.Equal(nBefore, frm.AxSCall1.CtiCallbackCount())
             Assert.DoesNotContain(ticker.cbkCalls, Function(c) c.DateRec = dteClosed)
             Assert.Equal(nBefore, dlg.dgvCallback.Rows.Count)
-            Assert.True(PumpUntil(Function() ticker.lnkCallback.Text.EndsWith(": " & nBefore)))
+            Assert.True(WaitFor(Function() ticker.lnkCallback.Text.EndsWith(": " & nBefore)))
         Finally
             CloseAll(frm)
         End Try
     End Sub
 
     <Fact> Public Sub FavouriteAddedIsReadBackWhenTheWindowOpensAgain()
-        Dim frm As frmACDAgent = NewAgentWindow()
+        Dim frm As frmACDAgent = NewTickerWindow()
         modCommon.strAgentStructure(1) = "FAVTEST"
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Favorite List\FAVTEST", False)
         Try
@@ -171,8 +116,7 @@ Public Class CallListsAndFavouritesTests
             Dim dlg As dlgAddFave = fav.OwnedForms.OfType(Of dlgAddFave)().First()
             dlg.txtLabelName.Text = "Front desk"
             dlg.txtNumber.Text = "5551234"
-            CType(dlg.btnSave, IButtonControl).PerformClick()
-            Application.DoEvents()
+            Click(dlg.btnSave)
             fav.Dispose()
 
             fav = New frmFavoritesList()

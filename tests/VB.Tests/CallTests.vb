@@ -8,109 +8,8 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class CallTests
 
-    ''' <summary>The switch's command port: a free one, so a desktop running beside the tests keeps its own.</summary>
-    Private Shared CommandPort As Integer
-
-    ''' <summary>Closes each message box as it opens and counts them.</summary>
-    Private Class BoxCloser
-        Inherits Timer
-        Friend Shown As Integer
-        Private ReadOnly frmKnown As New List(Of Form)
-
-        Public Sub New()
-            For Each frm As Form In Application.OpenForms
-                frmKnown.Add(frm)
-            Next
-            Interval = 100
-            Start()
-        End Sub
-
-        Protected Overrides Sub OnTick(ByVal e As EventArgs)
-            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                If Not frmKnown.Contains(frm) AndAlso frm.Modal Then
-                    Shown += 1
-                    frm.Close()
-                End If
-            Next
-        End Sub
-    End Class
-
-    Private Shared Sub Pump(ByVal nMs As Integer)
-        Dim dteEnd As Date = Now.AddMilliseconds(nMs)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop While Now < dteEnd
-    End Sub
-
-    ''' <summary>Pumps until the condition holds, 5 seconds at most.</summary>
-    Friend Shared Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
-        Dim dteEnd As Date = Now.AddSeconds(5)
-        Do
-            Application.DoEvents()
-            If cond() Then Return True
-            Threading.Thread.Sleep(10)
-        Loop While Now < dteEnd
-        Return False
-    End Function
-
-    ''' <summary>One line to the switch's loopback port, answered once the desktop has run it.</summary>
-    Friend Shared Function Switch(ByVal strLine As String) As String
-        Using client As New Net.Sockets.TcpClient("127.0.0.1", CommandPort)
-            Dim stream As Net.Sockets.NetworkStream = client.GetStream()
-            Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes(strLine & vbLf)
-            stream.Write(bytes, 0, bytes.Length)
-            Assert.True(WaitFor(Function() stream.DataAvailable))
-            Return New IO.StreamReader(stream).ReadLine()
-        End Using
-    End Function
-
-    Friend Shared Function NewAgentWindow() As frmACDAgent
-        modCommon.objRes = New AgentStateDisplayTests.IdText()
-        Dim frm As New frmACDAgent()
-        frm.Show()
-        Application.DoEvents()
-        Dim lsn As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        lsn.Start()
-        CommandPort = CType(lsn.LocalEndpoint, Net.IPEndPoint).Port
-        lsn.Stop()
-        Dim strIni As String = IO.Path.Combine(IO.Path.GetTempPath(), "CallTests.ini")
-        IO.File.WriteAllText(strIni, "[Switch]" & vbLf & "Command Port=" & CommandPort & vbLf)
-        frm.AxSCall1.ConfigFile = strIni
-        frm.AxSCall1.ReloadConfig()
-        Return frm
-    End Function
-
-    ''' <summary>Login from the toolbar: agent 1001, extension 2001, password 4321; then ready.</summary>
-    Friend Shared Sub LogInReady(ByVal frm As frmACDAgent)
-        modCommon.strServerIP = "127.0.0.1"
-        frm.tbtLogin.PerformClick()
-        Application.DoEvents()
-        Dim dlg As dlgLogin = CType(frm.dlgLog, dlgLogin)
-        dlg.txtAgentID.Text = "1001"
-        dlg.txtDevice.Text = "2001"
-        dlg.mskPassword.Text = "4321"
-        CType(dlg.btnLogin, IButtonControl).PerformClick()
-        Assert.True(WaitFor(Function() frm.bLoggedIn))
-        If modCommon.strAgentState = "P" Then frm.tbtStatus.PerformClick()
-        Assert.True(WaitFor(Function() modCommon.strAgentState = "W"))
-    End Sub
-
-    Friend Shared Function CallsShown() As String
-        Dim str As String = ""
-        For Each c As modCommon.CallDetails In modCommon.CallInfoList
-            str &= c.DeviceState & " " & c.DestTel & ";"
-        Next
-        Return str
-    End Function
-
-    Private Shared Sub Click(ByVal btn As Control)
-        CType(btn, IButtonControl).PerformClick()
-        Application.DoEvents()
-    End Sub
-
     <Fact> Public Sub IncomingCallIsShownAnsweredAndTransferred()
-        Dim closer As New BoxCloser()
+        Dim closer As New BoxAnswerer()
         Using frm As frmACDAgent = NewAgentWindow()
             LogInReady(frm)
             Assert.StartsWith("OK ", Switch("CALL 5551234 split=011000100001 cust=C42 data=Gold customer"))
@@ -164,7 +63,7 @@ Public Class CallTests
     End Sub
 
     <Fact> Public Sub DialledNumberIsTranslatedAndRedialled()
-        Dim closer As New BoxCloser()
+        Dim closer As New BoxAnswerer()
         Using frm As frmACDAgent = NewAgentWindow()
             LogInReady(frm)
             frm.tbtDial.PerformClick()

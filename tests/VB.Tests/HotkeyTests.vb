@@ -16,20 +16,20 @@ Public Class HotkeyTests
     End Function
 
     <Fact> Public Sub AssignedHotkeysAnswerFromTheMainWindowAndHangUpFromTheTicker()
-        Using frm As frmACDAgent = CallTests.NewAgentWindow()
-            CallTests.LogInReady(frm)
+        Using frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
             If Not frm.mnuMessage.Checked Then frm.mnuMessage.PerformClick()
             Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
             Assert.True(ticker.Visible)
             frm.AssignHotKey("Answer Call", "Ctrl+1")
             ticker.AssignHotKey("Disconnect Call", "Ctrl+Alt+H")
 
-            Assert.StartsWith("OK ", CallTests.Switch("CALL 5551234 split=011000100001"))
-            Assert.True(CallTests.WaitFor(Function() CallTests.CallsShown() = "I 5551234;"))
+            Assert.StartsWith("OK ", Switch("CALL 5551234 split=011000100001"))
+            Assert.True(WaitFor(Function() CallsShown() = "I 5551234;"))
             Assert.True(PressKey(frm, Keys.Control Or Keys.D1))
-            Assert.True(CallTests.WaitFor(Function() CallTests.CallsShown() = "B 5551234;"))
+            Assert.True(WaitFor(Function() CallsShown() = "B 5551234;"))
             Assert.True(PressKey(ticker, Keys.Control Or Keys.Alt Or Keys.H))
-            Assert.True(CallTests.WaitFor(Function() modCommon.CallInfoList.Count = 0))
+            Assert.True(WaitFor(Function() modCommon.CallInfoList.Count = 0))
         End Using
     End Sub
 

@@ -8,30 +8,6 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class OptionsDialogTests
 
-    ''' <summary>Closes each message box as it opens and counts them.</summary>
-    Private Class BoxCloser
-        Inherits Timer
-        Friend Shown As Integer
-        Private ReadOnly frmKnown As New List(Of Form)
-
-        Public Sub New()
-            For Each frm As Form In Application.OpenForms
-                frmKnown.Add(frm)
-            Next
-            Interval = 100
-            Start()
-        End Sub
-
-        Protected Overrides Sub OnTick(ByVal e As EventArgs)
-            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                If Not frmKnown.Contains(frm) AndAlso frm.Modal Then
-                    Shown += 1
-                    frm.Close()
-                End If
-            Next
-        End Sub
-    End Class
-
     Private Shared Function HotkeyInFile(ByVal strFile As String, ByVal strAction As String) As String
         Dim dt As New DataTable
         dt.ReadXml(strFile)
@@ -54,12 +30,11 @@ Public Class OptionsDialogTests
         dlg.chkAlt.Checked = False
         dlg.chkShift.Checked = False
         dlg.cboKey.Text = strKey
-        CType(dlg.btnAssign, IButtonControl).PerformClick()
-        Application.DoEvents()
+        Click(dlg.btnAssign)
     End Sub
 
     <Fact> Public Sub AssignedHotkeyIsSavedAndOneInUseIsRefused()
-        modCommon.objRes = New AgentStateDisplayTests.IdText()
+        modCommon.objRes = New IdText()
         Dim frm As New frmACDAgent()
         Dim strFile As String = frm.strxmlFilePath.Replace("\", IO.Path.DirectorySeparatorChar)
         Dim strSaved As String = IO.File.ReadAllText(strFile)
@@ -79,13 +54,9 @@ Public Class OptionsDialogTests
             Assert.Equal("Ctrl+D", HotkeyInFile(strFile, "Make Call"))
             Assert.Equal(Keys.Control Or Keys.D, frm.mnuDial.ShortcutKeys)
 
-            Dim closer As New BoxCloser()
+            Dim closer As New BoxAnswerer()
             Assign(dlg, "Answer Call", "D")
-            For i As Integer = 1 To 20
-                If closer.Shown > 0 Then Exit For
-                Threading.Thread.Sleep(50)
-                Application.DoEvents()
-            Next
+            WaitFor(Function() closer.Shown > 0)
             closer.Stop()
 
             Assert.Equal(1, closer.Shown)

@@ -10,11 +10,8 @@ Imports System.Windows.Forms
 Public Class WallboardTests
 
     <Fact> Public Sub SplitWallboardShowsTheFiguresTheControlReports()
-        modCommon.objRes = New AgentStateDisplayTests.IdText()
-        Dim frm As New frmACDAgent()
+        Dim frm As frmACDAgent = NewAgentWindow()
         Try
-            frm.Show()
-            Application.DoEvents()
             ' What the login leaves: the splits decoded from the agent's info, their statistics
             ' slots, and the statistics chosen for the wallboard.
             Array.Clear(modCommon.strTmpGrpNames, 0, modCommon.strTmpGrpNames.Length)
