@@ -14,14 +14,12 @@
 // text when a caller in one of the agent's splits has waited longer than [Server] Wait Alert
 // seconds. Events are raised on the thread that created the control (its SynchronizationContext).
 using System;
-using System.Collections;
 using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
-using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Threading;
@@ -55,7 +53,7 @@ namespace ControlStandIns
         private DateTime simulated;
         private Timer timer;
         private bool connected;
-        private object cti;             // the SCall stand-in the agent is logged in through
+        private SCall cti;              // the SCall stand-in the agent is logged in through
         private int ctiCookie;
         private readonly Own own = new Own();
 
@@ -485,25 +483,18 @@ namespace ControlStandIns
         /// <summary>Finds the SCall stand-in the agent logged in through and listens to its events.</summary>
         private void Hook()
         {
-            try
+            cti = SCall.commandTarget;
+            if (cti == null)
             {
-                cti = typeof(SCall).GetField("commandTarget", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
-                if (cti == null)
-                {
-                    return;
-                }
-                IConnectionPoint point;
-                Guid iid = typeof(_DSCallEvents).GUID;
-                ((IConnectionPointContainer)cti).FindConnectionPoint(ref iid, out point);
-                point.Advise(new Sink(this), out ctiCookie);
-                own.State = CtiState();
-                own.Reason = Number(Convert.ToString(CtiField("breakCode")), 0);
-                lastAccount = DateTime.Now;
+                return;
             }
-            catch (Exception)
-            {
-                cti = null;
-            }
+            IConnectionPoint point;
+            Guid iid = typeof(_DSCallEvents).GUID;
+            cti.FindConnectionPoint(ref iid, out point);
+            point.Advise(new Sink(this), out ctiCookie);
+            own.State = cti.AgentState();
+            own.Reason = cti.breakCode;
+            lastAccount = DateTime.Now;
         }
 
         private void Unhook()
@@ -512,7 +503,7 @@ namespace ControlStandIns
             {
                 IConnectionPoint point;
                 Guid iid = typeof(_DSCallEvents).GUID;
-                ((IConnectionPointContainer)cti).FindConnectionPoint(ref iid, out point);
+                cti.FindConnectionPoint(ref iid, out point);
                 point.Unadvise(ctiCookie);
                 cti = null;
             }
@@ -522,10 +513,9 @@ namespace ControlStandIns
         private void Rows()
         {
             rows.Clear();
-            IDictionary joined = cti == null ? null : CtiField("joined") as IDictionary;
-            if (joined != null && joined.Count > 0)
+            if (cti != null && cti.joined.Count > 0)
             {
-                rows.AddRange(joined.Keys.Cast<string>());
+                rows.AddRange(cti.joined.Keys);
                 return;
             }
             string line = Section(switchData, "Agents").Where(a => a.Key == AgentID).Select(a => a.Value).FirstOrDefault() ?? "";
@@ -533,31 +523,6 @@ namespace ControlStandIns
             if (f.Length > 5)
             {
                 rows.AddRange(f[5].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries).Select(s => s.Split(':')[0]));
-            }
-        }
-
-        private object CtiField(string name)
-        {
-            try
-            {
-                return typeof(SCall).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(cti);
-            }
-            catch (Exception)
-            {
-                return null;
-            }
-        }
-
-        /// <summary>The state SCall reports for its agent: W, B (call), S (wrap-up), P (break), L (not ready), Z.</summary>
-        private char CtiState()
-        {
-            try
-            {
-                return (char)typeof(SCall).GetMethod("AgentState", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(cti, null);
-            }
-            catch (Exception)
-            {
-                return 'Z';
             }
         }
 
@@ -582,7 +547,7 @@ namespace ControlStandIns
                     else if (own.Incoming) own.AcdTalk += seconds;
                     break;
             }
-            char state = CtiState();
+            char state = cti.AgentState();
             own.StateTime = state == own.State ? own.StateTime + seconds : 0;
             if (state == 'S' && own.State != 'S')
             {
@@ -593,7 +558,7 @@ namespace ControlStandIns
                 own.Outgoing = own.Incoming = false;
             }
             own.State = state;
-            own.Reason = Number(Convert.ToString(CtiField("breakCode")), 0);
+            own.Reason = cti.breakCode;
         }
 
         /// <summary>Counts the agent's calls from the events the CTI control raises.</summary>
@@ -645,7 +610,7 @@ namespace ControlStandIns
             {
                 try
                 {
-                    owner.Arrived(((_DSCall)owner.cti).ArrivedMessage());
+                    owner.Arrived(owner.cti.ArrivedMessage());
                 }
                 catch (Exception)
                 {

@@ -69,15 +69,15 @@ namespace ControlStandIns
         private readonly Queue<string> letters = new Queue<string>();
         private readonly List<string> resultsRegistered = new List<string>();
         private static TcpListener listener;   // one port per process; it serves the control that last read its settings
-        private static SCall commandTarget;
+        internal static SCall commandTarget;   // also the control the wallboard stand-in (SCP_WBD) follows
         private bool serverSet;
         private Agent me;               // the agent logged in here, or null
         private string myDevice = "";
         private DateTime loginTime;
-        private int breakCode;          // 0: not on break
+        internal int breakCode;         // 0: not on break
         private bool ready, wrapUp, dnd;
         private char nadOption = 'P';
-        private readonly Dictionary<string, string[]> joined = new Dictionary<string, string[]>();   // code -> skill, priority
+        internal readonly Dictionary<string, string[]> joined = new Dictionary<string, string[]>();   // code -> skill, priority
         private int lastReturn;
         private string lastError = "";
         private string arrived = "", arrivedDesc = "";
@@ -356,7 +356,7 @@ namespace ControlStandIns
         }
 
         /// <summary>The agent state: Z logged out, B on a call, S wrap-up, P break, W available, L logged in but not ready.</summary>
-        private char AgentState()
+        internal char AgentState()
         {
             if (me == null)
             {
