@@ -44,6 +44,7 @@ namespace ControlStandIns
 
         private readonly SynchronizationContext context;
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> settings, switchData;
+        private readonly Dictionary<string, SCall.Agent> agents;
         private readonly Random random;
         private readonly Dictionary<string, Split> splits = new Dictionary<string, Split>();
         private readonly List<string> rows = new List<string>();
@@ -100,18 +101,19 @@ namespace ControlStandIns
         {
             context = SynchronizationContext.Current;
             string folder = Path.GetDirectoryName(typeof(SCP_WBD).Assembly.Location);
-            settings = ReadIni(Path.Combine(folder, "SCP_WBD.ini"));
-            switchData = ReadIni(Path.Combine(folder, "SCall.ini"));
+            settings = SCall.ReadIni(Path.Combine(folder, "SCP_WBD.ini"));
+            switchData = SCall.ReadIni(Path.Combine(folder, "SCall.ini"));
+            agents = SCall.ReadAgents(switchData);
             port = Number(Setting("Server", "Port"), 30001);
             interval = Math.Max(1, Number(Setting("Server", "Interval"), 5));
             serviceLevel = Number(Setting("Server", "Service Level"), 20);
             waitAlert = Number(Setting("Server", "Wait Alert"), 60);
             random = new Random(Number(Setting("Server", "Seed"), 1));
-            foreach (KeyValuePair<string, string> line in Section(switchData, "Breaks"))
+            foreach (KeyValuePair<string, string> line in SCall.Section(switchData, "Breaks"))
             {
                 breakReasons[line.Value.Split(',')[0].Trim()] = line.Key;
             }
-            foreach (KeyValuePair<string, string> line in Section(settings, "Traffic"))
+            foreach (KeyValuePair<string, string> line in SCall.Section(settings, "Traffic"))
             {
                 string[] f = line.Value.Split(',').Select(s => s.Trim()).ToArray();
                 Split split = new Split
@@ -126,16 +128,14 @@ namespace ControlStandIns
                 }
                 splits[split.Code] = split;
             }
-            foreach (KeyValuePair<string, string> line in Section(switchData, "Agents"))
+            foreach (SCall.Agent agent in agents.Values)
             {
-                string[] f = line.Value.Split(',');
-                char state = f.Length > 4 && f[4].Trim() != "" ? f[4].Trim()[0] : 'Z';
-                foreach (string member in (f.Length > 5 ? f[5] : "").Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries))
+                foreach (string[] member in agent.Splits)
                 {
                     Split split;
-                    if (splits.TryGetValue(member.Split(':')[0], out split))
+                    if (splits.TryGetValue(member[0], out split))
                     {
-                        split.Agents.Add(new Staff { ID = line.Key, State = state, Fixed = state != 'W', Reason = state == 'P' ? 1 : 0 });
+                        split.Agents.Add(new Staff { ID = agent.ID, State = agent.State, Fixed = agent.State != 'W', Reason = agent.State == 'P' ? 1 : 0 });
                     }
                 }
             }
@@ -518,11 +518,10 @@ namespace ControlStandIns
                 rows.AddRange(cti.joined.Keys);
                 return;
             }
-            string line = Section(switchData, "Agents").Where(a => a.Key == AgentID).Select(a => a.Value).FirstOrDefault() ?? "";
-            string[] f = line.Split(',');
-            if (f.Length > 5)
+            SCall.Agent agent;
+            if (agents.TryGetValue(AgentID, out agent))
             {
-                rows.AddRange(f[5].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries).Select(s => s.Split(':')[0]));
+                rows.AddRange(agent.Splits.Select(s => s[0]));
             }
         }
 
@@ -639,19 +638,13 @@ namespace ControlStandIns
 
         private string SplitName(string code)
         {
-            string line = Section(switchData, "Splits").Where(s => s.Key == code).Select(s => s.Value).FirstOrDefault();
+            string line = SCall.Section(switchData, "Splits").Where(s => s.Key == code).Select(s => s.Value).FirstOrDefault();
             return line == null ? code : line.Split(',')[0].Trim();
         }
 
         private string Setting(string section, string key)
         {
-            return Section(settings, section).Where(k => k.Key == key).Select(k => k.Value).FirstOrDefault() ?? "";
-        }
-
-        private static IEnumerable<KeyValuePair<string, string>> Section(Dictionary<string, List<KeyValuePair<string, string>>> ini, string name)
-        {
-            List<KeyValuePair<string, string>> lines;
-            return ini.TryGetValue(name, out lines) ? lines : new List<KeyValuePair<string, string>>();
+            return SCall.Section(settings, section).Where(k => k.Key == key).Select(k => k.Value).FirstOrDefault() ?? "";
         }
 
         private static string Count(int n)
@@ -674,31 +667,6 @@ namespace ControlStandIns
         {
             double d;
             return index < fields.Length && double.TryParse(fields[index], NumberStyles.Float, CultureInfo.InvariantCulture, out d) ? d : 0;
-        }
-
-        /// <summary>The sections of an INI file with their key=value lines in order (';' starts a comment).</summary>
-        private static Dictionary<string, List<KeyValuePair<string, string>>> ReadIni(string path)
-        {
-            Dictionary<string, List<KeyValuePair<string, string>>> sections = new Dictionary<string, List<KeyValuePair<string, string>>>();
-            if (!File.Exists(path))
-            {
-                return sections;
-            }
-            List<KeyValuePair<string, string>> current = null;
-            foreach (string raw in File.ReadAllLines(path))
-            {
-                string line = raw.Trim();
-                if (line.StartsWith("[") && line.EndsWith("]"))
-                {
-                    current = new List<KeyValuePair<string, string>>();
-                    sections[line.Substring(1, line.Length - 2)] = current;
-                }
-                else if (current != null && line.Contains("=") && !line.StartsWith(";"))
-                {
-                    current.Add(new KeyValuePair<string, string>(line.Substring(0, line.IndexOf('=')).Trim(), line.Substring(line.IndexOf('=') + 1).Trim()));
-                }
-            }
-            return sections;
         }
 
         #endregion

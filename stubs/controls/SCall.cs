@@ -47,7 +47,7 @@ namespace ControlStandIns
             public string CallerInfo = "";
         }
 
-        private class Agent
+        internal class Agent
         {
             public string ID, Password, Extension, Name, Permissions;
             public char State;          // the state reported for an agent not logged in here
@@ -62,7 +62,7 @@ namespace ControlStandIns
 
         private readonly SynchronizationContext context;
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> data;
-        private readonly Dictionary<string, Agent> agents = new Dictionary<string, Agent>();
+        private readonly Dictionary<string, Agent> agents;
         private readonly List<Call> calls = new List<Call>();
         private readonly List<string> callsSeen = new List<string>();
         private readonly List<Entry> abandoned = new List<Entry>(), callbacks = new List<Entry>();
@@ -87,17 +87,7 @@ namespace ControlStandIns
         {
             context = SynchronizationContext.Current;
             data = ReadIni(Path.Combine(Path.GetDirectoryName(typeof(SCall).Assembly.Location), "SCall.ini"));
-            foreach (KeyValuePair<string, string> line in Section("Agents"))
-            {
-                string[] f = line.Value.Split(',');
-                Agent agent = new Agent { ID = line.Key, Password = f[0].Trim(), Extension = f[1].Trim(), Name = f[2].Trim(),
-                    Permissions = f[3].Trim(), State = f[4].Trim()[0] };
-                foreach (string split in f[5].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries))
-                {
-                    agent.Splits.Add(split.Split(':'));
-                }
-                agents[agent.ID] = agent;
-            }
+            agents = ReadAgents(data);
             nextCallID = (int)(DateTime.Now.TimeOfDay.TotalSeconds * 10);
         }
 
@@ -1208,8 +1198,31 @@ namespace ControlStandIns
 
         private List<KeyValuePair<string, string>> Section(string name)
         {
+            return Section(data, name);
+        }
+
+        internal static List<KeyValuePair<string, string>> Section(Dictionary<string, List<KeyValuePair<string, string>>> ini, string name)
+        {
             List<KeyValuePair<string, string>> lines;
-            return data.TryGetValue(name, out lines) ? lines : new List<KeyValuePair<string, string>>();
+            return ini.TryGetValue(name, out lines) ? lines : new List<KeyValuePair<string, string>>();
+        }
+
+        /// <summary>The agents of SCall.ini's [Agents] (read with ReadIni) by id, in the order written.</summary>
+        internal static Dictionary<string, Agent> ReadAgents(Dictionary<string, List<KeyValuePair<string, string>>> ini)
+        {
+            Dictionary<string, Agent> agents = new Dictionary<string, Agent>();
+            foreach (KeyValuePair<string, string> line in Section(ini, "Agents"))
+            {
+                string[] f = line.Value.Split(',');
+                Agent agent = new Agent { ID = line.Key, Password = f[0].Trim(), Extension = f[1].Trim(), Name = f[2].Trim(),
+                    Permissions = f[3].Trim(), State = f[4].Trim()[0] };
+                foreach (string split in f[5].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries))
+                {
+                    agent.Splits.Add(split.Split(':'));
+                }
+                agents[agent.ID] = agent;
+            }
+            return agents;
         }
 
         /// <summary>
@@ -1246,7 +1259,7 @@ namespace ControlStandIns
         /// The sections of an INI file with their key=value lines in order (a key may repeat; ';'
         /// starts a comment). The path may be written with backslashes and in another case than on disk.
         /// </summary>
-        private static Dictionary<string, List<KeyValuePair<string, string>>> ReadIni(string path)
+        internal static Dictionary<string, List<KeyValuePair<string, string>>> ReadIni(string path)
         {
             Dictionary<string, List<KeyValuePair<string, string>>> sections = new Dictionary<string, List<KeyValuePair<string, string>>>();
             path = (path ?? "").Replace('\\', Path.DirectorySeparatorChar);
