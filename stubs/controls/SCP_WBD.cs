@@ -18,8 +18,6 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Threading;
@@ -159,20 +157,7 @@ namespace ControlStandIns
         /// <summary>0 when the address set is this machine and the port is the wallboard port; else the socket error.</summary>
         public virtual int Connect()
         {
-            IPAddress address;
-            string host = (ServerIP ?? "").Trim();
-            bool local;
-            try
-            {
-                local = host.Equals("localhost", StringComparison.OrdinalIgnoreCase)
-                    || (IPAddress.TryParse(host, out address) && (IPAddress.IsLoopback(address)
-                        || Dns.GetHostAddresses(Dns.GetHostName()).Contains(address)));
-            }
-            catch (SocketException)
-            {
-                local = false;
-            }
-            if (!local || ServerPort != port)
+            if (!SCall.IsThisMachine((ServerIP ?? "").Trim()) || ServerPort != port)
             {
                 return ConnectRefused;
             }

@@ -119,18 +119,8 @@ namespace ControlStandIns
 
         public virtual int CtiSetServerIP()
         {
-            IPAddress address;
             string host = (ServerIP ?? "").Trim();
-            try
-            {
-                serverSet = host.Equals("localhost", StringComparison.OrdinalIgnoreCase)
-                    || (IPAddress.TryParse(host, out address) && (IPAddress.IsLoopback(address)
-                        || Dns.GetHostAddresses(Dns.GetHostName()).Contains(address)));
-            }
-            catch (SocketException)
-            {
-                serverSet = false;
-            }
+            serverSet = IsThisMachine(host);
             return serverSet ? Done() : Fail(NoServer, "Cannot connect to the CTI server " + host + ".");
         }
 
@@ -1154,6 +1144,22 @@ namespace ControlStandIns
                 {
                     action();
                 }
+            }
+        }
+
+        /// <summary>Whether the server address given is this machine (the stand-ins play the servers only here).</summary>
+        internal static bool IsThisMachine(string host)
+        {
+            IPAddress address;
+            try
+            {
+                return host.Equals("localhost", StringComparison.OrdinalIgnoreCase)
+                    || (IPAddress.TryParse(host, out address) && (IPAddress.IsLoopback(address)
+                        || Dns.GetHostAddresses(Dns.GetHostName()).Contains(address)));
+            }
+            catch (SocketException)
+            {
+                return false;
             }
         }
 
