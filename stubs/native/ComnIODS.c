@@ -6,8 +6,6 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
-#include <strings.h>
-#include <ctype.h>
 #include <fcntl.h>
 #include <unistd.h>
 #include <time.h>
@@ -46,55 +44,26 @@ int ComnGetSharedMemory(int key, char **addr, int size, int flag)
     return 0;
 }
 
-/* ---- INI files: [section] key=value, names compared without case ---- */
-static char *trim(char *s)
-{
-    char *e;
-    while (isspace((unsigned char)*s)) s++;
-    e = s + strlen(s);
-    while (e > s && isspace((unsigned char)e[-1])) *--e = 0;
-    return s;
-}
-
-static int ini_find(const char *sect, const char *key, char *out, int size, const char *file)
-{
-    char line[1024], *s, *eq;
-    int in = 0, found = 0;
-    FILE *f = fopen(file, "r");
-
-    if (!f)
-        return 0;
-    while (!found && fgets(line, sizeof line, f)) {
-        s = trim(line);
-        if (*s == '[') {
-            char *e = strchr(s, ']');
-            if (e) *e = 0;
-            in = strcasecmp(trim(s + 1), sect) == 0;
-        } else if (in && *s != ';' && (eq = strchr(s, '=')) != NULL) {
-            *eq = 0;
-            if (strcasecmp(trim(s), key) == 0) {
-                snprintf(out, size, "%s", trim(eq + 1));
-                found = 1;
-            }
-        }
-    }
-    fclose(f);
-    return found;
-}
+/* ---- INI files, read by the kernel32 stand-in's ini_get ([section] key=value, names without case) ---- */
+#include "kernel32-ini.c"
 
 int ComnGetPrivateProfileString(const char *sect, const char *key, const char *def, char *out, int size, const char *file)
 {
+    char *v;
     if (size <= 0)
         return 0;
-    if (!ini_find(sect, key, out, size, file))
-        snprintf(out, size, "%s", def ? def : "");
+    v = ini_get(file, sect, key);
+    snprintf(out, size, "%s", v ? v : def ? def : "");
+    free(v);
     return (int)strlen(out);
 }
 
 int ComnGetPrivateProfileInt(const char *sect, const char *key, int def, const char *file)
 {
-    char buf[64];
-    return ini_find(sect, key, buf, sizeof buf, file) ? atoi(buf) : def;
+    char *v = ini_get(file, sect, key);
+    int n = v ? atoi(v) : def;
+    free(v);
+    return n;
 }
 
 /* ---- database logon through unixODBC ---- */

@@ -4,7 +4,8 @@
  * directions whatever the Declare's charset (Unicode included): the returned buffer holds as many
  * bytes as the VB string had characters, and is read back as UTF-8. Backslashes in paths are
  * taken as '/', and a file name that differs only in case from one on disk (smartcall.ini,
- * SmartCall.ini) is found. Files are kept as UTF-8; a new key goes at the end of its section. */
+ * SmartCall.ini) is found. Files are kept as UTF-8; a new key goes at the end of its section.
+ * ComnIODS.c includes this file for its INI reads (ini_get). */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
