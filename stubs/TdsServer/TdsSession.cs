@@ -597,7 +597,7 @@ namespace TdsServer
 						int tlen = scale <= 2 ? 3 : scale <= 4 ? 4 : 5;
 						long t = Le(b, 0, tlen);
 						for (int i = scale; i < 7; i++) t *= 10;
-						if (type == 0x29) return new DateTime(1900, 1, 1).AddTicks(t);
+						if (type == 0x29) return BaseDate.AddTicks(t);
 						return Date3(b, tlen).AddTicks(t);
 					}
 					case 0xA7: case 0xAF: case 0xE7: case 0xEF: case 0xA5: case 0xAD:
