@@ -13,7 +13,8 @@ Partial Public Class frmFavoritesList
 
     Private Sub frmFavoritesList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         nSelected = -1
-        LoadFavesList()
+        ' The main window's login reads the list as it makes this window.
+        If strFaves Is Nothing Then LoadFavesList()
         ShowFaves()
         loadHotkeys()
         blnLoad = True
