@@ -19,7 +19,7 @@ Public Class AgentStateDisplayTests
         frm.AxSCall1.CtiSetServerIP()
         frm.AxSCall1.AgentID = "1001"
         frm.AxSCall1.Device = "2001"
-        frm.AxSCall1.AgentLoginPasswd = "NDMyMQ=="
+        frm.AxSCall1.AgentLoginPasswd = EnCrypt("4321")
         Assert.Equal(0, frm.AxSCall1.CtiLogin())
         frm.bLoggedIn = True
     End Sub
