@@ -1,16 +1,20 @@
 // Stand-in for the COM connection points an ActiveX control raises its events through: the base of
 // the control stand-ins in this folder. A host connects a sink for an event interface
 // (IConnectionPointContainer.FindConnectionPoint, then IConnectionPoint.Advise); the control calls
-// each connected sink with Sinks<T>().
+// each connected sink with Sinks<T>(), on the thread that made it (Post).
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices.ComTypes;
+using System.Threading;
 
 namespace ControlStandIns
 {
     public abstract class ConnectionPoints : IConnectionPointContainer
     {
         private readonly Dictionary<Guid, ConnectionPoint> points = new Dictionary<Guid, ConnectionPoint>();
+
+        /// <summary>The SynchronizationContext of the thread that made the control; null where there was none.</summary>
+        protected readonly SynchronizationContext Context = SynchronizationContext.Current;
 
         /// <param name="eventInterfaces">The event interfaces the control raises.</param>
         protected ConnectionPoints(params Type[] eventInterfaces)
@@ -34,6 +38,22 @@ namespace ControlStandIns
                 if (sink is T)
                 {
                     yield return (T)sink;
+                }
+            }
+        }
+
+        /// <summary>Runs the action on the control's thread once the current request has returned (at once, under a lock, with no context).</summary>
+        protected void Post(Action action)
+        {
+            if (Context != null)
+            {
+                Context.Post(_ => action(), null);
+            }
+            else
+            {
+                lock (this)
+                {
+                    action();
                 }
             }
         }

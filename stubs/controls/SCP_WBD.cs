@@ -40,7 +40,6 @@ namespace ControlStandIns
         /// <summary>Statistic item index by wallboard position, as SaveDataProcess set them.</summary>
         protected readonly Dictionary<int, int> Items = new Dictionary<int, int>();
 
-        private readonly SynchronizationContext context;
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> settings, switchData;
         private readonly Dictionary<string, SCall.Agent> agents;
         private readonly Random random;
@@ -97,7 +96,6 @@ namespace ControlStandIns
 
         public SCP_WBD() : base(typeof(_DSCP_WBDEvents))
         {
-            context = SynchronizationContext.Current;
             string folder = Path.GetDirectoryName(typeof(SCP_WBD).Assembly.Location);
             settings = SCall.ReadIni(Path.Combine(folder, "SCP_WBD.ini"));
             switchData = SCall.ReadIni(Path.Combine(folder, "SCall.ini"));
@@ -605,21 +603,6 @@ namespace ControlStandIns
         #endregion
 
         #region Helpers
-
-        private void Post(Action action)
-        {
-            if (context != null)
-            {
-                context.Post(_ => action(), null);
-            }
-            else
-            {
-                lock (this)
-                {
-                    action();
-                }
-            }
-        }
 
         private string SplitName(string code)
         {

@@ -60,7 +60,6 @@ namespace ControlStandIns
             public string CustID, Number;
         }
 
-        private readonly SynchronizationContext context;
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> data;
         private readonly Dictionary<string, Agent> agents;
         private readonly List<Call> calls = new List<Call>();
@@ -85,7 +84,6 @@ namespace ControlStandIns
 
         public SCall() : base(typeof(_DSCallEvents))
         {
-            context = SynchronizationContext.Current;
             data = ReadIni(Path.Combine(Path.GetDirectoryName(typeof(SCall).Assembly.Location), "SCall.ini"));
             agents = ReadAgents(data);
             nextCallID = (int)(DateTime.Now.TimeOfDay.TotalSeconds * 10);
@@ -1116,27 +1114,12 @@ namespace ControlStandIns
             }
         }
 
-        private void Post(Action action)
-        {
-            if (context != null)
-            {
-                context.Post(_ => action(), null);
-            }
-            else
-            {
-                lock (this)
-                {
-                    action();
-                }
-            }
-        }
-
         /// <summary>Runs a command from the port on the control's thread and waits for it.</summary>
         private void Run(Action action)
         {
-            if (context != null)
+            if (Context != null)
             {
-                context.Send(_ => action(), null);
+                Context.Send(_ => action(), null);
             }
             else
             {
