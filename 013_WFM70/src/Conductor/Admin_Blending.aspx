@@ -11,8 +11,6 @@
     // Check asks the server to confirm each checked agent in its split (AxPacketWork cls=cc).
     var curSplit = null, curGid = '', pickDest = false;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     function checkedAgents() {
       var ids = [], boxes = gEi('dvList').getElementsByTagName('input');
       for (var i = 0; i < boxes.length; i++) if (boxes[i].checked) ids.push(boxes[i].id);

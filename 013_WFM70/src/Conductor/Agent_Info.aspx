@@ -10,8 +10,6 @@
     // names); an agent's ID link fills the form (q); Save adds (i) or updates (u), Delete (d), Reset (p).
     var curSplit = null, curList = null, isNew = true;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     // the list answer (a grid or <div class="noList">), one record as JSON, or an error message
     function takeAnswer(text) {
       if (/^\s*</.test(text)) { if (curList) curList.innerHTML = text; showMsg(''); return true; }

@@ -11,8 +11,6 @@
     // An agent's name shows the splits it is assigned to (axAssignByAgent).
     var curSplit = null, curList = null;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     function agentRows() {
       var rows = gEi('Grid_List').getElementsByTagName('tr'), list = [];
       for (var i = 0; i < rows.length; i++) if (rows[i].id) list.push(rows[i]);

@@ -11,8 +11,6 @@
     // (tp=q: MSG to each agent when hd_wbt says so, CUC to the server); Delete opens CallBack_Del.
     var curSplit = null, curGid = '';
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     function listParams() {
       return 'ctp=cbc&' + curSplit + '&sdt=' + ymd('td_sdate') + '&edt=' + ymd('td_edate') + '&sts=' + encodeURIComponent(gEi('ddl_sts').value);
     }

@@ -7,8 +7,6 @@
   <script type="text/javascript">
     // The IVR servers from axCodeInfo_Add; a server link (?ip=) fills the form (q). Save adds (i) or updates (u, the row
     // found by its previous address hd_preip); Delete asks first whether the server records calls (h), then deletes (d).
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function enc(id) { return encodeURIComponent(gEi(id).value); }
 
     // the list answer (a grid or <div class="noList">), one server as JSON, or an error message
     function takeAnswer(text) {

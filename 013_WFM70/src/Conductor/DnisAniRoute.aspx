@@ -8,8 +8,6 @@
     // DID or CLI routing: a node of the tree (?rtp=D / ?rtp=A) sets the kind of number of the form; the destination is
     // a split (hd_gid, first the default split hd_dgid "name^area:group:split"), an agent or a phone number. The site
     // has no endpoint that stores these routes, so Save and Delete only check the form and say so.
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function arg(s, k) { var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s); return m ? decodeURIComponent(m[2]) : ''; }
 
     function selKind(a) {
       gEi('ddl_rtp').value = arg(a.search.substring(1), 'rtp');

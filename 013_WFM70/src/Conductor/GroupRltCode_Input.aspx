@@ -9,9 +9,6 @@
     // a code link fills the form (tp=q); Save adds (i) or updates (u), Delete removes (d) the major or minor code.
     var ax = 'axGroupRltCode_Input.ashx', curCtp = 'u', curMajor = '', isNew = true;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function prm(name, search) { var m = new RegExp('[?&]' + name + '=([^&]*)').exec(search); return m ? decodeURIComponent(m[1]) : ''; }
-
     // a list (majors for ctp=u, minors otherwise), one code as JSON, or an error message
     function takeAnswer(text, ctp) {
       if (/^\s*</.test(text)) { gEi(ctp == 'u' ? 'dvMajors' : 'dvMinors').innerHTML = text; hookMajors(); showMsg(''); return true; }
@@ -21,7 +18,7 @@
     }
 
     function selMajor(a) {
-      curMajor = prm('uc', a.search);
+      curMajor = arg(a.search.substring(1), 'uc');
       gEi('sp_major').innerHTML = a.innerHTML;
       axRequest(ax, 'ctp=l&uc=' + encodeURIComponent(curMajor), function (t) { takeAnswer(t, 'l'); });
       curCtp = 'u';

@@ -10,7 +10,6 @@
     // them with the checked codes (codes = major;minor^...).
     var ax = 'axGroupRlt_Code_Assign.ashx', curSplit = null;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
     function codeBoxes() { return gEi('dv_codes').getElementsByTagName('input'); }
 
     function selSplit(a) {

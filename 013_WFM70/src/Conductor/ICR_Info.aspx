@@ -9,10 +9,6 @@
     // form; Save (tp=u) stores it and answers the stored values as JSON, which go back into the list item; else a message.
     var curKey = '', curNode = '', curItem = null;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function arg(s, k) { var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s); return m ? decodeURIComponent(m[2]) : ''; }
-    function enc(id) { return encodeURIComponent(gEi(id).value); }
-
     function selKey(a) {
       var s = a.search.substring(1);
       curItem = a;

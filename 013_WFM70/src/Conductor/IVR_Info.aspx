@@ -10,8 +10,6 @@
     // a service link fills the form (q); Save adds (i) or updates (u), Delete removes (d).
     var curSplit = '', curList = null, curId = '';
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     // a list answer (a grid or <div class="noList">), one service as JSON, or an error message
     function takeAnswer(text) {
       if (/^\s*</.test(text)) { if (curList) curList.innerHTML = text; showMsg(''); return true; }

@@ -10,9 +10,6 @@
     // ports" ticked, Save and Delete apply to the ticked ports of the type (mu, md, lst = node_number;...).
     var curPtp = '', curNode = '', curNum = '', isNew = true;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function arg(s, k) { var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s); return m ? decodeURIComponent(m[2]) : ''; }
-    function enc(id) { return encodeURIComponent(gEi(id).value); }
     function nodeData(ptp) { var h = gEi('hd_' + ptp); return h ? h.nextSibling : null; }
 
     // a list answer (the port table or <div class="noList">), one port as JSON, or an error message

@@ -9,8 +9,6 @@
     // (tp=s); an ID link fills the form (q); Save adds (i) or updates (u), Delete (d), Reset (p).
     var curType = 'c', curList = null, isNew = true;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     function takeAnswer(text) {
       if (/^\s*</.test(text)) { if (curList) curList.innerHTML = text; showMsg(''); return true; }
       if (/^\s*\{/.test(text)) { fillForm(JSON.parse(text)); showMsg(''); return true; }

@@ -8,7 +8,6 @@
   <script type="text/javascript">
     // A split of the tree lists its agents from axMsg_Send (each row's id "agent:tel:ip"); Send hands the message
     // to the checked agents (tp=q: an MSG packet to each agent's port) and shows each one's result.
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
 
     function selSplit(a) {
       gEi('sp_split').innerHTML = a.title;

@@ -11,8 +11,6 @@
     // its wrap-up time opens dv_wuptime (tp=WTM). Each answer brings the agent's status back as JSON.
     var curSplit = null;
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-
     function selSplit(a) {
       curSplit = a.search.substring(1);
       gEi('sp_split').innerHTML = a.title;

@@ -12,10 +12,6 @@
     var pages = { area: 'axArea_Info.aspx', group: 'axPGID_Info.aspx', split: 'axSGID_Info.aspx' };
     var lists = { area: 'dvAreas', group: 'dvGroups', split: 'dvSplits' };
 
-    function showMsg(text) { gEi('dvMsg').innerHTML = ''; gEi('dvMsg').appendChild(document.createTextNode(text)); }
-    function arg(s, k) { var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s); return m ? decodeURIComponent(m[2]) : ''; }
-    function enc(id) { return encodeURIComponent(gEi(id).value); }
-
     function setKind(kind, isNew) {
       cur.kind = kind; cur.isNew = isNew;
       gEi('sp_kind').innerHTML = (isNew ? 'New ' : '') + { area: 'division', group: 'group', split: 'split' }[kind];

@@ -11,33 +11,31 @@
     // routing (q); Save stores it (u, answering the split's row as JSON), Delete removes it (d, answering the list).
     var curSvc = '', curSplit = '';
 
-    function showMsg(id, text) { gEi(id).innerHTML = ''; gEi(id).appendChild(document.createTextNode(text)); }
-    function arg(s, k) { var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s); return m ? decodeURIComponent(m[2]) : ''; }
-    function enc(id) { return encodeURIComponent(gEi(id).value); }
+    function showIn(id, text) { gEi(id).innerHTML = ''; gEi(id).appendChild(document.createTextNode(text)); }
 
     function selSvc(a) {
       curSvc = arg(a.search.substring(1), 'svc');
-      showMsg('sp_OptTitle', a.innerHTML.replace(/&amp;/g, '&') + ' (' + curSvc + ')');
+      showIn('sp_OptTitle', a.innerHTML.replace(/&amp;/g, '&') + ' (' + curSvc + ')');
       return false;
     }
 
     function cSave() {
       if (!curSvc) { alert(NOT_ENTER_EF); return; }
       if (gEi('tb_sdt').value > gEi('tb_edt').value && gEi('tb_edt').value != '') { alert(INVALID_TERM_SET); return; }
-      showMsg('dvMsg', 'Date routing is not stored by this site.');
+      showMsg('Date routing is not stored by this site.');
     }
 
-    function cRemove() { showMsg('dvMsg', 'Date routing is not stored by this site.'); }
+    function cRemove() { showMsg('Date routing is not stored by this site.'); }
 
     function sbAnswer(text) {
       if (/^\s*</.test(text)) { gEi('dvSkill').innerHTML = text; return true; }
       if (/^\s*\{/.test(text)) {
         var r = JSON.parse(text);
-        if (r.gname != null) { showMsg('dvSbMsg', r.gname + ': ' + (r.lvls || '-') + ' ' + r.stime); sbList(); }
+        if (r.gname != null) { showIn('dvSbMsg', r.gname + ': ' + (r.lvls || '-') + ' ' + r.stime); sbList(); }
         else { gEi('chk_sbuse').checked = r.use == 'Y'; gEi('tb_sbmin').value = r.min; gEi('tb_sbmax').value = r.max; gEi('tb_sbtime').value = r.stime; }
         return true;
       }
-      showMsg('dvSbMsg', text);
+      showIn('dvSbMsg', text);
       return false;
     }
 

@@ -5,6 +5,23 @@ function gEi(id) {
   return document.getElementById(id);
 }
 
+// Shows text (not markup) in the page's message box dvMsg.
+function showMsg(text) {
+  gEi('dvMsg').innerHTML = '';
+  gEi('dvMsg').appendChild(document.createTextNode(text));
+}
+
+// The value of the box of the given id, urlencoded for a request.
+function enc(id) {
+  return encodeURIComponent(gEi(id).value);
+}
+
+// The value of key k in the query string s (without '?'), decoded; '' when absent.
+function arg(s, k) {
+  var m = new RegExp('(^|&)' + k + '=([^&]*)').exec(s);
+  return m ? decodeURIComponent(m[2]) : '';
+}
+
 // Sends a request to an ax* page of the site (ws=ajax) and hands the answer text to callback.
 // The site answers a lost session or an unhandled error with "location.href = '...'"
 // (ConBasePage, ErrLogModule, MyDbException); that answer is followed instead.
