@@ -12,7 +12,7 @@
     var curSplit = null, curGid = '';
 
     function listParams() {
-      return 'ctp=abd&' + curSplit + '&sdt=' + ymd('td_sdate') + '&edt=' + ymd('td_edate') + '&sts=' + encodeURIComponent(gEi('ddl_sts').value) + '&thv=' + encodeURIComponent(gEi('tb_thv').value);
+      return 'ctp=abd&' + curSplit + '&sdt=' + ymd('td_sdate') + '&edt=' + ymd('td_edate') + '&sts=' + enc('ddl_sts') + '&thv=' + enc('tb_thv');
     }
 
     function takeList(text) {
@@ -51,7 +51,7 @@
       var calls = checked('dvList', false), agents = checked('dvAgents', true);
       if (calls.length == 0 || agents.length == 0) { alert(NOT_ENTER_EF); return; }
       axRequest('axCallBack.aspx', 'tp=q&' + listParams() + '&id=' + encodeURIComponent(JSON.stringify(calls)) +
-        '&agt=' + encodeURIComponent(JSON.stringify(agents)) + '&wbt=' + encodeURIComponent(gEi('hd_wbt').value), takeList);
+        '&agt=' + encodeURIComponent(JSON.stringify(agents)) + '&wbt=' + enc('hd_wbt'), takeList);
     }
 
     function cDelete() {

@@ -45,7 +45,7 @@
     function cBlend() {
       var agents = checkedAgents();
       if (agents.length == 0 || gEi('hdn_selgroup').value == '') { alert(NOT_ENTER_EF); return; }
-      axRequest('axAdmin_Blending.aspx', 'tp=q&lst=' + encodeURIComponent(agents.join(';')) + '&bds=' + encodeURIComponent(gEi('hdn_selgroup').value),
+      axRequest('axAdmin_Blending.aspx', 'tp=q&lst=' + encodeURIComponent(agents.join(';')) + '&bds=' + enc('hdn_selgroup'),
         function (text) { showMsg(text); gEi('dvGroup').style.display = 'none'; cQuery(); });
     }
 

@@ -53,10 +53,10 @@
     }
 
     function formParams() {
-      return 'id=' + encodeURIComponent(gEi('tb_id').value) + '&name=' + encodeURIComponent(gEi('tb_name').value) +
-        '&desc=' + encodeURIComponent(gEi('tb_desc').value) + '&slvl=' + encodeURIComponent(gEi('ddl_slvl').value) +
+      return 'id=' + enc('tb_id') + '&name=' + enc('tb_name') +
+        '&desc=' + enc('tb_desc') + '&slvl=' + enc('ddl_slvl') +
         '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') + '&hndv=' + (gEi('chk_hndv').checked ? 'Y' : 'N') +
-        '&noans=' + encodeURIComponent(gEi('ddl_noans').value) + '&gid=' + encodeURIComponent(gEi('hd_gid').value);
+        '&noans=' + enc('ddl_noans') + '&gid=' + enc('hd_gid');
     }
 
     function cSave() {
@@ -73,7 +73,7 @@
 
     function cReset() {
       if (isNew || !confirm(PWR_CONFIRM)) return;
-      axRequest('axAgent_Info.aspx', 'tp=p&id=' + encodeURIComponent(gEi('tb_id').value), function (text) { showMsg(text); });
+      axRequest('axAgent_Info.aspx', 'tp=p&id=' + enc('tb_id'), function (text) { showMsg(text); });
     }
 
     window.onload = function () {

@@ -11,7 +11,7 @@
 
     function goI(search) {
       show('dvProc', ''); show('dvQueue', '');
-      axRequest('axCall_Trace.aspx', search.substring(1) + '&id=' + encodeURIComponent(gEi('tb_id').value) +
+      axRequest('axCall_Trace.aspx', search.substring(1) + '&id=' + enc('tb_id') +
         '&sdt=' + ymd('tb_sdt') + '&edt=' + ymd('tb_edt'), function (text) { show('dvInit', text); });
     }
 

@@ -25,8 +25,8 @@
 
     function cSave() {
       if (!curLevel) { alert(NOT_SEL_ITEM); return; }
-      axRequest('axLevels.aspx', 'tp=u&' + curLevel + '&name=' + encodeURIComponent(gEi('tb_name').value) +
-        '&desc=' + encodeURIComponent(gEi('tb_desc').value), fillForm);
+      axRequest('axLevels.aspx', 'tp=u&' + curLevel + '&name=' + enc('tb_name') +
+        '&desc=' + enc('tb_desc'), fillForm);
     }
 
     window.onload = function () {

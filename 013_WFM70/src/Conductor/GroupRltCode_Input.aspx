@@ -51,7 +51,7 @@
 
     function formParams() {
       var id = gEi('tb_id').value;
-      return 'ctp=' + curCtp + '&id=' + encodeURIComponent(id) + '&name=' + encodeURIComponent(gEi('tb_name').value) +
+      return 'ctp=' + curCtp + '&id=' + encodeURIComponent(id) + '&name=' + enc('tb_name') +
         '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') + '&uc=' + encodeURIComponent(curCtp == 'u' ? id : curMajor) +
         '&lc=' + encodeURIComponent(curCtp == 'u' ? '' : id);
     }

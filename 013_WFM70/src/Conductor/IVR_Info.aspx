@@ -47,9 +47,9 @@
 
     function cSave() {
       if (gEi('tb_name').value == '' || gEi('hd_gid').value == '') { alert(NOT_ENTER_EF); return; }
-      var p = 'tp=' + (curId ? 'u' : 'i') + '&id=' + encodeURIComponent(curId) + '&name=' + encodeURIComponent(gEi('tb_name').value) +
-        '&desc=' + encodeURIComponent(gEi('tb_desc').value) + '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') +
-        '&gid=' + encodeURIComponent(gEi('hd_gid').value);
+      var p = 'tp=' + (curId ? 'u' : 'i') + '&id=' + encodeURIComponent(curId) + '&name=' + enc('tb_name') +
+        '&desc=' + enc('tb_desc') + '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') +
+        '&gid=' + enc('hd_gid');
       axRequest('axIVR_Info.aspx', p, function (text) { if (takeAnswer(text) && !curId) cNew(); });
     }
 

@@ -51,11 +51,11 @@
     function cSave() {
       if (gEi('tb_id').value == '' || gEi('tb_name').value == '') { alert(NOT_ENTER_EF); return; }
       if (gEi('tb_psw').value != gEi('tb_repass').value) { alert(NOT_EQL_PW); return; }
-      var p = 'tp=' + (isNew ? 'i' : 'u') + '&stp=' + curType + '&id=' + encodeURIComponent(gEi('tb_id').value) +
-        '&name=' + encodeURIComponent(gEi('tb_name').value) + '&desc=' + encodeURIComponent(gEi('tb_desc').value) +
-        '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') + '&lvl=' + encodeURIComponent(gEi('ddl_lvl').value) +
+      var p = 'tp=' + (isNew ? 'i' : 'u') + '&stp=' + curType + '&id=' + enc('tb_id') +
+        '&name=' + enc('tb_name') + '&desc=' + enc('tb_desc') +
+        '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') + '&lvl=' + enc('ddl_lvl') +
         '&adel=' + (gEi('chk_adel').checked ? 'Y' : 'N') + '&cdel=' + (gEi('chk_cdel').checked ? 'Y' : 'N');
-      if (gEi('hd_chg').value == '1') p += '&psw=' + encodeURIComponent(gEi('tb_psw').value);
+      if (gEi('hd_chg').value == '1') p += '&psw=' + enc('tb_psw');
       axRequest('axManager_Info.aspx', p, function (text) {
         if (takeAnswer(text) && isNew) { isNew = false; gEi('tb_id').readOnly = true; }
       });
@@ -63,13 +63,13 @@
 
     function cRemove() {
       if (isNew || !confirm(DEL_CONFIRM)) return;
-      axRequest('axManager_Info.aspx', 'tp=d&stp=' + curType + '&id=' + encodeURIComponent(gEi('tb_id').value),
+      axRequest('axManager_Info.aspx', 'tp=d&stp=' + curType + '&id=' + enc('tb_id'),
         function (text) { if (takeAnswer(text)) cNew(); });
     }
 
     function cReset() {
       if (isNew || !confirm(PWR_CONFIRM)) return;
-      axRequest('axManager_Info.aspx', 'tp=p&stp=' + curType + '&id=' + encodeURIComponent(gEi('tb_id').value),
+      axRequest('axManager_Info.aspx', 'tp=p&stp=' + curType + '&id=' + enc('tb_id'),
         function (text) { showMsg(text); });
     }
 

@@ -19,8 +19,8 @@
       var rows = [], boxes = gEi('dvList').getElementsByTagName('input');
       for (var i = 0; i < boxes.length; i++) if (boxes[i].checked) rows.push(boxes[i].parentNode.parentNode.id);
       if (rows.length == 0 || gEi('Edt_Msg').value == '') { alert(NOT_ENTER_EF); return; }
-      axRequest('axMsg_Send.aspx', 'tp=q&lst=' + encodeURIComponent(rows.join(';')) + '&wbt=' + encodeURIComponent(gEi('hd_wbt').value) +
-        '&msg=' + encodeURIComponent(gEi('Edt_Msg').value), function (text) {
+      axRequest('axMsg_Send.aspx', 'tp=q&lst=' + encodeURIComponent(rows.join(';')) + '&wbt=' + enc('hd_wbt') +
+        '&msg=' + enc('Edt_Msg'), function (text) {
           if (!/^\s*\{/.test(text)) { showMsg(text); return; }
           var agents = JSON.parse(text).agent;
           for (var i = 0; i < agents.length; i++) {

@@ -58,7 +58,7 @@
       } else if (type == 'STS') {
         axRequest('axPclessAgentCtl.aspx', 'tp=STS&stp=' + encodeURIComponent(state) + '&id=' + encodeURIComponent(aid), function (t) { takeAgent(aid, t); });
       } else {
-        axRequest('axPclessAgentCtl.aspx', 'tp=WTM&pm=' + encodeURIComponent(gEi('tb_wuptime').value) + '&id=' + encodeURIComponent(aid), function (t) { takeAgent(aid, t); });
+        axRequest('axPclessAgentCtl.aspx', 'tp=WTM&pm=' + enc('tb_wuptime') + '&id=' + encodeURIComponent(aid), function (t) { takeAgent(aid, t); });
       }
     }
 

@@ -52,11 +52,11 @@
     }
 
     function formParams() {
-      return 'id=' + encodeURIComponent(gEi('tb_id').value) + '&name=' + encodeURIComponent(gEi('tb_name').value) +
-        '&desc=' + encodeURIComponent(gEi('tb_desc').value) + '&phno=' + encodeURIComponent(gEi('ddl_phno').value) +
-        '&skill=' + encodeURIComponent(gEi('ddl_skill').value) + '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') +
-        '&hndv=' + (gEi('chk_hndv').checked ? 'Y' : 'N') + '&noans=' + encodeURIComponent(gEi('ddl_noans').value) +
-        '&gid=' + encodeURIComponent(gEi('hd_gid').value);
+      return 'id=' + enc('tb_id') + '&name=' + enc('tb_name') +
+        '&desc=' + enc('tb_desc') + '&phno=' + enc('ddl_phno') +
+        '&skill=' + enc('ddl_skill') + '&use=' + (gEi('chk_use').checked ? 'Y' : 'N') +
+        '&hndv=' + (gEi('chk_hndv').checked ? 'Y' : 'N') + '&noans=' + enc('ddl_noans') +
+        '&gid=' + enc('hd_gid');
     }
 
     function cSave() {
