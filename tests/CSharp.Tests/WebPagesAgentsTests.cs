@@ -172,8 +172,9 @@ public class WebPagesAgentsTests : IDisposable
 		db.Later("UPDATE SMC_AGENT_SECULEVEL SET LEVEL_007 = @p0 WHERE FUNC_CODE = '004'", old);
 
 		Assert.Equal("{\"result\":\"Y\"}", site.Ax("Conductor/axConEnv_SecuLevel.aspx", "lvl=004_7&cmd=E"));
-		Assert.Contains("<td align=\"left\" style=\"padding-left: 4px\">Wrap-up Auto End</td>", site.Send("Conductor/ConEnv_SecuLevel.aspx", null));
-		Assert.Contains("<a href=\"#pnPop\" id=\"004_7\">Y</a>", site.Send("Conductor/ConEnv_SecuLevel.aspx", null));
+		string page = site.Send("Conductor/ConEnv_SecuLevel.aspx", null);
+		Assert.Contains("<td align=\"left\" style=\"padding-left: 4px\">Wrap-up Auto End</td>", page);
+		Assert.Contains("<a href=\"#pnPop\" id=\"004_7\">Y</a>", page);
 		Assert.Equal("{\"result\":\"N\"}", site.Ax("Conductor/axConEnv_SecuLevel.aspx", "lvl=004_7&cmd=D"));
 		Assert.Contains("<a href=\"#pnPop\" id=\"004_7\">N</a>", site.Send("Conductor/ConEnv_SecuLevel.aspx", null));
 
