@@ -58,10 +58,10 @@ public class WebPagesSetupTests : IDisposable
 		// One AJAX call: the fields are name, value, name, value, ...
 		public string Ax(string page, params string[] fields)
 		{
-			StringBuilder form = new StringBuilder("ws=ajax");
+			StringBuilder form = new StringBuilder();
 			for (int i = 0; i + 1 < fields.Length; i += 2)
-				form.Append('&').Append(fields[i]).Append('=').Append(HttpUtility.UrlEncode(fields[i + 1]));
-			return NoError(site.Request("Conductor/" + page, form.ToString()));
+				form.Append(i == 0 ? "" : "&").Append(fields[i]).Append('=').Append(HttpUtility.UrlEncode(fields[i + 1]));
+			return site.Ax("Conductor/" + page, form.ToString());
 		}
 
 		static string NoError(string text)
