@@ -50,11 +50,6 @@ Public Class dlgAgtRename
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
-        ' A blank name is refused and the dialog stays open.
-        If Trim(txtName.Text) = "" Then
-            MsgBox("Short name cannot be blank!", MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
         DialogResult = DialogResult.OK
         ' An unchanged name writes nothing back.
         If strOld <> txtName.Text Then
@@ -65,8 +60,6 @@ Public Class dlgAgtRename
             For intCounter As Integer = 0 To CType(CType(Owner, frmAgtWallboard).Owner, frmACDAgent).sttAgtStats.Length - 1
                 If strOld = CType(CType(Owner, frmAgtWallboard).Owner, frmACDAgent).sttAgtStats(intCounter).ShortName Then
                     CType(CType(Owner, frmAgtWallboard).Owner, frmACDAgent).sttAgtStats(intCounter).ShortName = txtName.Text
-                    ' Kept by item number, which loadStats reads back.
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Agt Stat\Short Names", CStr(CType(CType(Owner, frmAgtWallboard).Owner, frmACDAgent).sttAgtStats(intCounter).nItemIndex), txtName.Text)
                     Exit For
                 End If
             Next

@@ -22,11 +22,6 @@ Public Class dlgRename
 
     'Set Short Name
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' A blank name is refused and the dialog stays open.
-        If Trim(txtName.Text) = "" Then
-            MsgBox("Short name cannot be blank!", MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
         ' OK is returned whether or not the name changed.
         Me.DialogResult = Windows.Forms.DialogResult.OK
         ' An unchanged name skips both the label and the list update.
@@ -42,8 +37,6 @@ Public Class dlgRename
             For i = 0 To CType(CType(Me.Owner, frmWallboard).Owner, frmACDAgent).sttStatistics.Length - 1
                 If strOld = CType(CType(Me.Owner, frmWallboard).Owner, frmACDAgent).sttStatistics(i).ShortName Then
                     CType(CType(Me.Owner, frmWallboard).Owner, frmACDAgent).sttStatistics(i).ShortName = txtName.Text
-                    ' Kept by item number, which loadStats reads back.
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Wallboard List\Short Names", CStr(CType(CType(Me.Owner, frmWallboard).Owner, frmACDAgent).sttStatistics(i).nItemIndex), txtName.Text)
                     Exit For
                 End If
             Next

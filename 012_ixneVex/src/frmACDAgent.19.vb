@@ -219,8 +219,6 @@ Partial Friend Class frmACDAgent
             ' matching their labels.
             For nCount = 0 To 28
                 sttStatistics(nCount) = New AlroLioStat(blnUseds(nCount), lblStats(nCount), strTypes(nCount), strNames(nCount), nItems(nCount))
-                ' A short name set with dlgRename replaces the default one.
-                sttStatistics(nCount).ShortName = If(CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Wallboard List\Short Names", CStr(nItems(nCount)), Nothing)), strTypes(nCount))
             Next
         Catch ex As Exception
             If bLoggedIn Then
@@ -324,8 +322,6 @@ Partial Friend Class frmACDAgent
             For nAgtCount = 0 To 16
                 blnUseds(nAgtCount) = False
                 sttAgtStats(nAgtCount) = New AlroLioAgentStat(blnUseds(nAgtCount), lblStats(nAgtCount), strTypes(nAgtCount), strNames(nAgtCount), nItems(nAgtCount))
-                ' A short name set with dlgAgtRename replaces the default one.
-                sttAgtStats(nAgtCount).ShortName = If(CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Agt Stat\Short Names", CStr(nItems(nAgtCount)), Nothing)), strTypes(nAgtCount))
                 ' The initial display value depends on the statistic's Type: TIME starts as
                 ' "00:00:00", and every other kind starts as "0".
                 Select Case sttAgtStats(nAgtCount).Type
