@@ -21,11 +21,6 @@ Partial Friend Class frmACDAgent
                 AxSCall1.CallIndex = 0
                 If Trim(strDevice) <> "" Then
                     If nCallType = 1 Then
-                        ' As in MakeCallAbdCbk, a number longer than an extension goes through TAPI
-                        ' address translation.
-                        If Trim(strDevice).Length > 4 Then
-                            strDevice = tapi.AddressTranslate(Trim(strDevice))
-                        End If
                         AxSCall1.Device = Trim(strDevice)
                         retval = AxSCall1.CtiMakeCall()
                         If ShowLastErrorMsg(objRes.LoadString(102), "frmACDAgent::MakeCall", False, True, True, True, True) Then

@@ -62,7 +62,7 @@ Public Class CallTests
         End Using
     End Sub
 
-    <Fact> Public Sub DialledNumberIsTranslatedAndRedialled()
+    <Fact> Public Sub DialledNumberIsDialledAndRedialled()
         Dim closer As New BoxAnswerer()
         Using frm As frmACDAgent = NewAgentWindow()
             LogInReady(frm)
@@ -83,16 +83,15 @@ Public Class CallTests
             Assert.True(dlg.Visible)
             Assert.Equal(0, modCommon.CallInfoList.Count)
 
-            ' 02 is the area code of the dialing location: the number is dialled without it.
             dlg.txtNumber.Text = "021234567"
             Click(dlg.btnSave)
-            Assert.True(WaitFor(Function() CallsShown() = "B 1234567;"))
+            Assert.True(WaitFor(Function() CallsShown() = "B 021234567;"))
             Assert.Equal("021234567", frm.strLastDialed)
 
             frm.tbtRelease.PerformClick()
             Assert.True(WaitFor(Function() modCommon.CallInfoList.Count = 0))
             frm.mnuRedial.PerformClick()
-            Assert.True(WaitFor(Function() CallsShown() = "B 1234567;"))
+            Assert.True(WaitFor(Function() CallsShown() = "B 021234567;"))
             closer.Stop()
         End Using
     End Sub
