@@ -33,7 +33,7 @@ Partial Public Class ImageButton
     Public Overrides Property Text() As String
         Get
             ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
-            Return If(_Text, "")
+            Return IIf(_Text Is Nothing, "", _Text)
         End Get
         Set(ByVal Value As String)
             _Text = Value

@@ -9,7 +9,7 @@ Partial Public Class MarqueeLabel
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Visible)> Public Overrides Property Text() As String
         Get
             ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
-            Return If(Me._Text, "")
+            Return IIf(Me._Text Is Nothing, "", Me._Text)
         End Get
         Set(ByVal Value As String)
             Me._Text = Value

@@ -21,7 +21,7 @@ Imports System.ComponentModel
     <Browsable(True), Description("Sets button text."), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)> Public Overrides Property Text() As String
         Get
             ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
-            Return If(_Text, "")
+            Return IIf(_Text Is Nothing, "", _Text)
         End Get
         Set(ByVal Value As String)
             ' The text is kept here and also copied to lblSplit, which is what actually shows it.

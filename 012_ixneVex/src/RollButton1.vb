@@ -34,7 +34,7 @@ Public Class RollButton1
         End Set
         Get
             ' Nothing reads as "": the window is created with this text, and Mono takes no Nothing there.
-            Return If(_Text, "")
+            Return IIf(_Text Is Nothing, "", _Text)
         End Get
     End Property
 
