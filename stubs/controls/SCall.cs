@@ -49,7 +49,7 @@ namespace ControlStandIns
 
         internal class Agent
         {
-            public string ID, Password, Extension, Name, Permissions;
+            public string ID, Password, Extension, Name, Permissions, Flags;
             public char State;          // the state reported for an agent not logged in here
             public List<string[]> Splits = new List<string[]>();   // code, skill, priority
         }
@@ -357,7 +357,7 @@ namespace ControlStandIns
             StringBuilder s = new StringBuilder();
             s.Append(Pad(me.ID, 12)).Append(Pad(me.Name, 32)).Append(AgentState()).Append(Pad(myDevice, 12))
                 .Append(loginTime.ToString("yyyyMMddHHmmss")).Append('1').Append(Pad(me.Permissions, 32))
-                .Append(nadOption).Append("Y  ").Append(Math.Min(joined.Count, 9));
+                .Append(nadOption).Append(Pad(me.Flags, 3)).Append(Math.Min(joined.Count, 9));
             foreach (KeyValuePair<string, string[]> split in joined.Take(9))
             {
                 s.Append(Setting("Center")).Append(split.Key).Append(split.Value[0]).Append(split.Value[1]).Append(HasResultCodes(split.Key) ? 'Y' : 'N');
@@ -1204,8 +1204,8 @@ namespace ControlStandIns
             {
                 string[] f = line.Value.Split(',');
                 Agent agent = new Agent { ID = line.Key, Password = f[0].Trim(), Extension = f[1].Trim(), Name = f[2].Trim(),
-                    Permissions = f[3].Trim(), State = f[4].Trim()[0] };
-                foreach (string split in f[5].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries))
+                    Permissions = f[3].Trim(), Flags = f[4].Trim(), State = f[5].Trim()[0] };
+                foreach (string split in f[6].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries))
                 {
                     agent.Splits.Add(split.Split(':'));
                 }

@@ -113,4 +113,31 @@ Public Class CallTests
         End Using
     End Sub
 
+    <Fact> Public Sub CallIsRecordedOnlyByAnAgentWithTheIvrFlag()
+        Dim closer As New BoxAnswerer()
+        ' Agent 1001's info carries the IVR flag I: the connected call may be recorded, once.
+        Using frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
+            frm.nCallType = 1
+            frm.MakeCall("2002")
+            Assert.True(WaitFor(Function() CallsShown() = "B 2002;"))
+            Assert.True(frm.tbtCallRec.Enabled)
+            frm.tbtCallRec.PerformClick()
+            Assert.True(WaitFor(Function() closer.Shown = 1))
+            Assert.Equal("Call recording started.", closer.Texts(0))
+            Assert.False(frm.tbtCallRec.Enabled)
+        End Using
+        ' Agent 1002's carries none.
+        Using frm As frmACDAgent = NewAgentWindow()
+            LogIn(frm, "1002", "2002", "1234")
+            Assert.True(WaitFor(Function() frm.bLoggedIn))
+            frm.nCallType = 1
+            frm.MakeCall("2003")
+            Assert.True(WaitFor(Function() CallsShown() = "B 2003;"))
+            Assert.False(frm.tbtCallRec.Enabled)
+        End Using
+        closer.Stop()
+        Assert.Equal(1, closer.Shown)
+    End Sub
+
 End Class
