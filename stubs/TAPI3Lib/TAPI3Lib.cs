@@ -1,10 +1,10 @@
 // Stand-in for TAPI3Lib, the Windows Telephony API 3 COM library (tapi3.dll), which this machine lacks.
 // Only the types and members the agent desktop (012_ixneVex/src/modTAPI.vb) calls: TAPIClass.Initialize and
-// Addresses, ITCollection, ITAddress, ITMediaSupport.QueryMediaType, ITAddressTranslation.Locations and
-// TranslateAddress, ITLocationInfo, ITAddressTranslationInfo.DialableString.
+// Addresses, ITCollection.Count and Item, ITAddress, ITMediaSupport.QueryMediaType, ITAddressTranslation.Locations
+// and TranslateAddress, ITLocationInfo.CountryCode and CityCode, ITAddressTranslationInfo.DialableString.
 // The machine has one line address that carries audio. Dialing locations are read, as Windows keeps them, from
 // the registry key Software\Microsoft\Windows\CurrentVersion\Telephony\Locations (HKLM, else HKCU; under Mono
-// its own registry): one subkey per location with the values Name, Country, AreaCode, OutsideAccess,
+// its own registry): one subkey per location with the values Country, AreaCode, OutsideAccess,
 // LongDistanceAccess, TrunkPrefix, InternationalPrefix, Flags (bit 1: tone dialing). With no location stored, one
 // default location stands (country 82, area code 02, trunk prefix 0, international prefix 001, no access codes,
 // tone dialing). A dialable string starts with the dial mode, T (tone) or P (pulse), as TAPI gives it.
@@ -23,32 +23,22 @@ namespace TAPI3Lib
 
     public interface ITAddress
     {
-        string AddressName { get; }
     }
 
     public interface ITMediaSupport
     {
-        int MediaTypes { get; }
         bool QueryMediaType(int lMediaType);
     }
 
     public interface ITLocationInfo
     {
-        int PermanentLocationID { get; }
         int CountryCode { get; }
         string CityCode { get; }
-        string LocationName { get; }
-        string LocalAccessCode { get; }
-        string LongDistanceAccessCode { get; }
     }
 
     public interface ITAddressTranslationInfo
     {
         string DialableString { get; }
-        string DisplayableString { get; }
-        int CurrentCountryCode { get; }
-        int DestinationCountryCode { get; }
-        int TranslationResults { get; }
     }
 
     public interface ITAddressTranslation
@@ -60,7 +50,6 @@ namespace TAPI3Lib
     public interface ITTAPI
     {
         void Initialize();
-        void Shutdown();
         ITCollection Addresses { get; }
     }
 
@@ -76,13 +65,8 @@ namespace TAPI3Lib
         public virtual void Initialize()
         {
             List<object> list = new List<object>();
-            list.Add(new Address("Line 1", TAPIMEDIATYPE_AUDIO));
+            list.Add(new Address(TAPIMEDIATYPE_AUDIO));
             addresses = new Collection(list);
-        }
-
-        public virtual void Shutdown()
-        {
-            addresses = null;
         }
 
         public virtual ITCollection Addresses
@@ -118,17 +102,12 @@ namespace TAPI3Lib
         public const int LINETRANSLATEOPTION_FORCELOCAL = 0x4;
         public const int LINETRANSLATEOPTION_FORCELD = 0x8;
         private const string LocationsKey = @"Software\Microsoft\Windows\CurrentVersion\Telephony\Locations";
-        private readonly string name;
         private readonly int mediaTypes;
 
-        public Address(string name, int mediaTypes)
+        public Address(int mediaTypes)
         {
-            this.name = name;
             this.mediaTypes = mediaTypes;
         }
-
-        public string AddressName { get { return name; } }
-        public int MediaTypes { get { return mediaTypes; } }
 
         public bool QueryMediaType(int lMediaType)
         {
@@ -152,15 +131,12 @@ namespace TAPI3Lib
                 {
                     string[] names = key.GetSubKeyNames();
                     Array.Sort(names, StringComparer.OrdinalIgnoreCase);
-                    int id = 0;
                     foreach (string sub in names)
                     {
                         using (RegistryKey loc = key.OpenSubKey(sub))
                         {
                             if (loc == null) continue;
-                            id++;
-                            list.Add(new LocationInfo(id,
-                                Convert.ToString(loc.GetValue("Name", sub)),
+                            list.Add(new LocationInfo(
                                 Convert.ToInt32(loc.GetValue("Country", 0)),
                                 Convert.ToString(loc.GetValue("AreaCode", "")),
                                 Convert.ToString(loc.GetValue("OutsideAccess", "")),
@@ -173,7 +149,7 @@ namespace TAPI3Lib
                 }
                 if (list.Count > 0) return list;
             }
-            list.Add(new LocationInfo(1, "My Location", 82, "02", "", "", "0", "001", true));
+            list.Add(new LocationInfo(82, "02", "", "", "0", "001", true));
             return list;
         }
 
@@ -187,7 +163,7 @@ namespace TAPI3Lib
             LocationInfo loc = (LocationInfo)ReadLocations()[0];
             string s = pAddressToTranslate.Trim();
             if (!s.StartsWith("+"))
-                return new TranslationInfo(loc.DialMode + Digits(s), s, loc.CountryCode, loc.CountryCode, 0);
+                return new TranslationInfo(loc.DialMode + Digits(s));
 
             int open = s.IndexOf('('), close = s.IndexOf(')');
             string country, area, number;
@@ -208,24 +184,20 @@ namespace TAPI3Lib
                 ? loc.CityCode.Substring(loc.TrunkPrefix.Length) : loc.CityCode;
 
             string dial;
-            int results;
             if (destCountry != loc.CountryCode)
             {
                 dial = LdAccess(loc) + loc.InternationalPrefix + country + area + number;
-                results = 0x2; // LINETRANSLATERESULT_INTERNATIONAL
             }
             else if (area == myArea && (lTranslateOptions & LINETRANSLATEOPTION_FORCELD) == 0
                      || (lTranslateOptions & LINETRANSLATEOPTION_FORCELOCAL) != 0)
             {
                 dial = loc.LocalAccessCode + number;
-                results = 0x10; // LINETRANSLATERESULT_LOCAL
             }
             else
             {
                 dial = LdAccess(loc) + loc.TrunkPrefix + area + number;
-                results = 0x4; // LINETRANSLATERESULT_LONGDISTANCE
             }
-            return new TranslationInfo(loc.DialMode + dial, s, loc.CountryCode, destCountry, results);
+            return new TranslationInfo(loc.DialMode + dial);
         }
 
         private static string LdAccess(LocationInfo loc)
@@ -244,11 +216,9 @@ namespace TAPI3Lib
 
     internal class LocationInfo : ITLocationInfo
     {
-        public LocationInfo(int id, string name, int country, string area, string local, string ld, string trunk, string intl, bool tone)
+        public LocationInfo(int country, string area, string local, string ld, string trunk, string intl, bool tone)
         {
             DialMode = tone ? "T" : "P";
-            PermanentLocationID = id;
-            LocationName = name;
             CountryCode = country;
             CityCode = area;
             LocalAccessCode = local;
@@ -257,10 +227,8 @@ namespace TAPI3Lib
             InternationalPrefix = intl;
         }
 
-        public int PermanentLocationID { get; private set; }
         public int CountryCode { get; private set; }
         public string CityCode { get; private set; }
-        public string LocationName { get; private set; }
         public string LocalAccessCode { get; private set; }
         public string LongDistanceAccessCode { get; private set; }
         public string TrunkPrefix { get; private set; }
@@ -270,19 +238,11 @@ namespace TAPI3Lib
 
     internal class TranslationInfo : ITAddressTranslationInfo
     {
-        public TranslationInfo(string dialable, string displayable, int current, int dest, int results)
+        public TranslationInfo(string dialable)
         {
             DialableString = dialable;
-            DisplayableString = displayable;
-            CurrentCountryCode = current;
-            DestinationCountryCode = dest;
-            TranslationResults = results;
         }
 
         public string DialableString { get; private set; }
-        public string DisplayableString { get; private set; }
-        public int CurrentCountryCode { get; private set; }
-        public int DestinationCountryCode { get; private set; }
-        public int TranslationResults { get; private set; }
     }
 }

@@ -1,18 +1,19 @@
 // Stand-in for the SCP_WBD ActiveX control (wallboard client, CLSID C23CE03B-...), which the agent
 // desktop hosts through AxSCP_WBD to fetch the wallboard statistics from the CTI server's wallboard
-// port (30001). The server is not rebuilt: this class plays it for the splits of its one agent.
-// It runs the call centre from SCP_WBD.ini beside this assembly (calls offered per hour, talk,
-// wrap-up and patience times, staff of each split; splits, agents and break reasons come from
-// SCall.ini) one second at a time, from [Server] Hours before the control was made and then with
-// the clock: callers queue, agents answer, wrap up and take breaks, callers who wait too long hang
-// up or overflow. The agent's own figures come from the agent logged in through the SCall
-// stand-in of this process: its state is read each time the figures go out, its calls are counted
-// from its MessageArrive events. strReturnValue(row, item) answers, for the items sent with
-// SaveDataProcess, the split in row `row` of the agent's splits (in the order the agent joined
-// them) or the agent's own item; "-1" where there is no value. Every [Server] Interval seconds
-// (and at once after Connect and MGroupCHG) DataReceive is raised; ServerMessage is raised with a
-// text when a caller in one of the agent's splits has waited longer than [Server] Wait Alert
-// seconds. Events are raised on the thread that created the control (its SynchronizationContext).
+// port (30001). The server is not rebuilt: this class plays it for the splits of its one agent,
+// from what the SCall stand-in of this process (the switch) has seen since it was made: per split
+// the ACD calls offered (CALL ... split=), answered and how long each rang, abandoned (hung up while
+// ringing), callback requests (CALLBACK ... split=), and the calls ringing now; the staff of a split
+// are its agents in SCall.ini with the states given there, the agent logged in here with its own
+// state. The agent's own figures: its state is read each time the figures go out, its calls are
+// counted by kind (ACD, non-ACD, transferred in, outgoing) from its MessageArrive events.
+// strReturnValue(row, item) answers, for the items sent with SaveDataProcess, the split in row
+// `row` of the agent's splits (in the order the agent joined them) or the agent's own item; 0 for
+// a figure nothing here feeds (agent requests, transfers, overflow), "-1" for an item it does not
+// know or not sent. Every [Server] Interval seconds of SCP_WBD.ini beside this assembly (and at once
+// after Connect and MGroupCHG) DataReceive is raised; ServerMessage is raised with a text when a
+// call ringing in one of the agent's splits has waited longer than [Server] Wait Alert seconds.
+// Events are raised on the thread that created the control (its SynchronizationContext).
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -42,54 +43,23 @@ namespace ControlStandIns
 
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> settings, switchData;
         private readonly Dictionary<string, SCall.Agent> agents;
-        private readonly Random random;
-        private readonly Dictionary<string, Split> splits = new Dictionary<string, Split>();
         private readonly List<string> rows = new List<string>();
         private readonly Queue<string> messages = new Queue<string>();
-        private readonly Dictionary<string, string> breakReasons = new Dictionary<string, string>();   // label -> reason
+        private readonly HashSet<string> alerted = new HashSet<string>();   // splits whose wait alert went out
         private readonly int port, interval, serviceLevel, waitAlert;
-        private DateTime simulated;
         private Timer timer;
         private bool connected;
         private SCall cti;              // the SCall stand-in the agent is logged in through
         private int ctiCookie;
         private readonly Own own = new Own();
 
-        /// <summary>A split of the call centre: its queue, its staff and what it counted today.</summary>
-        private class Split
-        {
-            public string Code;
-            public double Rate, Talk, Wrap, Patience, BreakShare, CallbackShare, RequestShare, TransferShare, Overflow;
-            public string OverflowTo;
-            public readonly List<Caller> Queue = new List<Caller>();
-            public readonly List<Staff> Agents = new List<Staff>();
-            public int Offered, Answered, Abandoned, Callbacks, Requested, AnsweredTransfer, AbandonedTransfer,
-                OverflowIn, OverflowOut, InService, WaitTotal;
-            public bool Alerted;
-        }
-
-        /// <summary>A caller waiting in a queue: seconds waited, seconds he will wait before hanging up.</summary>
-        private class Caller
-        {
-            public int Wait, Patience;
-        }
-
-        /// <summary>An agent of a split: logged out (Z), available (W), on a call (B), wrap-up (S), break (P).</summary>
-        private class Staff
-        {
-            public string ID;
-            public char State;
-            public int Until;            // seconds left in the call, wrap-up or break; 0 for a break with no end
-            public int Reason;
-            public bool Fixed;           // keeps the state SCall.ini gives (break, logged out)
-        }
-
         /// <summary>The figures of the agent logged in here.</summary>
         private class Own
         {
             public char State = 'Z';
             public int Reason;
-            public bool Ringing, Outgoing, Incoming;
+            public char Ringing, Talking;   // the kind of the call ringing, of the call talked on: A ACD, N non-ACD in, O out; 0 none
+            public bool TransferRinging;
             public int Answered, Unanswered, TransferIn, TransferOut, NonAcdIn, NonAcdOut;
             public int AcdTalk, NonAcdInTalk, NonAcdOutTalk, Idle, WrapTime, BreakTime, Wraps, StateTime;
         }
@@ -104,40 +74,6 @@ namespace ControlStandIns
             interval = Math.Max(1, Number(Setting("Server", "Interval"), 5));
             serviceLevel = Number(Setting("Server", "Service Level"), 20);
             waitAlert = Number(Setting("Server", "Wait Alert"), 60);
-            random = new Random(Number(Setting("Server", "Seed"), 1));
-            foreach (KeyValuePair<string, string> line in SCall.Section(switchData, "Breaks"))
-            {
-                breakReasons[line.Value.Split(',')[0].Trim()] = line.Key;
-            }
-            foreach (KeyValuePair<string, string> line in SCall.Section(settings, "Traffic"))
-            {
-                string[] f = line.Value.Split(',').Select(s => s.Trim()).ToArray();
-                Split split = new Split
-                {
-                    Code = line.Key, Rate = Real(f, 0), Talk = Real(f, 1), Wrap = Real(f, 2), Patience = Real(f, 3),
-                    BreakShare = Real(f, 5) / 100, CallbackShare = Real(f, 6) / 100, RequestShare = Real(f, 7) / 100,
-                    TransferShare = Real(f, 8) / 100, Overflow = Real(f, 9), OverflowTo = f.Length > 10 ? f[10] : ""
-                };
-                for (int i = 0; i < (int)Real(f, 4); i++)
-                {
-                    split.Agents.Add(new Staff { ID = split.Code + "#" + (i + 1), State = 'W' });
-                }
-                splits[split.Code] = split;
-            }
-            foreach (SCall.Agent agent in agents.Values)
-            {
-                foreach (string[] member in agent.Splits)
-                {
-                    Split split;
-                    if (splits.TryGetValue(member[0], out split))
-                    {
-                        split.Agents.Add(new Staff { ID = agent.ID, State = agent.State, Fixed = agent.State != 'W', Reason = agent.State == 'P' ? 1 : 0 });
-                    }
-                }
-            }
-            // the day so far: the centre has been open Hours hours when the control starts
-            simulated = DateTime.Now.AddHours(-Real(new[] { Setting("Server", "Hours") }, 0));
-            Advance();
         }
 
         public virtual int DataCount { get; set; }
@@ -164,7 +100,7 @@ namespace ControlStandIns
                 connected = true;
                 Hook();
                 Rows();
-                timer = new Timer(_ => Post(Tick), null, interval * 1000, interval * 1000);
+                timer = new Timer(_ => Post(Send), null, interval * 1000, interval * 1000);
             }
             Post(Send);
             return 0;
@@ -220,12 +156,11 @@ namespace ControlStandIns
             {
                 return value;
             }
-            Split split;
-            if (nGroup < 0 || nGroup >= rows.Count || !splits.TryGetValue(rows[nGroup], out split))
+            if (nGroup < 0 || nGroup >= rows.Count)
             {
                 return "-1";
             }
-            return SplitValue(split, lDataIndex);
+            return SplitValue(rows[nGroup], lDataIndex);
         }
 
         /// <summary>The agent's splits have changed: the rows are read again and the figures sent at once.</summary>
@@ -243,17 +178,7 @@ namespace ControlStandIns
         {
         }
 
-        #region The call centre
-
-        private void Tick()
-        {
-            if (!connected)
-            {
-                return;
-            }
-            Advance();
-            Send();
-        }
+        #region The splits (what the SCall stand-in has counted)
 
         private void Send()
         {
@@ -265,168 +190,64 @@ namespace ControlStandIns
             OnDataReceive();
             foreach (string code in rows)
             {
-                Split split;
-                if (!splits.TryGetValue(code, out split))
+                int longest = Longest(code);
+                if (longest > waitAlert && alerted.Add(code))
                 {
-                    continue;
-                }
-                int longest = Longest(split);
-                if (longest > waitAlert && !split.Alerted)
-                {
-                    split.Alerted = true;
-                    messages.Enqueue(SplitName(code) + ": " + split.Queue.Count + " call(s) waiting, longest " + Time(longest));
+                    messages.Enqueue(SplitName(code) + ": " + Ringing(code).Count() + " call(s) waiting, longest " + Time(longest));
                     OnServerMessage();
                 }
                 else if (longest <= waitAlert)
                 {
-                    split.Alerted = false;
+                    alerted.Remove(code);
                 }
             }
         }
 
-        /// <summary>Runs the centre one second at a time up to now.</summary>
-        private void Advance()
+        /// <summary>The ACD calls ringing now in the split.</summary>
+        private IEnumerable<SCall.Call> Ringing(string code)
         {
-            DateTime now = DateTime.Now;
-            while (simulated.AddSeconds(1) <= now)
-            {
-                simulated = simulated.AddSeconds(1);
-                foreach (Split split in splits.Values)
-                {
-                    Second(split);
-                }
-            }
+            return cti == null ? Enumerable.Empty<SCall.Call>() : cti.calls.Where(c => c.State == 'I' && c.Split == code);
         }
 
-        private void Second(Split split)
+        /// <summary>Seconds the call ringing longest in the split has waited.</summary>
+        private int Longest(string code)
         {
-            foreach (Caller caller in split.Queue)
-            {
-                caller.Wait++;
-            }
-            // callers who waited past their patience hang up; past the overflow time they go on
-            for (int i = split.Queue.Count - 1; i >= 0; i--)
-            {
-                Split next;
-                if (split.Overflow > 0 && split.Queue[i].Wait >= split.Overflow && splits.TryGetValue(split.OverflowTo, out next))
-                {
-                    split.OverflowOut++;
-                    next.OverflowIn++;
-                    next.Offered++;
-                    next.Queue.Add(split.Queue[i]);
-                    split.Queue.RemoveAt(i);
-                }
-                else if (split.Queue[i].Wait >= split.Queue[i].Patience)
-                {
-                    split.Abandoned++;
-                    if (random.NextDouble() < split.TransferShare)
-                    {
-                        split.AbandonedTransfer++;
-                    }
-                    if (random.NextDouble() < split.CallbackShare)
-                    {
-                        split.Callbacks++;
-                    }
-                    split.Queue.RemoveAt(i);
-                }
-            }
-            if (random.NextDouble() < split.Rate / 3600)
-            {
-                split.Offered++;
-                if (random.NextDouble() < split.RequestShare)
-                {
-                    split.Requested++;
-                }
-                split.Queue.Add(new Caller { Patience = Duration(split.Patience) });
-            }
-            foreach (Staff agent in split.Agents)
-            {
-                if (agent.Fixed || agent.ID == AgentID || agent.Until == 0 || --agent.Until > 0)
-                {
-                    continue;
-                }
-                if (agent.State == 'B')
-                {
-                    agent.State = 'S';
-                    agent.Until = Duration(split.Wrap);
-                }
-                else if (agent.State == 'S' && random.NextDouble() < split.BreakShare)
-                {
-                    agent.State = 'P';
-                    agent.Reason = 1 + random.Next(Math.Max(1, breakReasons.Count));
-                    agent.Until = Duration(600);
-                }
-                else
-                {
-                    agent.State = 'W';
-                    agent.Reason = 0;
-                }
-            }
-            // the longest waiting caller goes to an available agent
-            foreach (Staff agent in split.Agents.Where(a => a.State == 'W' && a.ID != AgentID && !a.Fixed))
-            {
-                if (split.Queue.Count == 0)
-                {
-                    break;
-                }
-                Caller first = split.Queue.OrderByDescending(c => c.Wait).First();
-                int wait = first.Wait;
-                split.Queue.Remove(first);
-                split.Answered++;
-                split.WaitTotal += wait;
-                if (wait <= serviceLevel)
-                {
-                    split.InService++;
-                }
-                if (random.NextDouble() < split.TransferShare)
-                {
-                    split.AnsweredTransfer++;
-                }
-                agent.State = 'B';
-                agent.Until = Duration(split.Talk);
-            }
+            return Ringing(code).Select(c => (int)(DateTime.Now - c.Rang).TotalSeconds).DefaultIfEmpty(0).Max();
         }
 
-        private static int Longest(Split split)
+        private string SplitValue(string code, int item)
         {
-            return split.Queue.Count > 0 ? split.Queue.Max(c => c.Wait) : 0;
-        }
-
-        private int Duration(double mean)
-        {
-            return Math.Max(1, (int)(-Math.Log(1 - random.NextDouble()) * mean));
-        }
-
-        private string SplitValue(Split split, int item)
-        {
-            List<char> states = split.Agents.Select(a => a.ID == AgentID ? own.State : a.State).ToList();
+            SCall.Tally tally;
+            if (cti == null || !cti.tallies.TryGetValue(code, out tally))
+            {
+                tally = new SCall.Tally();
+            }
+            int answered = tally.Waits.Count;
+            List<SCall.Agent> staff = agents.Values.Where(a => a.Splits.Any(s => s[0] == code)).ToList();
+            List<char> states = staff.Select(a => a.ID == AgentID ? own.State : a.State).ToList();
             switch (item)
             {
-                case 41: return Count(split.Offered);
-                case 78: return Count(split.Requested);
-                case 46: return Count(split.Callbacks);
-                case 43: return Count(split.Answered);
-                case 45: return Count(split.Abandoned);
-                case 76: return Count(split.AnsweredTransfer);
-                case 77: return Count(split.AbandonedTransfer);
-                case 200: return Count(split.OverflowIn);
-                case 80: return Count(split.OverflowOut);
-                case 47: return Count(split.Agents.Count);
+                case 41: return Count(tally.Offered);
+                case 46: return Count(tally.Callbacks);
+                case 43: return Count(answered);
+                case 45: return Count(tally.Abandoned);
+                case 78: case 76: case 77: case 200: case 80: return "0";   // agent requests, transfers, overflow: nothing here makes them
+                case 47: return Count(states.Count);
                 case 48: return Count(states.Count(s => s != 'Z'));
                 case 49: return Count(states.Count(s => s == 'W'));
                 case 50: return Count(states.Count(s => s == 'B'));
                 case 51: return Count(states.Count(s => s == 'S'));
                 case 52: return Count(states.Count(s => s == 'P'));
-                case 42: return Count(split.Queue.Count);
-                case 56: return Time(Longest(split));
-                case 54: return Time(split.Answered > 0 ? split.WaitTotal / split.Answered : 0);
-                case 44: return Count(split.Offered > 0 ? split.Answered * 100 / split.Offered : 0);
-                case 58: return Count(split.Answered > 0 ? split.InService * 100 / split.Answered : 0);
+                case 42: return Count(Ringing(code).Count());
+                case 56: return Time(Longest(code));
+                case 54: return Time(answered > 0 ? tally.Waits.Sum() / answered : 0);
+                case 44: return Count(tally.Offered > 0 ? answered * 100 / tally.Offered : 0);
+                case 58: return Count(answered > 0 ? tally.Waits.Count(w => w <= serviceLevel) * 100 / answered : 0);
             }
             if (item >= 66 && item <= 73)
             {
-                int reason = item - 65;
-                return Count(split.Agents.Count(a => a.ID == AgentID ? own.State == 'P' && own.Reason == reason : a.State == 'P' && a.Reason == reason));
+                // SCall.ini gives no break reason: only the agent logged in here is counted by its reason
+                return Count(staff.Any(a => a.ID == AgentID) && own.State == 'P' && own.Reason == item - 65 ? 1 : 0);
             }
             return "-1";
         }
@@ -525,8 +346,9 @@ namespace ControlStandIns
                 case 'S': own.WrapTime += seconds; break;
                 case 'P': own.BreakTime += seconds; break;
                 case 'B':
-                    if (own.Outgoing) own.NonAcdOutTalk += seconds;
-                    else if (own.Incoming) own.AcdTalk += seconds;
+                    if (own.Talking == 'O') own.NonAcdOutTalk += seconds;
+                    else if (own.Talking == 'A') own.AcdTalk += seconds;
+                    else if (own.Talking == 'N') own.NonAcdInTalk += seconds;
                     break;
             }
             char state = cti.AgentState();
@@ -537,42 +359,51 @@ namespace ControlStandIns
             }
             if (state != 'B')
             {
-                own.Outgoing = own.Incoming = false;
+                own.Talking = '\0';
             }
             own.State = state;
             own.Reason = cti.breakCode;
         }
 
-        /// <summary>Counts the agent's calls from the events the CTI control raises.</summary>
+        /// <summary>
+        /// Counts the agent's calls from the events the CTI control raises, each by its kind: the call
+        /// type in the caller's data of the call ringing, as the desktop reads it (64, 68, 75, 77 ACD;
+        /// 66, 68, 70, 75, 77 transferred).
+        /// </summary>
         private void Arrived(string message)
         {
             Account();
             switch (message)
             {
                 case "Incoming Call":
-                    own.Ringing = true;
+                    SCall.Call call = cti.calls.LastOrDefault(c => c.State == 'I');
+                    string type = call != null && call.CallerInfo.Length >= 67 ? call.CallerInfo.Substring(65, 2) : "";
+                    own.Ringing = new[] { "64", "68", "75", "77" }.Contains(type) ? 'A' : 'N';
+                    own.TransferRinging = new[] { "66", "68", "70", "75", "77" }.Contains(type);
                     break;
                 case "Outgoing Call":
                     own.NonAcdOut++;
-                    own.Outgoing = true;
+                    own.Talking = 'O';
                     break;
                 case "Call Connected":
-                    if (own.Ringing)
+                    if (own.Ringing != '\0')
                     {
-                        own.Answered++;
-                        own.Incoming = true;
+                        if (own.Ringing == 'A') own.Answered++;
+                        else own.NonAcdIn++;
+                        if (own.TransferRinging) own.TransferIn++;
+                        own.Talking = own.Ringing;
                     }
-                    own.Ringing = false;
+                    own.Ringing = '\0';
                     break;
                 case "Call Transfer":
                     own.TransferOut++;
                     break;
                 case "Call Disconnected":
-                    if (own.Ringing)
+                    if (own.Ringing == 'A')
                     {
                         own.Unanswered++;
                     }
-                    own.Ringing = false;
+                    own.Ringing = '\0';
                     break;
             }
         }
@@ -629,12 +460,6 @@ namespace ControlStandIns
         {
             int n;
             return int.TryParse((text ?? "").Trim(), out n) ? n : otherwise;
-        }
-
-        private static double Real(string[] fields, int index)
-        {
-            double d;
-            return index < fields.Length && double.TryParse(fields[index], NumberStyles.Float, CultureInfo.InvariantCulture, out d) ? d : 0;
         }
 
         #endregion

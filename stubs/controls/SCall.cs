@@ -4,14 +4,16 @@
 // (logged in or out, ready, break and its reason, wrap-up, DND, splits joined) and calls (each with
 // an id and a state) and answers each request from that state, raising MessageArrive with the
 // event texts the desktop handles (ArrivedMessage, ArrivedMessageDesc). Splits, break reasons,
-// agents, the supervisor's number and result codes come from SCall.ini beside this assembly.
+// agents, the supervisor's number and result codes come from SCall.ini beside this assembly. For
+// each split it counts the ACD calls offered, answered (and how long each rang), abandoned, and the
+// callback requests, which the wallboard stand-in (SCP_WBD) shows with the calls ringing now.
 // What a switch gets from outside (a customer ringing in or hanging up, an abandoned call, a
 // callback request, a broadcast message) arrives as one-line commands on a loopback port set in
 // the desktop's SmartCall.ini ([Switch] Command Port; one port per process, serving the control
 // that read it last), answered "OK ..." or "ERR ...":
 //   CALL <number> [split=<group code>] [cust=<customer id>] [grade=<g>] [dnis=<number>] [data=<text to the end>]
 //   HANGUP [<number>]  (the caller hangs up; a call still ringing counts as abandoned)
-//   ABANDON <number> [cust=<id>]      CALLBACK <number> [cust=<id>]      MESSAGE <text>
+//   ABANDON <number> [cust=<id>]      CALLBACK <number> [cust=<id>] [split=<group code>]      MESSAGE <text>
 // Events are raised on the thread that created the control (its SynchronizationContext), after
 // the request that caused them has returned.
 using System;
@@ -37,7 +39,7 @@ namespace ControlStandIns
             NotFound = 6, NoServer = 96, AlreadyLoggedIn = 97;
         private const int MaxCalls = 8;
 
-        private class Call
+        internal class Call
         {
             public string ID;
             public char State;          // I ringing, E dialling out, B connected, L held, C conference
@@ -45,6 +47,15 @@ namespace ControlStandIns
             public bool Consult;        // made by CtiConsultEx while another call is held
             public bool Connected;      // was connected at some time (wrap-up follows)
             public string CallerInfo = "";
+            public string Split = "";   // the split an ACD call rang in
+            public DateTime Rang;
+        }
+
+        /// <summary>What the switch counted for a split since the control was made (the wallboard stand-in SCP_WBD shows it).</summary>
+        internal class Tally
+        {
+            public int Offered, Abandoned, Callbacks;
+            public readonly List<int> Waits = new List<int>();   // seconds each answered ACD call rang
         }
 
         internal class Agent
@@ -62,11 +73,11 @@ namespace ControlStandIns
 
         private readonly Dictionary<string, List<KeyValuePair<string, string>>> data;
         private readonly Dictionary<string, Agent> agents;
-        private readonly List<Call> calls = new List<Call>();
+        internal readonly List<Call> calls = new List<Call>();
+        internal readonly Dictionary<string, Tally> tallies = new Dictionary<string, Tally>();
         private readonly List<string> callsSeen = new List<string>();
         private readonly List<Entry> abandoned = new List<Entry>(), callbacks = new List<Entry>();
         private readonly Queue<string> letters = new Queue<string>();
-        private readonly List<string> resultsRegistered = new List<string>();
         private static TcpListener listener;   // one port per process; it serves the control that last read its settings
         internal static SCall commandTarget;   // also the control the wallboard stand-in (SCP_WBD) follows
         private bool serverSet;
@@ -515,7 +526,6 @@ namespace ControlStandIns
             {
                 return Fail(NoCall, "No such call to register a result for.");
             }
-            resultsRegistered.Add(sData);
             return Done();
         }
 
@@ -689,6 +699,10 @@ namespace ControlStandIns
             }
             call.State = 'B';
             call.Connected = true;
+            if (call.Split != "")
+            {
+                TallyOf(call.Split).Waits.Add((int)(DateTime.Now - call.Rang).TotalSeconds);
+            }
             Raise("Call Connected", "Call Connected: " + call.Number);
             return Done();
         }
@@ -858,6 +872,16 @@ namespace ControlStandIns
             return call;
         }
 
+        private Tally TallyOf(string split)
+        {
+            Tally tally;
+            if (!tallies.TryGetValue(split, out tally))
+            {
+                tallies[split] = tally = new Tally();
+            }
+            return tally;
+        }
+
         private Call Find(string id)
         {
             return calls.FirstOrDefault(c => c.ID == (id ?? "").Trim());
@@ -899,6 +923,12 @@ namespace ControlStandIns
                 return "ERR too many calls";
             }
             Call call = NewCall('I', number);
+            call.Split = split;
+            call.Rang = DateTime.Now;
+            if (split != "")
+            {
+                TallyOf(split).Offered++;
+            }
             string now = DateTime.Now.ToString("yyyyMMddHHmmss");
             call.CallerInfo = Pad(Option(options, "cust"), 24) + Pad(number, 32) + Pad(Option(options, "grade"), 1) + Pad("", 8)
                 + (split != "" ? "64" : "00") + now + now + "0000" + "0" + Pad(Option(options, "data"), 300) + Pad("", 16) + Pad("", 20)
@@ -1060,6 +1090,10 @@ namespace ControlStandIns
                     }
                     if (call.State == 'I')
                     {
+                        if (call.Split != "")
+                        {
+                            TallyOf(call.Split).Abandoned++;
+                        }
                         abandoned.Add(new Entry { Time = DateTime.Now, CustID = call.CallerInfo.Substring(0, 24).Trim(), Number = call.Number });
                         Raise("Abandoned Counts Arrived", "ACC " + abandoned.Count + " abandoned call(s)");
                     }
@@ -1078,6 +1112,10 @@ namespace ControlStandIns
                         time = time.AddMilliseconds(1);
                     }
                     list.Add(new Entry { Time = time, CustID = Option(options, "cust"), Number = number });
+                    if (verb == "CALLBACK" && SplitName(Option(options, "split")) != null)
+                    {
+                        TallyOf(options["split"]).Callbacks++;
+                    }
                     Raise(verb == "ABANDON" ? "Abandoned Counts Arrived" : "Callback Counts Arrived",
                         "ACC " + list.Count + (verb == "ABANDON" ? " abandoned call(s)" : " callback request(s)"));
                     return "OK " + list.Count;

@@ -3,61 +3,79 @@ Imports ixneVex
 Imports System.Windows.Forms
 
 ''' <summary>
-''' View > Split Stat: the wallboard control connected as the login connects it (agent 1001, whose
-''' splits in the control stand-in's data are Sales and Support) sends its figures, and the split
-''' wallboard shows for each split and statistic what the control reports.
+''' The wallboard figures counted from the calls rung in on the switch's port: agent 1001 (splits Sales
+''' and Support) logs in from the toolbar, which connects the wallboard control; View > Split Stat
+''' Window shows the split figures, the agent's own come in with them.
 ''' </summary>
 Public Class WallboardTests
 
-    <Fact> Public Sub SplitWallboardShowsTheFiguresTheControlReports()
+    ''' <summary>The login with these split and agent statistics chosen, sent to the wallboard control.</summary>
+    Private Shared Function LogInWithStats(ByVal nStats() As Integer, ByVal nAgtStats() As Integer) As frmACDAgent
         Dim frm As frmACDAgent = NewAgentWindow()
-        Try
-            ' What the login leaves: the splits decoded from the agent's info, their statistics
-            ' slots, and the statistics chosen for the wallboard.
-            Array.Clear(modCommon.strTmpGrpNames, 0, modCommon.strTmpGrpNames.Length)
-            modCommon.strTmpGrpNames(0) = "Sales"
-            modCommon.strTmpGrpNames(1) = "Support"
-            Assert.True(frm.getAgentSplits())
-            Dim nStats() As Integer = {0, 4, 5, 24, 25, 27}
-            For Each i As Integer In nStats
-                frm.sttStatistics(i).Used = True
-            Next
-            frm.AxSCP_WBD1.SetSVRIP("127.0.0.1")
-            frm.AxSCP_WBD1.SetnPort(30001)
-            frm.AxSCP_WBD1.SetAgtID("1001")
-            frm.AxSCP_WBD1.SetAgtTel("2001")
-            Assert.Equal(0, frm.AxSCP_WBD1.Connect())
-            frm.bWBLogin = True
-            frm.dlgOpt.UpdateWBoard()
+        LogInReady(frm)
+        For i As Integer = 0 To frm.sttStatistics.Length - 1
+            frm.sttStatistics(i).Used = Array.IndexOf(nStats, i) >= 0
+        Next
+        For i As Integer = 0 To frm.sttAgtStats.Length - 1
+            frm.sttAgtStats(i).Used = Array.IndexOf(nAgtStats, i) >= 0
+        Next
+        frm.dlgOpt.UpdateWBoard()
+        frm.dlgOpt.UpdateAgtStat()
+        Return frm
+    End Function
 
-            Dim wb As New frmWallboard()
-            frm.childFrmWB = wb
-            frm.AddOwnedForm(wb)
-            wb.Show()
-            For n As Integer = 1 To 40
-                Application.DoEvents()
-                If frm.strSplitStats(0).Values(0) <> "0" Then Exit For
-                Threading.Thread.Sleep(50)
-            Next
+    ''' <summary>Pumps until the next figures from the wallboard control (every 5 seconds) make the condition hold.</summary>
+    Private Shared Function Shown(ByVal cond As Func(Of Boolean)) As Boolean
+        Return WaitFor(cond) OrElse WaitFor(cond)
+    End Function
 
+    <Fact> Public Sub SplitWallboardCountsTheCallsRungIn()
+        Dim closer As New BoxAnswerer()
+        ' ACD In, Callback, Answered, Abandoned, Wait Call, Answer Ratio
+        Using frm As frmACDAgent = LogInWithStats({0, 3, 4, 5, 24, 27}, {})
+            If Not frm.mnuWallboard.Checked Then frm.mnuWallboard.PerformClick()
+            Dim wb As frmWallboard = CType(frm.childFrmWB, frmWallboard)
+            Assert.True(wb.Visible)
+            Dim row As Func(Of Integer, String) = Function(n) String.Join(" ", Enumerable.Range(1, 6).Select(Function(c) wb.Controls.Find("lblVal" & c & n, True)(0).Text))
+
+            ' A caller hangs up while his call rings in Sales; the next one is answered; one asks for a callback.
+            Assert.StartsWith("OK ", Switch("CALL 5550001 split=011000100001"))
+            Assert.True(WaitFor(Function() CallsShown() = "I 5550001;"))
+            Assert.True(Shown(Function() row(0) = "1 0 0 0 1 0%"))
+            Assert.StartsWith("OK ", Switch("HANGUP 5550001"))
+            Assert.True(WaitFor(Function() CallsShown() = ""))
+            Assert.StartsWith("OK ", Switch("CALL 5550002 split=011000100001"))
+            Assert.True(WaitFor(Function() CallsShown() = "I 5550002;"))
+            frm.tbtAnswer.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "B 5550002;"))
+            Assert.StartsWith("OK ", Switch("CALLBACK 5550003 split=011000100001"))
+
+            Assert.True(Shown(Function() row(0) = "2 1 1 1 0 50%"), row(0))
             Assert.Equal("Sales", wb.lblSplit1.Text)
             Assert.Equal("Support", wb.lblSplit2.Text)
-            Dim nRow As Short
-            For nRow = 0 To 1
-                For nCol As Integer = 0 To nStats.Length - 1
-                    Dim stat As AlroLioStat = frm.sttStatistics(nStats(nCol))
-                    Dim strShown As String = wb.Controls.Find("lblVal" & (nCol + 1) & nRow, True)(0).Text
-                    Dim strReported As String = frm.AxSCP_WBD1.strReturnValue(nRow, stat.nItemIndex)
-                    If stat.Type = "RATIO" Then strReported &= "%"
-                    Assert.Equal(strReported, strShown)
-                Next
-            Next
-            ' calls have come in to Sales in the hours the centre has been open
-            Assert.NotEqual("0", wb.Controls.Find("lblVal10", True)(0).Text)
-        Finally
-            frm.AxSCP_WBD1.Disconnect()
-            frm.Dispose()
-        End Try
+            Assert.Equal("0 0 0 0 0 0%", row(1))
+            closer.Stop()
+        End Using
+    End Sub
+
+    <Fact> Public Sub AgentFiguresCountEachCallByItsKind()
+        Dim closer As New BoxAnswerer()
+        ' ACD In Answered, Non-ACD In Calls
+        Using frm As frmACDAgent = LogInWithStats({0}, {0, 6})
+            Assert.StartsWith("OK ", Switch("CALL 5550004 split=011000100001"))
+            Assert.True(WaitFor(Function() CallsShown() = "I 5550004;"))
+            frm.tbtAnswer.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "B 5550004;"))
+            ' A call to the extension while the agent talks, answered too.
+            Assert.StartsWith("OK ", Switch("CALL 5557777"))
+            Assert.True(WaitFor(Function() CallsShown() = "B 5550004;I 5557777;"))
+            frm.tbtAnswer.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "L 5550004;B 5557777;"))
+
+            Assert.True(Shown(Function() frm.sttAgtStats(6).Value = "1"))
+            Assert.Equal("1", frm.sttAgtStats(0).Value)
+            closer.Stop()
+        End Using
     End Sub
 
 End Class
