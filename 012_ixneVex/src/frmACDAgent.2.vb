@@ -573,6 +573,9 @@ Partial Friend Class frmACDAgent
 
         End If
 
+        ' Mono's tray icon, left shown, keeps the process from ending.
+        nicTaskbar.Visible = False
+        nicTaskbar.Dispose()
         Application.Exit()
 
     End Sub
@@ -620,6 +623,9 @@ Partial Friend Class frmACDAgent
 
         End If
 
+        ' Mono's tray icon, left shown, keeps the process from ending.
+        nicTaskbar.Visible = False
+        nicTaskbar.Dispose()
         Application.Exit()
 
     End Sub

@@ -59,6 +59,9 @@ Partial Friend Class frmACDAgent
             ' AgentLogout runs only after every CTI logout above has been attempted.
             AgentLogout()
         End If
+        ' Mono's tray icon, left shown, keeps the process from ending.
+        nicTaskbar.Visible = False
+        nicTaskbar.Dispose()
         Application.Exit()
     End Sub
 
