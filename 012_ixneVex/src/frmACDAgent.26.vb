@@ -26,6 +26,11 @@ Partial Friend Class frmACDAgent
     Private strShownAgtState As String = Nothing
 
     ''' <summary>
+    ''' The number of calls last shown, so a call that comes in is selected.
+    ''' </summary>
+    Private nShownCalls As Integer
+
+    ''' <summary>
     ''' Set by WndProc's WM_CLOSE once the logout is done and the program exits.
     ''' </summary>
     Private bAppExit As Boolean = False
@@ -118,13 +123,12 @@ Partial Friend Class frmACDAgent
             If CallInfoList.Count = 0 Then
                 CallButtonEnableString(IIf(bLoggedIn, "W", "Z"), "", 0)
             Else
-                ' The selected call (nCurIndex, one-based), or the newest when none is selected.
-                If nCurIndex >= 1 And nCurIndex <= CallInfoList.Count Then
-                    GetStateByCallIndex(nCurIndex)
-                Else
-                    GetStateByCallIndex(CallInfoList.Count)
-                End If
+                ' The selected call (nCurIndex, one-based) while it is there; a new call, or none
+                ' selected, selects the newest, which Hold and Disconnect then act on.
+                If nCurIndex < 1 Or nCurIndex > CallInfoList.Count Or CallInfoList.Count > nShownCalls Then nCurIndex = CallInfoList.Count
+                GetStateByCallIndex(nCurIndex)
             End If
+            nShownCalls = CallInfoList.Count
 
             If childFrmFavList IsNot Nothing Then EnableFavPopupMenu()
 

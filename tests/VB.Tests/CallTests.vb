@@ -140,4 +140,23 @@ Public Class CallTests
         Assert.Equal(1, closer.Shown)
     End Sub
 
+    <Fact> Public Sub DisconnectAndHoldActOnTheCallShown()
+        Using frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
+            Switch("CALL 5551111")
+            Assert.True(WaitFor(Function() CallsShown() = "I 5551111;"))
+            frm.tbtAnswer.PerformClick()
+            Switch("CALL 5552222")
+            Assert.True(WaitFor(Function() CallsShown() = "B 5551111;I 5552222;"))
+            frm.tbtAnswer.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "L 5551111;B 5552222;"))
+
+            ' The call shown is the one released; the held caller comes back and is the one held.
+            frm.tbtRelease.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "B 5551111;"))
+            frm.tbtHold.PerformClick()
+            Assert.True(WaitFor(Function() CallsShown() = "L 5551111;"))
+        End Using
+    End Sub
+
 End Class
