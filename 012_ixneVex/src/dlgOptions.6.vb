@@ -8,14 +8,19 @@ Partial Public Class dlgOptions
     ''' <summary>
     ''' Fills what the designer leaves empty on the first showing: the General and Screen Pop tabs
     ''' show the owner's settings as btnClose_Click puts them back, the hotkey grid the owner's
-    ''' hotkey table, the Debug tab the log folder and level of SmartCall.ini, and the tab pages that
-    ''' dlgOptions_VisibleChanged takes out and puts back are kept by name.
+    ''' hotkey table, the fields grid the owner's caller fields (a tick shows or hides the field on
+    ''' the pop), the CIM list the saved contact manager, the Debug tab the log folder and level of
+    ''' SmartCall.ini, and the tab pages that dlgOptions_VisibleChanged takes out and puts back are
+    ''' kept by name.
     ''' </summary>
     Private Sub dlgOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         tabSplitStat = tabWallboard
         tabAgtStat = TabStats
         tabCIM = TabPage1
         With CType(Owner, frmACDAgent)
+            ' The CIM tab shows, so OK saves its choice; bCIM then follows the tab as
+            ' dlgOptions_VisibleChanged takes it out or puts it back.
+            .bCIM = True
             txtServer.Text = strServerIP
             txtAgtID.Text = .strAgtIDchg
             txtDevice.Text = .strAgtDevChg
@@ -25,8 +30,13 @@ Partial Public Class dlgOptions
             chkOpen.Checked = .blnBringToFore
             chkTopMost.Checked = .blnScreenPopTop
             TextBoxWav.Text = .strRing
+            For Each strItem As String In cboBreak.Items
+                If strItem.Substring(0, 1) = .intDefaultBreak.ToString Then cboBreak.SelectedItem = strItem
+            Next
             dgvHotkeys.DataSource = .dtHotKeys
+            dgvInfo.DataSource = .cdtCallerInfo
         End With
+        cboSelectCIM.SelectedIndex = strCIMSelected
         strPath = Trim(INIRead(Application.StartupPath & "\SmartCall.ini", "Common", "Directory", ""))
         txtPath.Text = strPath
         cboLevel.SelectedItem = CType(Owner, frmACDAgent).nLogLevel.ToString

@@ -2020,6 +2020,7 @@ Partial Class dlgOptions
         '
         Me.cboSelectCIM.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.cboSelectCIM.FormattingEnabled = True
+        Me.cboSelectCIM.Items.AddRange(New Object() {"None", "Outlook", "GoldMine", "ACT"})
         Me.cboSelectCIM.Location = New System.Drawing.Point(293, 31)
         Me.cboSelectCIM.Name = "cboSelectCIM"
         Me.cboSelectCIM.Size = New System.Drawing.Size(121, 21)

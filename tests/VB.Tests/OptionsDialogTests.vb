@@ -69,4 +69,46 @@ Public Class OptionsDialogTests
         End Try
     End Sub
 
+    <Fact> Public Sub ContactManagerAndCallerFieldsChosenReachTheNextPop()
+        Dim strSaved As Object = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", "0")
+        Dim nSaved As Integer = modCommon.strCIMSelected
+        ' OK writes the log folder to SmartCall.ini beside the program, here the test runner.
+        Dim strIni As String = IO.Path.Combine(Application.StartupPath, "SmartCall.ini")
+        Dim strIniSaved As String = If(IO.File.Exists(strIni), IO.File.ReadAllText(strIni), Nothing)
+        Dim closer As New BoxAnswerer()
+        Using frm As frmACDAgent = NewAgentWindow()
+            Try
+                LogInReady(frm)
+                Dim strGM As String = Nothing
+                AddHandler frm.AxGoldMineDDE1.OnGmDDEEvent, Sub(s, e) strGM = e.strEvent
+                modCommon.strCIMSelected = 3
+                frm.mnuOptions.PerformClick()
+                Application.DoEvents()
+                Dim dlg As dlgOptions = frm.dlgOpt
+                Assert.Equal("ACT", dlg.cboSelectCIM.Text)
+                Assert.Equal("Customer ID", dlg.dgvInfo.Rows(7).Cells("Field").Value)
+
+                ' GoldMine, and Customer ID unticked.
+                dlg.cboSelectCIM.SelectedIndex = 2
+                dlg.dgvInfo.Rows(7).Cells("Display").Value = False
+                dlg.txtPath.Text = IO.Path.GetTempPath()
+                Click(dlg.btnOK)
+                Assert.Equal("", String.Join("|", closer.Texts))
+                Assert.Equal("2", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", ""))
+
+                Switch("CALL 5553333 cust=C44")
+                Assert.True(WaitFor(Function() frm.dlgPopList.Count = 1 AndAlso frm.dlgScreenPop.Visible))
+                Dim pop As dlgScreenPop = frm.dlgScreenPop
+                Assert.True(pop.lblCID.Visible)
+                Assert.False(pop.lblCustID.Visible)
+                Assert.Equal("5553333", strGM)
+            Finally
+                closer.Stop()
+                If strIniSaved Is Nothing Then IO.File.Delete(strIni) Else IO.File.WriteAllText(strIni, strIniSaved)
+                modCommon.strCIMSelected = nSaved
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", strSaved)
+            End Try
+        End Using
+    End Sub
+
 End Class
