@@ -301,12 +301,25 @@ Partial Public Class frmFavoritesList
     Private Sub mnuRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRemove.Click
         If nSelected < 1 Then Exit Sub
         If MsgBox("Remove " & strFaves(nSelected - 1) & " from the Favorite List?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
-        ClearSlot(nSelected - 1)
+        ' The slots after it move up, so SaveFavesList finds AGENT1 to AGENTn with no gap.
+        For i As Integer = nSelected To MAX_FAVES - 1
+            strFaves(i - 1) = strFaves(i)
+            strTypes(i - 1) = strTypes(i)
+            strDests(i - 1) = strDests(i)
+            intUses(i - 1) = intUses(i)
+            strStates(i - 1) = strStates(i)
+        Next
+        ClearSlot(MAX_FAVES - 1)
         nFavCnt = nFavCnt - 1
         CType(Me.Controls("btnFave" & CStr(nSelected)), RollButton1).CheckState(0)
         nSelected = -1
         SaveFavesList()
         ShowFaves()
+    End Sub
+
+    Private Sub mnuClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClose.Click, mnuClose1.Click
+        ' Closing the favourites is the main window's View > Favorites toggle.
+        CType(Me.Owner, frmACDAgent).mnuFavorites.PerformClick()
     End Sub
 
     Private Sub ShowAddFave(ByVal strType As String, ByVal strMode As String, ByVal intExisting As Integer)

@@ -136,4 +136,39 @@ Public Class CallListsAndFavouritesTests
         End Try
     End Sub
 
+    <Fact> Public Sub FavouriteRemovedLeavesTheOthersForTheNextWindow()
+        Dim frm As frmACDAgent = NewTickerWindow()
+        modCommon.strAgentStructure(1) = "FAVTEST"
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Favorite List\FAVTEST", False)
+        Dim answerer As New BoxAnswerer()
+        answerer.Answer = DialogResult.Yes
+        Try
+            For i As Integer = 1 To 3
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Favorite List\FAVTEST", "AGENT" & i, "KEYCS-Desk " & i & "^555000" & i)
+            Next
+            Dim fav As New frmFavoritesList()
+            frm.AddOwnedForm(fav)
+            fav.Show()
+            Application.DoEvents()
+            ' The first button chosen, as its click does, then Remove, answered Yes.
+            fav.nSelected = 1
+            fav.mnuRemove.PerformClick()
+            Application.DoEvents()
+            fav.Dispose()
+
+            fav = New frmFavoritesList()
+            frm.AddOwnedForm(fav)
+            fav.Show()
+            Application.DoEvents()
+            Assert.Equal({"Desk 2", "Desk 3", "ZZZZ"}, {fav.strFaves(0), fav.strFaves(1), fav.strFaves(2)})
+            Assert.Equal("5550003", fav.strDests(1))
+            Assert.Equal(1, answerer.Shown)
+            fav.Dispose()
+        Finally
+            answerer.Stop()
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Favorite List\FAVTEST", False)
+            frm.Dispose()
+        End Try
+    End Sub
+
 End Class
