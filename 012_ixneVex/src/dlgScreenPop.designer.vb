@@ -115,7 +115,6 @@ Partial Class dlgScreenPop
         Me.pnlPlatform.ForeColor = System.Drawing.SystemColors.ControlText
         Me.pnlPlatform.Location = New System.Drawing.Point(1, 27)
         Me.pnlPlatform.Margin = New System.Windows.Forms.Padding(5)
-        Me.pnlPlatform.MaximumSize = New System.Drawing.Size(580, 350)
         Me.pnlPlatform.Name = "pnlPlatform"
         Me.pnlPlatform.Padding = New System.Windows.Forms.Padding(5, 5, 0, 5)
         Me.pnlPlatform.Size = New System.Drawing.Size(533, 323)
@@ -179,7 +178,6 @@ Partial Class dlgScreenPop
         Me.gbxCustomer.Controls.Add(Me.lblCID)
         Me.gbxCustomer.Controls.Add(Me.lblCaller)
         Me.gbxCustomer.Location = New System.Drawing.Point(253, 13)
-        Me.gbxCustomer.MaximumSize = New System.Drawing.Size(275, 190)
         Me.gbxCustomer.MinimumSize = New System.Drawing.Size(240, 190)
         Me.gbxCustomer.Name = "gbxCustomer"
         Me.gbxCustomer.Size = New System.Drawing.Size(262, 190)
