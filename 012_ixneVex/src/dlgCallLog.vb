@@ -423,35 +423,6 @@ Public Class dlgCallLog
     Private Sub dlgMessages_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles MyBase.Load
 
-        ' Columns exist only after DataSource is set, so formatting has to follow the binding.
-        dgvAbandon.DataSource = CType(Me.Owner, frmMessage).abdCalls
-
-        dgvAbandon.Columns(0).HeaderText = ""
-        dgvAbandon.Columns(0).Width = 25
-        dgvAbandon.Columns(1).HeaderText = "Date Rec."
-        dgvAbandon.Columns(1).Width = 110
-        dgvAbandon.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
-        dgvAbandon.Columns(2).HeaderText = "Cust ID"
-        dgvAbandon.Columns(2).Width = 100
-        dgvAbandon.Columns(3).HeaderText = "Cust #"
-        dgvAbandon.Columns(3).Width = 100
-
-        dgvCallback.DataSource = CType(Me.Owner, frmMessage).cbkCalls
-
-        dgvCallback.Columns(0).HeaderText = ""
-        dgvCallback.Columns(0).Width = 25
-        dgvCallback.Columns(1).HeaderText = "Date Rec."
-        dgvCallback.Columns(1).Width = 110
-        dgvCallback.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
-        dgvCallback.Columns(2).HeaderText = "Cust ID"
-        dgvCallback.Columns(2).Width = 100
-        dgvCallback.Columns(3).HeaderText = "Callback #"
-        dgvCallback.Columns(3).Width = 100
-        dgvCallback.Columns(4).HeaderText = "Information"
-        dgvCallback.Columns(4).Width = 220
-        dgvCallback.Columns(4).Visible = False
-
-
         ' blnNewCBK decides which tab opens first; only that tab's list is loaded here.
         If CType(Me.Owner, frmMessage).blnNewCBK Then
 
@@ -520,6 +491,35 @@ Public Class dlgCallLog
             End If
 
         End If
+
+        ' Columns exist only after DataSource is set, so formatting has to follow the binding of
+        ' the list loaded above.
+        dgvAbandon.DataSource = CType(Me.Owner, frmMessage).abdCalls
+
+        dgvAbandon.Columns(0).HeaderText = ""
+        dgvAbandon.Columns(0).Width = 25
+        dgvAbandon.Columns(1).HeaderText = "Date Rec."
+        dgvAbandon.Columns(1).Width = 110
+        dgvAbandon.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
+        dgvAbandon.Columns(2).HeaderText = "Cust ID"
+        dgvAbandon.Columns(2).Width = 100
+        dgvAbandon.Columns(3).HeaderText = "Cust #"
+        dgvAbandon.Columns(3).Width = 100
+
+        dgvCallback.DataSource = CType(Me.Owner, frmMessage).cbkCalls
+
+        dgvCallback.Columns(0).HeaderText = ""
+        dgvCallback.Columns(0).Width = 25
+        dgvCallback.Columns(1).HeaderText = "Date Rec."
+        dgvCallback.Columns(1).Width = 110
+        dgvCallback.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
+        dgvCallback.Columns(2).HeaderText = "Cust ID"
+        dgvCallback.Columns(2).Width = 100
+        dgvCallback.Columns(3).HeaderText = "Callback #"
+        dgvCallback.Columns(3).Width = 100
+        dgvCallback.Columns(4).HeaderText = "Information"
+        dgvCallback.Columns(4).Width = 220
+        dgvCallback.Columns(4).Visible = False
 
         ' Sets the buttons from nSelCnt, which is 0 at this point, so Dial and Close Call start
         ' disabled.
