@@ -42,6 +42,13 @@ Partial Public Class dlgOptions
         cboLevel.SelectedItem = CType(Owner, frmACDAgent).nLogLevel.ToString
     End Sub
 
+    ''' <summary>
+    ''' Mono binds the columns of an array read-only; the tick column of the fields grid stays editable.
+    ''' </summary>
+    Private Sub dgvInfo_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvInfo.DataBindingComplete
+        dgvInfo.Columns("Display").ReadOnly = False
+    End Sub
+
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         ' The folder shown is the one in the field; cancelling leaves the field as it is.
         If Directory.Exists(Trim(txtPath.Text)) Then fbdPath.SelectedPath = Trim(txtPath.Text)

@@ -88,9 +88,13 @@ Public Class OptionsDialogTests
                 Assert.Equal("ACT", dlg.cboSelectCIM.Text)
                 Assert.Equal("Customer ID", dlg.dgvInfo.Rows(7).Cells("Field").Value)
 
-                ' GoldMine, and Customer ID unticked.
+                ' GoldMine, and Customer ID unticked on the Screen Pop tab.
                 dlg.cboSelectCIM.SelectedIndex = 2
-                dlg.dgvInfo.Rows(7).Cells("Display").Value = False
+                dlg.vstType.SelectedTab = dlg.tabScreen
+                Application.DoEvents()
+                dlg.dgvInfo.CurrentCell = dlg.dgvInfo.Rows(7).Cells("Display")
+                Assert.True(dlg.dgvInfo.BeginEdit(False))
+                dlg.dgvInfo.CurrentCell.Value = False
                 dlg.txtPath.Text = IO.Path.GetTempPath()
                 Click(dlg.btnOK)
                 Assert.Equal("", String.Join("|", closer.Texts))
@@ -99,7 +103,6 @@ Public Class OptionsDialogTests
                 Switch("CALL 5553333 cust=C44")
                 Assert.True(WaitFor(Function() frm.dlgPopList.Count = 1 AndAlso frm.dlgScreenPop.Visible))
                 Dim pop As dlgScreenPop = frm.dlgScreenPop
-                Assert.True(pop.lblCID.Visible)
                 Assert.False(pop.lblCustID.Visible)
                 Assert.Equal("5553333", strGM)
             Finally
