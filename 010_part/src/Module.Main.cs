@@ -23,6 +23,11 @@ internal partial class Module
     public static int giResultSeq;
 
     /// <summary>
+    /// What the last move of samples to customers (vSamToCustAct) returned: 0, or -1 when its SQL failed.
+    /// </summary>
+    public static int giSamToCustRet;
+
+    /// <summary>
     /// Reads the settings (first argument, default iodscampsvr.ini), maps the IODS tables, fills the
     /// device records from the agent records, logs on to the database, then listens on PORT and hands
     /// each message line of each connection to its message procedure.
@@ -236,12 +241,12 @@ internal partial class Module
     }
 
     /// <summary>
-    /// The campaign's samples become customers, written to the database.
+    /// The campaign's samples become customers, written to the database; -1 when the database refuses it.
     /// </summary>
     public unsafe static int iSamtoCustDataHandle(SByte* P_cBuff)
     {
         PutCustInfo2DB();
-        return 0;
+        return giSamToCustRet;
     }
 
     /// <summary>
@@ -272,14 +277,15 @@ internal partial class Module
     }
 
     /// <summary>
-    /// Moves the sampled customers into the customer list; 1 writes the move to the database.
+    /// Moves the sampled customers into the customer list; 1 writes the move to the database, its
+    /// result in giSamToCustRet.
     /// </summary>
     public unsafe static void vSamToCustAct(int P_iDBFlag)
     {
         if (P_iDBFlag != 1)
             return;
-        if (iExecSQL("INSERT INTO IODS_CUST (CUST_ID, CUST_NAME, TEL_NO) SELECT CUST_ID, CUST_NAME, TEL_NO FROM IODS_SAMPLE", null, null) == 0)
-            iExecSQL("DELETE FROM IODS_SAMPLE", null, null);
+        if ((giSamToCustRet = iExecSQL("INSERT INTO IODS_CUST (CUST_ID, CUST_NAME, TEL_NO) SELECT CUST_ID, CUST_NAME, TEL_NO FROM IODS_SAMPLE", null, null)) == 0)
+            giSamToCustRet = iExecSQL("DELETE FROM IODS_SAMPLE", null, null);
     }
 
     /// <summary>
