@@ -4,13 +4,19 @@ extern alias p010;
 extern alias p011;
 
 using System;
+using System.Data.Odbc;
+using System.Diagnostics;
+using System.IO;
 using System.Runtime.InteropServices;
+using System.Text;
 using Xunit;
 
 /// <summary>
-/// The server programs' own table code (005 ClearMem, 006/010/011 Get_CAMPAIGN_ACT_WA, 006
-/// ProcessEverySec) on tables allocated here, laid out as in shared memory: an 8-byte header whose
-/// int at offset 4 is the used count, then the records.
+/// The server programs' own table code (005 ClearMem, 010 Get_CAMPAIGN_ACT_WA, 006 ProcessEverySec)
+/// on tables allocated here, laid out as in shared memory: an 8-byte header whose int at offset 4 is
+/// the used count, then the records. 010's message lines on the tables of 010_part/sql/iods.sql in the
+/// test database ACDTEST, through unixODBC; 011's commands, run as a program, on table files written
+/// here (iods-KEY.shm in a folder of their own, IODS_SHM_DIR).
 /// </summary>
 public unsafe class ServerProgramsTests
 {
@@ -72,24 +78,10 @@ public unsafe class ServerProgramsTests
     }
 
     [Fact]
-    public void Scheduler006_Get_CAMPAIGN_ACT_WA_FindsAppendsAndStopsWhenFull()
-    {
-        CheckCampaignTable(t => p006::Module.gSD_CAMPAIGN_ACT_Wa = (p006::SD_CAMPAIGN_ACT_WA_t*)t,
-            (c, n) => (IntPtr)p006::Module.Get_CAMPAIGN_ACT_WA((sbyte*)c, (sbyte*)n));
-    }
-
-    [Fact]
     public void Server010_Get_CAMPAIGN_ACT_WA_FindsAppendsAndStopsWhenFull()
     {
         CheckCampaignTable(t => p010::__Global.gSD_CAMPAIGN_ACT_Wa = (p010::SD_CAMPAIGN_ACT_WA_t*)t,
             (c, n) => (IntPtr)p010::Module.Get_CAMPAIGN_ACT_WA((sbyte*)c, (sbyte*)n));
-    }
-
-    [Fact]
-    public void Admin011_Get_CAMPAIGN_ACT_WA_FindsAppendsAndStopsWhenFull()
-    {
-        CheckCampaignTable(t => p011::Module.gSD_CAMPAIGN_ACT_Wa = (p011::SD_CAMPAIGN_ACT_WA_t*)t,
-            (c, n) => (IntPtr)p011::Module.Get_CAMPAIGN_ACT_WA((sbyte*)c, (sbyte*)n));
     }
 
     /// <summary>
@@ -180,6 +172,204 @@ public unsafe class ServerProgramsTests
             Marshal.FreeHGlobal((IntPtr)wa);
             Marshal.FreeHGlobal((IntPtr)camp);
             Marshal.FreeHGlobal((IntPtr)dev);
+        }
+    }
+
+    // 010's data source: ACDTEST of the database service, named IODSTEST in an odbc.ini of the tests (ODBCINI).
+    static OdbcConnection IodsDb()
+    {
+        string ini = Path.Combine(Path.GetTempPath(), "iods-tests-odbc.ini");
+        File.WriteAllText(ini, "[IODSTEST]\nDriver=PostgreSQL ANSI\nServername=127.0.0.1\nPort=5432\nDatabase=acdtest\n");
+        Environment.SetEnvironmentVariable("ODBCINI", ini);
+        // the tests' own statements through the Unicode driver, which takes Mono's wide-character parameters
+        var db = new OdbcConnection("Driver=PostgreSQL Unicode;Servername=127.0.0.1;Port=5432;Database=acdtest;UID=acduser0;PWD=acduser0");
+        db.Open();
+        foreach (string statement in File.ReadAllText(Path.Combine(SiteSession.RepoDir(), "010_part/sql/iods.sql")).Split(';'))
+            if (statement.Trim() != "")
+                Sql(db, statement);
+        foreach (string table in new[] { "IODS_SAMPLE", "IODS_CUST", "IODS_RESULT" })
+            Sql(db, "DELETE FROM " + table);
+        Assert.Equal(0, p010::Module.ACDIODSDBLogOn(Str("IODSTEST"), Str("acduser0"), Str("acduser0")));
+        return db;
+    }
+
+    static void LogOut010(OdbcConnection db)
+    {
+        p010::Module.ACDIODSDBLogOut();
+        p010::__ODBCInt_h.ghStmt = null;
+        db.Dispose();
+    }
+
+    // Runs a statement with its values as parameters (?); a SELECT's rows, columns joined by '|'.
+    static string Sql(OdbcConnection db, string sql, params object[] values)
+    {
+        using (var cmd = new OdbcCommand(sql, db))
+        {
+            foreach (object v in values)
+                cmd.Parameters.Add("", v is int ? OdbcType.Int : OdbcType.VarChar).Value = v;
+            if (!sql.StartsWith("SELECT"))
+                return cmd.ExecuteNonQuery().ToString();
+            using (var r = cmd.ExecuteReader())
+            {
+                var rows = new StringBuilder();
+                while (r.Read())
+                    for (int i = 0; i < r.FieldCount; i++)
+                        rows.Append(r[i]).Append(i + 1 < r.FieldCount ? "|" : "\n");
+                return rows.ToString();
+            }
+        }
+    }
+
+    /// <summary>
+    /// Message 08: the called customers become call results numbered after the last one; the
+    /// customers not yet called stay.
+    /// </summary>
+    [Fact]
+    public void Server010_Message08_CalledCustomersBecomeResults()
+    {
+        var db = IodsDb();
+        try
+        {
+            Sql(db, "INSERT INTO IODS_RESULT (RESULT_SEQ, CUST_ID) VALUES (?, ?)", 5, "K0");
+            Sql(db, "INSERT INTO IODS_CUST (CUST_ID, CUST_NAME, TEL_NO, CALL_YN) VALUES (?, ?, ?, ?), (?, ?, ?, ?)",
+                "K1", "Kim", "0215551234", "Y", "K2", "Lee", "0215555678", "N");
+
+            Assert.Equal(0, p010::Module.vMsgProc(Str("08")));
+
+            Assert.Equal("5|K0||\n6|K1|Kim|0215551234\n", Sql(db, "SELECT RESULT_SEQ, CUST_ID, CUST_NAME, TEL_NO FROM IODS_RESULT ORDER BY RESULT_SEQ"));
+            Assert.Equal("K2\n", Sql(db, "SELECT CUST_ID FROM IODS_CUST"));
+        }
+        finally
+        {
+            LogOut010(db);
+        }
+    }
+
+    /// <summary>
+    /// Message 05 moves the samples into the customers and answers 0; a sample already a customer
+    /// (the insert refused) answers -1 and stays a sample.
+    /// </summary>
+    [Fact]
+    public void Server010_Message05_AFailedMoveAnswersFailure()
+    {
+        var db = IodsDb();
+        try
+        {
+            Sql(db, "INSERT INTO IODS_SAMPLE (CUST_ID, CUST_NAME, TEL_NO) VALUES (?, ?, ?)", "K1", "Kim", "0215551234");
+            Assert.Equal(0, p010::Module.vMsgProc(Str("05")));
+            Assert.Equal("K1|N\n", Sql(db, "SELECT CUST_ID, CALL_YN FROM IODS_CUST"));
+            Assert.Equal("", Sql(db, "SELECT CUST_ID FROM IODS_SAMPLE"));
+
+            Sql(db, "INSERT INTO IODS_SAMPLE (CUST_ID, CUST_NAME, TEL_NO) VALUES (?, ?, ?)", "K1", "Kim", "0215551234");
+            Assert.Equal(-1, p010::Module.vMsgProc(Str("05")));
+            Assert.Equal("K1\n", Sql(db, "SELECT CUST_ID FROM IODS_SAMPLE"));
+        }
+        finally
+        {
+            LogOut010(db);
+        }
+    }
+
+    // A record of `size` bytes: offset, value pairs (a string or char as ASCII, an int as 4 bytes).
+    static byte[] Rec(int size, params object[] fields)
+    {
+        var rec = new byte[size];
+        for (int i = 0; i < fields.Length; i += 2)
+            (fields[i + 1] is int n ? BitConverter.GetBytes(n) : Encoding.ASCII.GetBytes(fields[i + 1].ToString())).CopyTo(rec, (int)fields[i]);
+        return rec;
+    }
+
+    // The table file of `key` in dir: the used count (the number of records) at offset 4, then the records.
+    static void Table(string dir, int key, params byte[][] recs)
+    {
+        var data = new MemoryStream();
+        data.Write(BitConverter.GetBytes(0), 0, 4);
+        data.Write(BitConverter.GetBytes(recs.Length), 0, 4);
+        foreach (byte[] rec in recs)
+            data.Write(rec, 0, rec.Length);
+        File.WriteAllBytes(Path.Combine(dir, "iods-" + key + ".shm"), data.ToArray());
+    }
+
+    // Runs part011.exe with args on the table files of dir; what it prints.
+    static string Run011(string dir, string args)
+    {
+        var start = new ProcessStartInfo("mono", "part011.exe " + args)
+        {
+            WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory,
+            UseShellExecute = false,
+            RedirectStandardOutput = true
+        };
+        start.EnvironmentVariables["IODS_SHM_DIR"] = dir;
+        using (var p = Process.Start(start))
+        {
+            string output = p.StandardOutput.ReadToEnd();
+            p.WaitForExit();
+            return output;
+        }
+    }
+
+    static string TableDir()
+    {
+        string dir = Path.Combine(Path.GetTempPath(), "iods-tests-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(dir);
+        return dir;
+    }
+
+    static byte[] Device(string agent, char status, int camp) => Rec(835, 0, agent, 9, status, 11, agent, 186, camp);
+
+    /// <summary>
+    /// `stag 2` prints each used device record: agent id, status, logged-in agent and campaign index.
+    /// </summary>
+    [Fact]
+    public void Admin011_Stag2_PrintsTheDevices()
+    {
+        string dir = TableDir();
+        try
+        {
+            Table(dir, 0x5003, Device("1001", 'W', 0), Device("1002", 'A', 3));
+            Assert.Equal("  0 1001     [W] 1001     camp 0\n  1 1002     [A] 1002     camp 3\n", Run011(dir, "stag 2"));
+        }
+        finally
+        {
+            Directory.Delete(dir, true);
+        }
+    }
+
+    /// <summary>
+    /// `wa 1` prints each used campaign slot with the agents on it.
+    /// </summary>
+    [Fact]
+    public void Admin011_Wa1_PrintsTheCampaignSlots()
+    {
+        string dir = TableDir();
+        try
+        {
+            Table(dir, 0x5002, Rec(Slot, 4, 2, 8, "C01", 51, "CP001"), Rec(Slot, 4, 0, 8, "C01", 51, "CP002"));
+            Assert.Equal("  0 C01        CP001      agents 2\n  1 C01        CP002      agents 0\n", Run011(dir, "wa 1"));
+        }
+        finally
+        {
+            Directory.Delete(dir, true);
+        }
+    }
+
+    /// <summary>
+    /// `disable AGENTID` takes the agent's device off its campaign (index -1, status blank) and
+    /// leaves the other devices alone.
+    /// </summary>
+    [Fact]
+    public void Admin011_Disable_TakesTheAgentsDeviceOffItsCampaign()
+    {
+        string dir = TableDir();
+        try
+        {
+            Table(dir, 0x5003, Device("1001", 'W', 0), Device("1002", 'A', 3));
+            Assert.Equal("device 1 of agent 1002 disabled\n", Run011(dir, "disable 1002"));
+            Assert.Equal("  0 1001     [W] 1001     camp 0\n  1 1002     [ ] 1002     camp -1\n", Run011(dir, "stag 2"));
+        }
+        finally
+        {
+            Directory.Delete(dir, true);
         }
     }
 }
