@@ -26,6 +26,23 @@ public class WebSiteTests
 		Assert.Contains("../Default.aspx", page);
 	}
 
+	// Menu rights are saved by Lib/SaveXmlFile, which rewrites ConMenu.xml: it takes no request without a login.
+	[Fact]
+	public void MenuRightsSave_WithoutLogin_GoesToTheLoginPage_AndTheMenuFileStays()
+	{
+		string menuFile = Path.Combine(SiteSession.RepoDir(), "013_WFM70/src/Conductor/ConMenu.xml");
+		byte[] original = File.ReadAllBytes(menuFile);
+		try
+		{
+			SiteSession b = new SiteSession();
+			b.Request("Lib/SaveXmlFile.aspx", "ws=ajax&mode=CO&fpath=1&xpath=supervisor&value=0");
+			Assert.Equal(302, b.Status);
+			Assert.StartsWith("/Default.aspx?ReturnUrl=", b.Location);
+			Assert.Equal(original, File.ReadAllBytes(menuFile));
+		}
+		finally { File.WriteAllBytes(menuFile, original); }
+	}
+
 	[Fact]
 	public void UnhandledError_IsLogged_AndLandsOnErrorPage_OrAnswersAjaxWithItsAddress()
 	{
