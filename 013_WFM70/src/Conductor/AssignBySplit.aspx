@@ -38,7 +38,7 @@
     }
 
     function cSave() {
-      if (!curSplit) { alert(NOT_SEL_ITEM); return; }
+      if (!curSplit) { alert(NOT_SEL_ITEM.replace('{0}', 'split')); return; }
       var rows = agentRows(), agents = [];
       for (var i = 0; i < rows.length; i++) {
         if (!rows[i].getElementsByTagName('input')[0].checked) continue;

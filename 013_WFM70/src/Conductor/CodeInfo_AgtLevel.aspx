@@ -3,7 +3,7 @@
 <html>
 <head>
   <meta http-equiv="Content-Type" content="text/html; charset=utf-8" />
-  <title>Level Names</title>
+  <title>Agent Levels</title>
   <script type="text/javascript">
     // A level of the list (phList, links "?ltp=&lid=") is read from axLevels as JSON; Save writes its name and
     // remark (tp=u) and shows the record axLevels answers with.
@@ -24,7 +24,7 @@
     }
 
     function cSave() {
-      if (!curLevel) { alert(NOT_SEL_ITEM); return; }
+      if (!curLevel) { alert(NOT_SEL_ITEM.replace('{0}', 'level')); return; }
       axRequest('axLevels.aspx', 'tp=u&' + curLevel + '&name=' + enc('tb_name') +
         '&desc=' + enc('tb_desc'), fillForm);
     }

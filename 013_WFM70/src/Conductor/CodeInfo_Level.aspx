@@ -24,7 +24,7 @@
     }
 
     function cSave() {
-      if (!curLevel) { alert(NOT_SEL_ITEM); return; }
+      if (!curLevel) { alert(NOT_SEL_ITEM.replace('{0}', 'level')); return; }
       axRequest('axLevels.aspx', 'tp=u&' + curLevel + '&name=' + enc('tb_name') +
         '&desc=' + enc('tb_desc'), fillForm);
     }

@@ -113,7 +113,7 @@
       if (gEi('tb_name').value == '') { alert(NOT_ENTER_EF); return; }
       var p = 'tp=' + (isNew ? 'i' : 'u') + '&' + (isNew && kind == 'area' ? '' : keys(kind) + '&') + formParams(kind);
       axRequest(pages[kind], p, function (text) {
-        if (takeAnswer(kind, text) && isNew) cNew(kind);
+        if (takeAnswer(kind, text)) { if (isNew) cNew(kind); else loadList(kind); }
       });
     }
 
