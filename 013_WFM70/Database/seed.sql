@@ -15,6 +15,10 @@ INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID,
   ACD_PORT_WAIT_TERM, DEFAULT_WRAPUP_TIME, BASE_WAIT_CALL_CNT, RESULT_WRITE, SHORT_SERVICE_TIME, WAIT_MAX_QUEUE_TIME, WAIT_STATE)
 VALUES ('00', 'A1', 'P1100', 'S1110', 'Inbound', 'Y', 'I', 30, 10, '-1', 'N', 0, 120, 'N'),
        ('00', 'A1', 'P1100', 'S1120', 'Outbound', 'Y', 'O', 30, 10, '-1', 'N', 0, 120, 'N');
+-- The IVR queue overflow group (System Parameters, Queue Message Setup): SECOND_GID 00000, keyed by zeros as the
+-- site names it to the CTI server; its area is none of the centre's, so no tree lists it.
+INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, WAIT_STATE, WAIT_MAX_QUEUE_TIME, TABLE_ID)
+VALUES ('00', '00', '00000', '00000', 'IVR Group', 'N', 'N', 120, 'V');
 
 INSERT INTO SMC_AGENT_LEVEL (LEVEL_TYPE, LEVEL_CODE, LEVEL_NAME, REMARK) VALUES
   ('0', '1', 'Skill 1', ''), ('0', '5', 'Skill 5', ''), ('0', '9', 'Skill 9', ''),

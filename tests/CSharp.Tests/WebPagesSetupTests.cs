@@ -204,10 +204,7 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains("<a href=\"?key=SUPERVISOR_NUM\" class=\"avail\">Supervisor Number</a><span>: 2000</span>", b.Page("ICR_Info.aspx"));
 		Assert.Contains("ICR seq=0 tel= flag=S err=00000 rsv=      data=[ICDINFO        SUPERVISOR_NUM Y2000      ]", CtiPackets("SUPERVISOR_NUM Y2000"));
 
-		// The IVR queue overflow is the group row 00000; its change goes to the CTI server as an MCG packet.
-		db.Later("DELETE FROM SMC_AGENT_GROUP_INFO WHERE CENTER_ID = '00' AND SECOND_GID = '00000'");
-		db.Exec("INSERT INTO SMC_AGENT_GROUP_INFO (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, GROUP_NAME, USE_CHK, WAIT_STATE, WAIT_MAX_QUEUE_TIME, TABLE_ID) " +
-			"VALUES ('00', 'A1', 'P1100', '00000', 'IVR waiting', 'N', 'N', 120, 'V')");
+		// The IVR queue overflow is the group row 00000 the seed ships; its change goes to the CTI server as an MCG packet.
 		Assert.Equal("{\"oftrg\":\"[S] A1:P1100:S1120\",\"qtm\":\"60 sec\",\"priority\":\"Queue Msg.\"}",
 			b.Ax("axICR_Info_cs.aspx", "tp", "u", "key", "IVROVERFLOW", "oftp", "G", "priority", "V", "val", "60", "gid", "A1:P1100:S1120", "oftrg", "A1:P1100:S1120"));
 		Assert.Equal("{\"key\" : \"IVROVERFLOW\",\"use\" : \"Y\",\"oftp\" : \"G\",\"oftrg\" : \"A1:P1100:S1120\",\"desc\" : \"Outbound\",\"priority\" : \"V\",\"val\" : \"60\"}",
