@@ -308,8 +308,12 @@ namespace OWC11
 			if (!double.IsNaN(m_axes[1].Scaling.Maximum)) max = m_axes[1].Scaling.Maximum;
 			if (max <= 0) max = 1;
 			if (count == 0) return;
-			Rectangle p = new Rectangle(plot.X + 28, plot.Y, plot.Width - 28, plot.Height - 14);
 			bool bar = Type == ChartChartTypeEnum.chChartTypeBarClustered;
+			string[] cats = Categories(series[0]);
+			// the value labels, and on a bar chart the category labels, stand left of the plot
+			int left = 28;
+			foreach (string c in cats) if (bar) left = Math.Min(plot.Width / 3, Math.Max(left, (int)g.MeasureString(c, font).Width + 2));
+			Rectangle p = new Rectangle(plot.X + left, plot.Y, plot.Width - left, plot.Height - 14);
 			g.DrawLine(Pens.Black, p.Left, p.Top, p.Left, p.Bottom);
 			g.DrawLine(Pens.Black, p.Left, p.Bottom, p.Right, p.Bottom);
 			double unit = double.IsNaN(m_axes[1].MajorUnit) || m_axes[1].MajorUnit <= 0 ? max / 5 : m_axes[1].MajorUnit;
@@ -327,10 +331,9 @@ namespace OWC11
 					g.DrawString(t.ToString(), font, Brushes.Black, plot.X, y - 6);
 				}
 			}
-			string[] cats = Categories(series[0]);
 			float slot = (float)(bar ? p.Height : p.Width) / count;
-			for (int i = 0; i < count && !bar; i++)
-				g.DrawString(i < cats.Length ? cats[i] : "", font, Brushes.Black, p.Left + i * slot, p.Bottom + 1);
+			for (int i = 0; i < count; i++)
+				g.DrawString(i < cats.Length ? cats[i] : "", font, Brushes.Black, bar ? plot.X : p.Left + i * slot, bar ? p.Top + i * slot + slot / 2 - 6 : p.Bottom + 1);
 			for (int k = 0; k < series.Count; k++)
 			{
 				double[] vals = series[k].Values;
