@@ -2,7 +2,8 @@
 // PostgreSQL, and splits a batch into its statements. Forms PostgreSQL takes through a function or
 // operator of its own (ISNULL, GETDATE, + on strings, datetime + n) are left as written and
 // defined in setup.sql; only what it cannot parse is rewritten here:
-// CONVERT(type, x[, style]), DATEDIFF(part, ...), TOP n, N'...', [name], DELETE without FROM.
+// CONVERT(type, x[, style]), DATEDIFF(part, ...), TOP n, N'...', [name], DELETE without FROM,
+// and '' after = is typed text (PostgreSQL would read it as the int it is compared with and fail).
 using System;
 using System.Collections.Generic;
 using System.Text;
@@ -223,9 +224,11 @@ namespace TdsServer
 		static void Rewrite(List<Tok> toks, int start, int end, StringBuilder sb, List<string> refs)
 		{
 			string limit = null;
+			Tok last = null;
 			for (int i = start; i < end; i++)
 			{
-				Tok t = toks[i];
+				Tok t = toks[i], before = last;
+				if (t.Kind != K.Space && t.Kind != K.Comment) last = t;
 				int nx = Next(toks, i + 1, end);
 				bool call = nx < end && toks[nx].IsP("(");
 
@@ -281,6 +284,8 @@ namespace TdsServer
 					sb.Append("@_p").Append(refs.Count);
 					refs.Add(t.Text.Substring(1));
 				}
+				else if (t.Kind == K.Str && t.Text == "''" && before != null && before.IsP("="))
+					sb.Append("''::text");
 				else if (t.Kind == K.Comment)
 					sb.Append(t.Text.StartsWith("--") ? "" : " ");
 				else

@@ -23,6 +23,11 @@ CREATE OR REPLACE FUNCTION tsql_text_eq_int(text, integer) RETURNS boolean
   LANGUAGE sql IMMUTABLE AS 'SELECT $1::integer = $2';
 DO $$ BEGIN CREATE OPERATOR = (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_text_eq_int);
   EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+-- int = '' (the empty literal after =, typed text by SqlRewriter.cs): '' converts to 0, as in T-SQL.
+CREATE OR REPLACE FUNCTION tsql_int_eq_text(integer, text) RETURNS boolean
+  LANGUAGE sql IMMUTABLE AS 'SELECT $1 = coalesce(nullif(btrim($2), ''''), ''0'')::integer';
+DO $$ BEGIN CREATE OPERATOR = (LEFTARG = integer, RIGHTARG = text, FUNCTION = tsql_int_eq_text);
+  EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 
 -- datetime + n, datetime - n: n days later or earlier.
 CREATE OR REPLACE FUNCTION tsql_add_days(timestamp, integer) RETURNS timestamp
