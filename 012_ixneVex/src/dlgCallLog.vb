@@ -423,6 +423,35 @@ Public Class dlgCallLog
     Private Sub dlgMessages_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles MyBase.Load
 
+        ' Columns exist only after DataSource is set, so formatting has to follow the binding.
+        dgvAbandon.DataSource = CType(Me.Owner, frmMessage).abdCalls
+
+        dgvAbandon.Columns(0).HeaderText = ""
+        dgvAbandon.Columns(0).Width = 25
+        dgvAbandon.Columns(1).HeaderText = "Date Rec."
+        dgvAbandon.Columns(1).Width = 110
+        dgvAbandon.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
+        dgvAbandon.Columns(2).HeaderText = "Cust ID"
+        dgvAbandon.Columns(2).Width = 100
+        dgvAbandon.Columns(3).HeaderText = "Cust #"
+        dgvAbandon.Columns(3).Width = 100
+
+        dgvCallback.DataSource = CType(Me.Owner, frmMessage).cbkCalls
+
+        dgvCallback.Columns(0).HeaderText = ""
+        dgvCallback.Columns(0).Width = 25
+        dgvCallback.Columns(1).HeaderText = "Date Rec."
+        dgvCallback.Columns(1).Width = 110
+        dgvCallback.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
+        dgvCallback.Columns(2).HeaderText = "Cust ID"
+        dgvCallback.Columns(2).Width = 100
+        dgvCallback.Columns(3).HeaderText = "Callback #"
+        dgvCallback.Columns(3).Width = 100
+        dgvCallback.Columns(4).HeaderText = "Information"
+        dgvCallback.Columns(4).Width = 220
+        dgvCallback.Columns(4).Visible = False
+
+
         ' blnNewCBK decides which tab opens first; only that tab's list is loaded here.
         If CType(Me.Owner, frmMessage).blnNewCBK Then
 
@@ -491,35 +520,6 @@ Public Class dlgCallLog
             End If
 
         End If
-
-        ' Columns exist only after DataSource is set, so formatting has to follow the binding of
-        ' the list loaded above.
-        dgvAbandon.DataSource = CType(Me.Owner, frmMessage).abdCalls
-
-        dgvAbandon.Columns(0).HeaderText = ""
-        dgvAbandon.Columns(0).Width = 25
-        dgvAbandon.Columns(1).HeaderText = "Date Rec."
-        dgvAbandon.Columns(1).Width = 110
-        dgvAbandon.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
-        dgvAbandon.Columns(2).HeaderText = "Cust ID"
-        dgvAbandon.Columns(2).Width = 100
-        dgvAbandon.Columns(3).HeaderText = "Cust #"
-        dgvAbandon.Columns(3).Width = 100
-
-        dgvCallback.DataSource = CType(Me.Owner, frmMessage).cbkCalls
-
-        dgvCallback.Columns(0).HeaderText = ""
-        dgvCallback.Columns(0).Width = 25
-        dgvCallback.Columns(1).HeaderText = "Date Rec."
-        dgvCallback.Columns(1).Width = 110
-        dgvCallback.Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
-        dgvCallback.Columns(2).HeaderText = "Cust ID"
-        dgvCallback.Columns(2).Width = 100
-        dgvCallback.Columns(3).HeaderText = "Callback #"
-        dgvCallback.Columns(3).Width = 100
-        dgvCallback.Columns(4).HeaderText = "Information"
-        dgvCallback.Columns(4).Width = 220
-        dgvCallback.Columns(4).Visible = False
 
         ' Sets the buttons from nSelCnt, which is 0 at this point, so Dial and Close Call start
         ' disabled.
@@ -875,10 +875,28 @@ Public Class dlgCallLog
 
 
     ''' <summary>
-    ''' Mono binds the columns of an array read-only; the tick column must stay editable.
+    ''' Mono binds the columns of an array read-only and makes them again when a grid shows its list:
+    ''' at each binding the tick column is made editable and the headers, widths and date format set.
     ''' </summary>
     Private Sub dgv_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvAbandon.DataBindingComplete, dgvCallback.DataBindingComplete
         If CType(sender, DataGridView).Columns.Count > 0 Then CType(sender, DataGridView).Columns(0).ReadOnly = False
+        If CType(sender, DataGridView).Columns.Count < 4 Then Exit Sub
+        With CType(sender, DataGridView)
+            .Columns(0).HeaderText = ""
+            .Columns(0).Width = 25
+            .Columns(1).HeaderText = "Date Rec."
+            .Columns(1).Width = 110
+            .Columns(1).DefaultCellStyle.Format = "M/d h:mm tt"
+            .Columns(2).HeaderText = "Cust ID"
+            .Columns(2).Width = 100
+            .Columns(3).HeaderText = IIf(sender Is dgvAbandon, "Cust #", "Callback #")
+            .Columns(3).Width = 100
+        End With
+        If sender Is dgvCallback AndAlso dgvCallback.Columns.Count > 4 Then
+            dgvCallback.Columns(4).HeaderText = "Information"
+            dgvCallback.Columns(4).Width = 220
+            dgvCallback.Columns(4).Visible = False
+        End If
     End Sub
 
     Private Sub dgvCallback_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCallback.CellContentClick
