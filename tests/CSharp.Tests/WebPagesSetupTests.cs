@@ -74,8 +74,8 @@ public class WebPagesSetupTests : IDisposable
 	// Adds a division, a group in it and a split in that group, as Pgid_Info's script does; returns their codes.
 	string[] AddOrganisation(Browser b, string tag)
 	{
-		db.Later("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = '" + tag + " Div'");
-		db.Later("DELETE FROM SMC_AGENT_GROUP_INFO WHERE GROUP_NAME IN ('" + tag + " Grp', '" + tag + " Split')");
+		db.Later("DELETE FROM SMC_AREA_CODE_INFO WHERE AREA_NAME = @p0", tag + " Div");
+		db.Later("DELETE FROM SMC_AGENT_GROUP_INFO WHERE GROUP_NAME IN (@p0, @p1)", tag + " Grp", tag + " Split");
 
 		string list = b.Ax("axArea_Info.aspx", "tp", "i", "name", tag + " Div", "desc", "made by a test");
 		string ds = Regex.Match(list, "href=\"\\?id=([^\"]*)\"[^>]*>" + tag + " Div<").Groups[1].Value;
@@ -138,7 +138,7 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains(">T14use Split<", b.Ax("axSGID_Info.aspx", "ds", ds, "gp", gp));
 
 		db.Exec("DELETE FROM SMC_VMS_SVC WHERE SVC_NAME = 'T14use Svc'");
-		db.Later("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = '" + sp + "'");
+		db.Later("DELETE FROM SMC_ROUTE_DNIS_ANI WHERE DEST_SECOND_GID = @p0", sp);
 		db.Exec("INSERT INTO SMC_ROUTE_DNIS_ANI (DEST_FLAG, DEST_CENTER_ID, DEST_AREA_CODE, DEST_PRIMARY_GID, DEST_SECOND_GID) VALUES ('G', '00', @p0, @p1, @p2)", ds, gp, sp);
 		refused = b.Ax("axSGID_Info.aspx", "tp", "d", "ds", ds, "gp", gp, "sp", sp);
 		Assert.Contains("- DID/CLI Routing", refused);
@@ -254,12 +254,13 @@ public class WebPagesSetupTests : IDisposable
 		else
 		{
 			StringBuilder restore = new StringBuilder("UPDATE SMC_SYSTEM_ENV SET ");
+			object[] values = new object[cols.Length];
 			for (int i = 0; i < cols.Length; i++)
 			{
-				string v = Scalar("SELECT " + cols[i] + " FROM SMC_SYSTEM_ENV");
-				restore.Append(i == 0 ? "" : ", ").Append(cols[i]).Append(" = ").Append(v == null ? "NULL" : "'" + v.Replace("'", "''") + "'");
+				values[i] = db.Scalar("SELECT " + cols[i] + " FROM SMC_SYSTEM_ENV");
+				restore.Append(i == 0 ? "" : ", ").Append(cols[i]).Append(" = @p").Append(i);
 			}
-			db.Later(restore.ToString());
+			db.Later(restore.ToString(), values);
 		}
 
 		Assert.Equal("SUCC", b.Ax("axSystem_AppSetting.aspx", "cmd", "0", "lnk", "127.0.0.2", "acd", "127.0.0.3", "sql", "127.0.0.4"));
