@@ -123,12 +123,16 @@ Public Class AgentLoginTests
             CType(dlg.btnSave, IButtonControl).PerformClick()
             Assert.Equal(modCommon.objRes.LoadString(1688), boxes.Texts(1))
 
-            ' The switch now takes only the new password.
-            frm.AxSCall1.CtiLogout()
-            frm.AxSCall1.AgentLoginPasswd = EnCrypt("5678")
-            Assert.NotEqual(0, frm.AxSCall1.CtiLogin())
-            frm.AxSCall1.AgentLoginPasswd = EnCrypt("8765")
-            Assert.Equal(0, frm.AxSCall1.CtiLogin())
+            ' Logged out, the login dialog is refused the old password and takes the new one.
+            boxes.Answer = DialogResult.Yes
+            frm.tbtLogin.PerformClick()
+            Assert.True(WaitFor(Function() Not frm.bLoggedIn))
+            LogIn(frm, "1003", "2003", "5678")
+            Assert.True(WaitFor(Function() boxes.Texts.Count = 4))
+            Assert.Equal(frm.AxSCall1.CtiErrorMessage(), boxes.Texts(3))
+            Assert.False(frm.bLoggedIn)
+            LogIn(frm, "1003", "2003", "8765")
+            Assert.True(WaitFor(Function() frm.bLoggedIn))
         End Using
     End Sub
 
