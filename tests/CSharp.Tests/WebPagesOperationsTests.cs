@@ -259,10 +259,10 @@ public class WebPagesOperationsTests : IDisposable
 			if (i > 0) Thread.Sleep(300);
 			board = site.Ax("Conductor/axMonitoring.aspx", "svl=5");
 		}
-		Assert.StartsWith("{\"Data\":{\"Server\":{\"WaitTime\":\"00:02:05\",\"AnsRate\":\"95\",\"WaitCalls\":\"3\",\"LoginCnt\":\"12\",\"SvcLvl\":\"80\"},\"Splits\":[{\"GID\":\"00001\",\"Val\":[\"00:00:40\",\"2\"", board);
+		Assert.StartsWith("{\"Data\":{\"Server\":{\"WaitTime\":\"00:02:05\",\"AnsRate\":\"95\",\"WaitCalls\":\"3\",\"LoginCnt\":\"12\",\"SvcLvl\":\"80\"},\"Splits\":[{\"GID\":\"S1110\",\"Val\":[\"00:00:40\",\"2\"", board);
 
 		// The page script's chart of waiting calls by split, and the page's own chart of the day's calls.
-		string src = site.Ax("Conductor/axChart.aspx", "tp=5&nm=" + E("00001;00002") + "&val=" + E("2;0"));
+		string src = site.Ax("Conductor/axChart.aspx", "tp=5&nm=" + E("S1110;S1120") + "&val=" + E("2;0"));
 		Assert.StartsWith("../Lib/OWC_Handler.ashx?", src);
 		AssertPng("Lib/" + src.Substring(7), 500, 250);
 		db.Exec("DELETE FROM SMC_VMS_CALL_MONI WHERE SVC_DT = @p0 AND SVC_HH = 't5'", DateTime.Today);
