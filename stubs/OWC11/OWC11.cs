@@ -312,7 +312,7 @@ namespace OWC11
 			string[] cats = Categories(series[0]);
 			// the value labels, and on a bar chart the category labels, stand left of the plot
 			int left = 28;
-			foreach (string c in cats) if (bar) left = Math.Min(plot.Width / 3, Math.Max(left, (int)g.MeasureString(c, font).Width + 2));
+			if (bar) foreach (string c in cats) left = Math.Min(plot.Width / 3, Math.Max(left, (int)g.MeasureString(c, font).Width + 2));
 			Rectangle p = new Rectangle(plot.X + left, plot.Y, plot.Width - left, plot.Height - 14);
 			g.DrawLine(Pens.Black, p.Left, p.Top, p.Left, p.Bottom);
 			g.DrawLine(Pens.Black, p.Left, p.Bottom, p.Right, p.Bottom);
