@@ -557,10 +557,6 @@ Public Class dlgCallLog
 
             End If
 
-            ' bSelArr is shared by both grids, so it is resized and cleared for the tab being
-            ' entered.
-            ReDim bSelArr(CType(Me.Owner, frmMessage).cbkCalls.Length)
-
             Dim i As Integer, Response As MsgBoxResult
             For i = 0 To dgvAbandon.Rows.Count - 1
 
@@ -592,6 +588,9 @@ Public Class dlgCallLog
                 End If
 
             Next
+            ' bSelArr is shared by both grids, so it is resized and cleared for the tab being
+            ' entered, once it is entered.
+            If Not e.Cancel Then ReDim bSelArr(CType(Me.Owner, frmMessage).cbkCalls.Length)
 
         ElseIf vstType.SelectedIndex = 0 Then   ' user clicks on the abandoned calls tab
 
@@ -619,8 +618,6 @@ Public Class dlgCallLog
                 bLoadAbd = True
 
             End If
-
-            ReDim bSelArr(CType(Me.Owner, frmMessage).abdCalls.Length)
 
             Dim i As Integer, Response As MsgBoxResult
 
@@ -651,6 +648,7 @@ Public Class dlgCallLog
                 End If
 
             Next
+            If Not e.Cancel Then ReDim bSelArr(CType(Me.Owner, frmMessage).abdCalls.Length)
 
         End If
 

@@ -26,7 +26,7 @@ Partial Public Class dlgOptions
         For i = 0 To CType(Owner, frmACDAgent).strBreaks.Length - 1
             If Not (CType(Owner, frmACDAgent).strBreaks(i) = Nothing) Then
                 words = Split(CType(Owner, frmACDAgent).strBreaks(i), "^")
-                If words.Length >= 2 Then
+                If words.Length >= 3 AndAlso words(2) = "Y" Then
                     cboBreak.Items.Add(words(0) & " - " & words(1))
                     If words(0).Substring(0, 1) = CType(Owner, frmACDAgent).intDefaultBreak.ToString Then
                         cboBreak.SelectedIndex = cboBreak.Items.Count - 1

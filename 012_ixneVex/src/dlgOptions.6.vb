@@ -30,9 +30,7 @@ Partial Public Class dlgOptions
             chkOpen.Checked = .blnBringToFore
             chkTopMost.Checked = .blnScreenPopTop
             TextBoxWav.Text = .strRing
-            For Each strItem As String In cboBreak.Items
-                If strItem.Substring(0, 1) = .intDefaultBreak.ToString Then cboBreak.SelectedItem = strItem
-            Next
+            UpdateBreaks()
             dgvHotkeys.DataSource = .dtHotKeys
             dgvInfo.DataSource = .cdtCallerInfo
         End With

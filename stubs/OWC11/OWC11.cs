@@ -308,6 +308,9 @@ namespace OWC11
 			if (!double.IsNaN(m_axes[1].Scaling.Maximum)) max = m_axes[1].Scaling.Maximum;
 			if (max <= 0) max = 1;
 			if (count == 0) return;
+			double unit = m_axes[1].MajorUnit > 0 ? m_axes[1].MajorUnit : max / 5;
+			// without a maximum of its own the axis ends on a whole number of major units
+			if (double.IsNaN(m_axes[1].Scaling.Maximum)) max = Math.Ceiling(max / unit) * unit;
 			bool bar = Type == ChartChartTypeEnum.chChartTypeBarClustered;
 			string[] cats = Categories(series[0]);
 			// the value labels, and on a bar chart the category labels, stand left of the plot
@@ -316,7 +319,6 @@ namespace OWC11
 			Rectangle p = new Rectangle(plot.X + left, plot.Y, plot.Width - left, plot.Height - 14);
 			g.DrawLine(Pens.Black, p.Left, p.Top, p.Left, p.Bottom);
 			g.DrawLine(Pens.Black, p.Left, p.Bottom, p.Right, p.Bottom);
-			double unit = double.IsNaN(m_axes[1].MajorUnit) || m_axes[1].MajorUnit <= 0 ? max / 5 : m_axes[1].MajorUnit;
 			for (double t = 0; t <= max && unit > 0; t += unit)
 			{
 				if (bar)

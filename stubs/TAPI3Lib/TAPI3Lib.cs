@@ -99,8 +99,6 @@ namespace TAPI3Lib
 
     internal class Address : ITAddress, ITMediaSupport, ITAddressTranslation
     {
-        public const int LINETRANSLATEOPTION_FORCELOCAL = 0x4;
-        public const int LINETRANSLATEOPTION_FORCELD = 0x8;
         private const string LocationsKey = @"Software\Microsoft\Windows\CurrentVersion\Telephony\Locations";
         private readonly int mediaTypes;
 
@@ -188,8 +186,7 @@ namespace TAPI3Lib
             {
                 dial = LdAccess(loc) + loc.InternationalPrefix + country + area + number;
             }
-            else if (area == myArea && (lTranslateOptions & LINETRANSLATEOPTION_FORCELD) == 0
-                     || (lTranslateOptions & LINETRANSLATEOPTION_FORCELOCAL) != 0)
+            else if (area == myArea)
             {
                 dial = loc.LocalAccessCode + number;
             }

@@ -6,7 +6,7 @@
 // ringing), callback requests (CALLBACK ... split=), and the calls ringing now; the staff of a split
 // are its agents in SCall.ini with the states given there, the agent logged in here with its own
 // state. The agent's own figures: its state is read each time the figures go out, its calls are
-// counted by kind (ACD, non-ACD, transferred in, outgoing) from its MessageArrive events.
+// counted by kind (ACD, non-ACD, outgoing, transferred out) from its MessageArrive events.
 // strReturnValue(row, item) answers, for the items sent with SaveDataProcess, the split in row
 // `row` of the agent's splits (in the order the agent joined them) or the agent's own item; 0 for
 // a figure nothing here feeds (agent requests, transfers, overflow), "-1" for an item it does not
@@ -36,8 +36,6 @@ namespace ControlStandIns
         protected string ServerIP = "";
         protected int ServerPort;
         protected string AgentID = "";
-        protected string AgentTel = "";
-        protected string GroupIndex = "";
         /// <summary>Statistic item index by wallboard position, as SaveDataProcess set them.</summary>
         protected readonly Dictionary<int, int> Items = new Dictionary<int, int>();
 
@@ -59,8 +57,7 @@ namespace ControlStandIns
             public char State = 'Z';
             public int Reason;
             public char Ringing, Talking;   // the kind of the call ringing, of the call talked on: A ACD, N non-ACD in, O out; 0 none
-            public bool TransferRinging;
-            public int Answered, Unanswered, TransferIn, TransferOut, NonAcdIn, NonAcdOut;
+            public int Answered, Unanswered, TransferOut, NonAcdIn, NonAcdOut;
             public int AcdTalk, NonAcdInTalk, NonAcdOutTalk, Idle, WrapTime, BreakTime, Wraps, StateTime;
         }
 
@@ -124,9 +121,9 @@ namespace ControlStandIns
             AgentID = (lpszAgtID ?? "").Trim();
         }
 
+        /// <summary>The agent's extension: nothing here needs it.</summary>
         public virtual void SetAgtTel(string lpszAgtTel)
         {
-            AgentTel = lpszAgtTel;
         }
 
         public virtual int GetMsgDef(int lDataIndex)
@@ -166,7 +163,6 @@ namespace ControlStandIns
         /// <summary>The agent's splits have changed: the rows are read again and the figures sent at once.</summary>
         public virtual void MGroupCHG(string strGroupIndex)
         {
-            GroupIndex = strGroupIndex;
             if (connected)
             {
                 Rows();
@@ -259,7 +255,7 @@ namespace ControlStandIns
             {
                 case 3: return Count(own.Answered);
                 case 24: return Count(own.Unanswered);
-                case 7: return Count(own.TransferIn);
+                case 7: return "0";   // transferred in: no call of the SCall stand-in is one
                 case 8: return Count(own.TransferOut);
                 case 13: return Time(own.AcdTalk);
                 case 26: return Time(own.Answered > 0 ? own.AcdTalk / own.Answered : 0);
@@ -367,8 +363,7 @@ namespace ControlStandIns
 
         /// <summary>
         /// Counts the agent's calls from the events the CTI control raises, each by its kind: the call
-        /// type in the caller's data of the call ringing, as the desktop reads it (64, 68, 75, 77 ACD;
-        /// 66, 68, 70, 75, 77 transferred).
+        /// type in the caller's data of the call ringing, as the desktop reads it (64, 68, 75, 77 ACD).
         /// </summary>
         private void Arrived(string message)
         {
@@ -379,7 +374,6 @@ namespace ControlStandIns
                     SCall.Call call = cti.calls.LastOrDefault(c => c.State == 'I');
                     string type = call != null && call.CallerInfo.Length >= 67 ? call.CallerInfo.Substring(65, 2) : "";
                     own.Ringing = new[] { "64", "68", "75", "77" }.Contains(type) ? 'A' : 'N';
-                    own.TransferRinging = new[] { "66", "68", "70", "75", "77" }.Contains(type);
                     break;
                 case "Outgoing Call":
                     own.NonAcdOut++;
@@ -390,7 +384,6 @@ namespace ControlStandIns
                     {
                         if (own.Ringing == 'A') own.Answered++;
                         else own.NonAcdIn++;
-                        if (own.TransferRinging) own.TransferIn++;
                         own.Talking = own.Ringing;
                     }
                     own.Ringing = '\0';
@@ -477,14 +470,6 @@ namespace ControlStandIns
             foreach (_DSCP_WBDEvents sink in Sinks<_DSCP_WBDEvents>())
             {
                 sink.ServerMessage();
-            }
-        }
-
-        protected void OnDisConnectServer(int lErrorCode, string strECode)
-        {
-            foreach (_DSCP_WBDEvents sink in Sinks<_DSCP_WBDEvents>())
-            {
-                sink.DisConnectServer(lErrorCode, strECode);
             }
         }
     }

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Text;
 using System.Text.RegularExpressions;
@@ -196,6 +197,23 @@ public class SiteDatabase : IDisposable
 		for (int i = 0; i < args.Length; i++)
 			cmd.Parameters.AddWithValue("@p" + i, args[i]);
 		return cmd;
+	}
+
+	// The given columns of the rows the condition selects are put back as found when the test ends.
+	public void RestoreLater(string table, string where, params string[] cols)
+	{
+		using (SqlConnection c = new SqlConnection(Conn))
+		using (SqlCommand cmd = new SqlCommand("SELECT " + string.Join(", ", cols) + " FROM " + table + " WHERE " + where, c))
+		{
+			c.Open();
+			using (SqlDataReader rd = cmd.ExecuteReader())
+				while (rd.Read())
+				{
+					object[] values = new object[cols.Length];
+					rd.GetValues(values);
+					Later("UPDATE " + table + " SET " + string.Join(", ", cols.Select((col, i) => col + " = @p" + i)) + " WHERE " + where, values);
+				}
+		}
 	}
 
 	// The site reads the first licence row: leaves only the given one (none for null) while the test runs;

@@ -204,11 +204,15 @@ public class WebPagesSetupTests : IDisposable
 		Assert.Contains("<a href=\"?key=SUPERVISOR_NUM\" class=\"avail\">Supervisor Number</a><span>: 2000</span>", b.Page("ICR_Info.aspx"));
 		Assert.Contains("ICR seq=0 tel= flag=S err=00000 rsv=      data=[ICDINFO        SUPERVISOR_NUM Y2000      ]", CtiPackets("SUPERVISOR_NUM Y2000"));
 
-		// The IVR queue overflow is the group row 00000 the seed ships; its change goes to the CTI server as an MCG packet.
+		// The IVR queue overflow is the group row 00000 the seed ships (put back afterwards); its change goes to the CTI
+		// server as an MCG packet, and the list read again shows the target group's name.
+		db.RestoreLater("SMC_AGENT_GROUP_INFO", "CENTER_ID = '00' AND SECOND_GID = '00000'", "USE_CHK", "WAIT_STATE", "WAIT_MAX_QUEUE_TIME",
+			"TABLE_ID", "WAIT_CENTER_ID", "WAIT_AREA_CODE", "WAIT_PRIMARY_GID", "WAIT_SECOND_GID", "WAIT_DEST_TEL");
 		Assert.Equal("{\"oftrg\":\"[S] A1:P1100:S1120\",\"qtm\":\"60 sec\",\"priority\":\"Queue Msg.\"}",
 			b.Ax("axICR_Info_cs.aspx", "tp", "u", "key", "IVROVERFLOW", "oftp", "G", "priority", "V", "val", "60", "gid", "A1:P1100:S1120", "oftrg", "A1:P1100:S1120"));
 		Assert.Equal("{\"key\" : \"IVROVERFLOW\",\"use\" : \"Y\",\"oftp\" : \"G\",\"oftrg\" : \"A1:P1100:S1120\",\"desc\" : \"Outbound\",\"priority\" : \"V\",\"val\" : \"60\"}",
 			b.Ax("axICR_Info_cs.aspx", "key", "IVROVERFLOW"));
+		Assert.Contains("Overflow: [S] Outbound", b.Page("ICR_Info.aspx"));
 		Assert.Matches("MCG seq=0 .*data=\\[M00000000000000IVR Group {21}YIV00000000A1P1100S1120 {32}GS0{8} {250}0{7}0060", CtiPackets("IVR Group"));
 	}
 

@@ -42,6 +42,13 @@ Public Class CallListsAndFavouritesTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A click on the first row's check box: the grid's event, then the tick it commits.</summary>
+    Private Shared Sub ContentClick(ByVal grid As DataGridView)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(0, 0)})
+        grid.Rows(0).Cells(0).Value = Not CType(grid.Rows(0).Cells(0).Value, Boolean)
+        grid.EndEdit()
+    End Sub
+
     Private Shared Sub CloseAll(ByVal frm As frmACDAgent)
         Dim ticker As frmMessage = CType(frm.childFrmMsgTicker, frmMessage)
         If ticker.childDlgCallLog IsNot Nothing Then CType(ticker.childDlgCallLog, Form).Dispose()
@@ -90,6 +97,16 @@ Public Class CallListsAndFavouritesTests
             Assert.Equal(nBefore + 1, dlg.dgvCallback.Rows.Count)
             Assert.Equal("(800)555-0101", ticker.cbkCalls(0).Callback)
             Dim dteClosed As Date = ticker.cbkCalls(0).DateRec
+
+            ' A tick kept by answering No to leaving the tab is still known: clicked again, it is taken off.
+            ContentClick(dlg.dgvCallback)
+            Dim answerer As New BoxAnswerer()
+            answerer.Answer = DialogResult.No
+            dlg.vstType.SelectedIndex = 0
+            answerer.Stop()
+            Assert.Equal(1, dlg.vstType.SelectedIndex)
+            ContentClick(dlg.dgvCallback)
+            Assert.False(dlg.btnCallClose.Enabled)
 
             CloseFirstCall(dlg, dlg.dgvCallback)
 

@@ -4,7 +4,9 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' File > Options, Hotkeys tab: a key given to an action reaches the agent's hotkey list, its menu
-''' and Data\HotKeyList.xml; a key another action already has is refused and nothing changes.
+''' and Data\HotKeyList.xml; a key another action already has is refused and nothing changes. General
+''' tab: the default break is one of the breaks agents may take. The contact manager and the caller
+''' fields chosen on the CIM and Screen Pop tabs reach the next screen pop.
 ''' </summary>
 Public Class OptionsDialogTests
 
@@ -86,6 +88,7 @@ Public Class OptionsDialogTests
                 Application.DoEvents()
                 Dim dlg As dlgOptions = frm.dlgOpt
                 Assert.Equal("ACT", dlg.cboSelectCIM.Text)
+                Assert.Equal("1 - Personal Break|2 - Meal Break|3 - Training", String.Join("|", dlg.cboBreak.Items.Cast(Of String)()))
                 Assert.Equal("Customer ID", dlg.dgvInfo.Rows(7).Cells("Field").Value)
 
                 ' GoldMine, and Customer ID unticked on the Screen Pop tab.

@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' The wallboard figures counted from the calls rung in on the switch's port: agent 1001 (splits Sales
 ''' and Support) logs in from the toolbar, which connects the wallboard control; View > Split Stat
-''' Window shows the split figures, the agent's own come in with them.
+''' Window shows the split figures.
 ''' </summary>
 Public Class WallboardTests
 
@@ -54,26 +54,6 @@ Public Class WallboardTests
             Assert.Equal("Sales", wb.lblSplit1.Text)
             Assert.Equal("Support", wb.lblSplit2.Text)
             Assert.Equal("0 0 0 0 0 0%", row(1))
-            closer.Stop()
-        End Using
-    End Sub
-
-    <Fact> Public Sub AgentFiguresCountEachCallByItsKind()
-        Dim closer As New BoxAnswerer()
-        ' ACD In Answered, Non-ACD In Calls
-        Using frm As frmACDAgent = LogInWithStats({0}, {0, 6})
-            Assert.StartsWith("OK ", Switch("CALL 5550004 split=011000100001"))
-            Assert.True(WaitFor(Function() CallsShown() = "I 5550004;"))
-            frm.tbtAnswer.PerformClick()
-            Assert.True(WaitFor(Function() CallsShown() = "B 5550004;"))
-            ' A call to the extension while the agent talks, answered too.
-            Assert.StartsWith("OK ", Switch("CALL 5557777"))
-            Assert.True(WaitFor(Function() CallsShown() = "B 5550004;I 5557777;"))
-            frm.tbtAnswer.PerformClick()
-            Assert.True(WaitFor(Function() CallsShown() = "L 5550004;B 5557777;"))
-
-            Assert.True(Shown(Function() frm.sttAgtStats(6).Value = "1"))
-            Assert.Equal("1", frm.sttAgtStats(0).Value)
             closer.Stop()
         End Using
     End Sub

@@ -6,7 +6,8 @@
   <title>System Parameters</title>
   <script type="text/javascript">
     // A parameter of the list (?key=, with &node= for the non-trunk route) is read from axICR_Info_cs as JSON into the
-    // form; Save (tp=u) stores it and answers the stored values as JSON, which go back into the list item; else a message.
+    // form; Save (tp=u) stores it and answers the stored values as JSON, which go back into the list item (the queue
+    // overflow's list is read again); else a message.
     var curKey = '', curNode = '', curItem = null;
 
     function selKey(a) {
@@ -48,6 +49,8 @@
           '&rrule=' + encodeURIComponent(gEi('ddl_1Route').value + gEi('ddl_2Route').value + (gEi('ddl_3Route') ? gEi('ddl_3Route').value : '-'));
       axRequest('axICR_Info_cs.aspx', p, function (text) {
         if (!/^\s*\{/.test(text)) { showMsg(text); return; }
+        // the queue overflow's item shows its target's group name, which only the page reads: the list is read again
+        if (key == 'IVROVERFLOW') { location.reload(); return; }
         var r = JSON.parse(text);
         if (curItem && key == curKey) {
           curItem.className = r.use || curItem.className;
