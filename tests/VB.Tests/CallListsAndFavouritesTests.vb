@@ -27,11 +27,9 @@ Public Class CallListsAndFavouritesTests
         Return CType(ticker.childDlgCallLog, dlgCallLog)
     End Function
 
-    ''' <summary>Ticks the first row as a click on its check box does, then Close Call, answered Yes.</summary>
+    ''' <summary>Ticks the first row (unticked) by a click on its check box, then Close Call, answered Yes.</summary>
     Private Shared Sub CloseFirstCall(ByVal dlg As dlgCallLog, ByVal grid As DataGridView)
-        grid.Rows(0).Cells(0).Value = True
-        dlg.nSelCnt = 1
-        dlg.EnableDialBtn()
+        ContentClick(grid)
         Dim answerer As New BoxAnswerer()
         answerer.Answer = DialogResult.Yes
         Try
