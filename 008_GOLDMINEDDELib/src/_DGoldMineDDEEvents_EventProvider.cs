@@ -114,6 +114,30 @@ namespace GOLDMINEDDELib
 
         public void Dispose()
         {
+            Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    if (m_aEventSinkHelpers != null)
+                    {
+                        int cnt = m_aEventSinkHelpers.Count;
+                        for (int index = 0; index < cnt; index++)
+                        {
+                            _DGoldMineDDEEvents_SinkHelper helper =
+                                (_DGoldMineDDEEvents_SinkHelper)m_aEventSinkHelpers[index];
+                            m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                        }
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
             GC.SuppressFinalize(this);
         }
     }
