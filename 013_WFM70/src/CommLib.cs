@@ -604,6 +604,11 @@ namespace WFM70.Lib
 					charcode[loop] = cVal;
 					break;
 				}
+
+				if( charcode[loop] == 'Z' )
+				{
+					charcode[loop] = '0';
+				}
 			}
 
 			string sTmp = "";
