@@ -86,7 +86,7 @@ namespace WFM70.Conductor {
 
                 while (rdr.Read()) {
                     nodeId = rdr["AGENT_ID"].ToString();
-                    sbHtml.Append(string.Format(strHtml, nodeId, rdr["AGENT_NAME"].ToString()));
+                    sbHtml.Append(string.Format(strHtml, HttpUtility.UrlEncode(nodeId), HttpUtility.HtmlEncode(rdr["AGENT_NAME"].ToString())));
                 }
             }
 
