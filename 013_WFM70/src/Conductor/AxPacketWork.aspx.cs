@@ -97,7 +97,7 @@ namespace WFM70.Conductor
                 return "Error";
             }
 
-            SockLib.GetStringStream(AgtTel, 8);
+            AgtTel = SockLib.GetStringStream(AgtTel, 8);
 
             // Clear Agent Skill
             rs = DoPacketWork("ACC", AgtTel, " ");
