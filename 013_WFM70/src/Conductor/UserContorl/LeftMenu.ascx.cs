@@ -138,12 +138,13 @@ namespace WFM70.Conductor.UserContorl {
 					sLevel = subNode.Attributes["level"].Value;
 					items = sLevel.Split(Convert.ToChar(";"));
 
-					if (iAdmLvl >= items.Length) iAdmLvl = items.Length - 1;
-					if (iAdmLvl == 0) {
-						iAdmLvl = 1;
+					int iLvl = iAdmLvl;
+					if (iLvl > items.Length) iLvl = items.Length;
+					if (iLvl == 0) {
+						iLvl = 1;
 					}
 
-					if (items[iAdmLvl - 1] == "1") {
+					if (items[iLvl - 1] == "1") {
 						sMenu = subNode.Attributes["id"].Value;
 
 						if (!sMenu.Equals("blending")) {
