@@ -112,6 +112,30 @@ namespace WFM70.Conductor
 		{
 			return (value == null) ? "" : value.Replace("'", "''");
 		}
+
+		/// <summary>
+		/// Escape a value for use inside a quoted JSON string
+		/// </summary>
+		/// <param name="value"></param>
+		/// <returns></returns>
+		private static string JsonEscape(string value)
+		{
+			if (value == null)
+				return "";
+			StringBuilder sb = new StringBuilder(value.Length);
+			foreach (char c in value)
+			{
+				if (c == '\\')
+					sb.Append("\\\\");
+				else if (c == '"')
+					sb.Append("\\\"");
+				else if (c < 0x20 || c == '<' || c == '>' || c == '&' || c == '\'')
+					sb.Append("\\u" + ((int)c).ToString("x4"));
+				else
+					sb.Append(c);
+			}
+			return sb.ToString();
+		}
 		
 		private void ShowAgentList()
 		{		
@@ -183,15 +207,15 @@ ORDER BY AGENT_NAME ";
 			else if((e.Item.ItemType == ListItemType.Item) || (e.Item.ItemType == ListItemType.AlternatingItem))
 			{
 				row = (DataRowView)e.Item.DataItem;
-				Header = row["AGENT_ID"].ToString();
+				Header = HttpUtility.HtmlEncode(row["AGENT_ID"].ToString());
 				lnkFormat = "<a href=\"?id={0}&ds={1}&gp={2}&sp={3}\" onclick=\"return getInf(this);\">{0}</a>";
 				e.Item.Cells[2].Text = 
 					String.Format(
 					lnkFormat, 
 					Header, 
-					row["AREA_CODE"].ToString(), 
-					row["PRIMARY_GID"].ToString(), 
-					row["SECOND_GID"].ToString());
+					HttpUtility.HtmlEncode(row["AREA_CODE"].ToString()), 
+					HttpUtility.HtmlEncode(row["PRIMARY_GID"].ToString()), 
+					HttpUtility.HtmlEncode(row["SECOND_GID"].ToString()));
 				Header = (row["USE_CHK"].ToString() == "Y") ? "use" : "disuse";
 				e.Item.Cells[1].Attributes.Add("class", Header);
 				e.Item.Cells[1].Text = "<span class=\"hide\">" + e.Item.Cells[1].Text + "</span>";
@@ -244,16 +268,16 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}' ";
 					gName = GroupCach.GetLastGroupName(curCenter, gid);
 					fgName = GroupCach.GetGroupNames(Conn, curCenter, gid);
 
-					json.Append("\"id\":\"" + key + "\",");
-					json.Append("\"name\":\"" + DR["AGENT_NAME"].ToString() + "\",");
-					json.Append("\"desc\":\"" + DR["REMARK"].ToString() + "\",");
-					json.Append("\"use\":\"" + DR["USE_CHK"].ToString() + "\",");
-					json.Append("\"hndv\":\"" + DR["HANDLEVIP"].ToString() + "\",");
-					json.Append("\"slvl\":\"" + DR["SECURITY_LEVEL"].ToString() + "\",");
-					json.Append("\"noans\":\"" + DR["NO_ANSWER_DISCONNECT"].ToString() + "\",");
-					json.Append("\"gid\":\"" + gid.Replace(";", ":") + "\",");
-					json.Append("\"gname\":\"" + gName + "\",");
-					json.Append("\"gfname\":\"" + fgName + "\"");
+					json.Append("\"id\":\"" + JsonEscape(key) + "\",");
+					json.Append("\"name\":\"" + JsonEscape(DR["AGENT_NAME"].ToString()) + "\",");
+					json.Append("\"desc\":\"" + JsonEscape(DR["REMARK"].ToString()) + "\",");
+					json.Append("\"use\":\"" + JsonEscape(DR["USE_CHK"].ToString()) + "\",");
+					json.Append("\"hndv\":\"" + JsonEscape(DR["HANDLEVIP"].ToString()) + "\",");
+					json.Append("\"slvl\":\"" + JsonEscape(DR["SECURITY_LEVEL"].ToString()) + "\",");
+					json.Append("\"noans\":\"" + JsonEscape(DR["NO_ANSWER_DISCONNECT"].ToString()) + "\",");
+					json.Append("\"gid\":\"" + JsonEscape(gid.Replace(";", ":")) + "\",");
+					json.Append("\"gname\":\"" + JsonEscape(gName) + "\",");
+					json.Append("\"gfname\":\"" + JsonEscape(fgName) + "\"");
 				}
 			}
 			json.Append("}");
