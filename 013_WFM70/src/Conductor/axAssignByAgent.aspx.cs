@@ -264,14 +264,17 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{4}'  ";
                 string[] SplitInfo = split.Split(';');
                 if (SplitInfo.Length >= 5)
                 {
+                    string SplitRet;
                     if (SplitInfo[3] == "1")
                     {
-                        RetStr = UpdateBasicSplit(Conn, Center, AgtId, SplitInfo);
+                        SplitRet = UpdateBasicSplit(Conn, Center, AgtId, SplitInfo);
                     }
                     else
                     {
-                        RetStr = AssignSplit(Conn, Center, AgtId, AgtName, SplitInfo);
+                        SplitRet = AssignSplit(Conn, Center, AgtId, AgtName, SplitInfo);
                     }
+                    if (RetStr.Equals("SUCC"))
+                        RetStr = SplitRet;
                 }
             }
             return RetStr;
