@@ -310,14 +310,17 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{4}'  ";
                 string[] AgentInfo = agent.Split(';');
                 if (AgentInfo.Length >= 4)
                 {
+                    string AgentRet;
                     if (AgentInfo[1] == "1")
                     {
-                        RetStr = UpdateBasicSplit(Conn, Center, DivisionId, GroupId, SplitId, AgentInfo);
+                        AgentRet = UpdateBasicSplit(Conn, Center, DivisionId, GroupId, SplitId, AgentInfo);
                     }
                     else
                     {
-                        RetStr = AssignAgent(Conn, Center, DivisionId, GroupId, SplitId, AgentInfo);
+                        AgentRet = AssignAgent(Conn, Center, DivisionId, GroupId, SplitId, AgentInfo);
                     }
+                    if (RetStr.Equals("SUCC"))
+                        RetStr = AgentRet;
                 }
             }
             return RetStr;
