@@ -278,7 +278,8 @@ WHERE CENTER_ID = '{3}' AND CALL_LOGID = '{4}' ";
 				}
 			}
 			
-			sResult = NotifyAssignToServer();
+			string sNotifyResult = NotifyAssignToServer();
+			if(sResult == "SUCC") sResult = sNotifyResult;
 			
 			return sResult;
 		}
