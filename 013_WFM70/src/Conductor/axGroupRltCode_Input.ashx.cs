@@ -289,7 +289,7 @@ WHERE RESULT_CODE1 = '{0}' AND RESULT_CODE2 = '{1}' ";
 			string sConn = ConnectString;
 
 			// 사용중인 코드는 삭제 불가
-			if(IsAssignedCode(sConn, sMinor))
+			if(IsAssignedCode(sConn, sMinor) || (sType != "l" && IsAssignedMajor(sConn, sMajor)))
 			{
 				string sMsg = "Cannot delete this code because it's being used by Split";
 				return sResult = sMsg;
@@ -318,6 +318,15 @@ WHERE RESULT_CODE1 = '{0}' AND RESULT_CODE2 = '{1}' ";
 
 			// COUNT(*) returns int, so the cast matches the scalar type.
 			int confg = (int)WfmDbHelper.WfmExecuteScalar(Conn, sSQL);
+
+			return confg > 0;
+		}
+
+		private bool IsAssignedMajor(string Conn, string Major)
+		{
+			string sSQL = "SELECT COUNT(*) CNT FROM SMC_GROUP_RESULT_CODE WHERE RESULT_CODE1 = @major ";
+
+			int confg = (int)WfmDbHelper.WfmExecuteScalar(Conn, sSQL, new SqlParameter("@major", Major));
 
 			return confg > 0;
 		}
