@@ -14,6 +14,8 @@ namespace WFM70.Conductor
 	/// </summary>
 	public class axGroupRlt_Code_Assign : WFM70.Conductor.ConBasePage
 	{
+		private string sDeleteError = "";
+
 		/// <summary>
 		/// tp "s" returns the assigned codes. Any other value, including a missing one, replaces
 		/// the assignment.
@@ -71,6 +73,8 @@ namespace WFM70.Conductor
 			// 기존의 Completion Code 배정 내역 삭제
 			if(DeleteOldCodes(sDivision, sGroup, sSplit))
 				sResult = ModeCompCode(sDivision, sGroup, sSplit);
+			else
+				sResult = sDeleteError;
 
 			return sResult;
 		}
@@ -92,7 +96,8 @@ WHERE CENTER_ID='{0}' AND AREA_CODE='{1}' AND PRIMARY_GID='{2}' AND SECOND_GID='
 			try {
 				WfmDbHelper.WfmExecuteNonQuery(conn, sSQL);
 				result = true;
-			} catch {
+			} catch(Exception ex) {
+				sDeleteError = ex.Message;
 				result = false;
 			}
 
