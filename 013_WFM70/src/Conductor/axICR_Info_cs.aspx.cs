@@ -91,7 +91,7 @@ WHERE CENTER_ID = '{0}' AND SECOND_GID = '{1}' ";
 
             StringBuilder retJSon = new StringBuilder();
             retJSon.Append("{");
-            string[] cols = new string[6];
+            string[] cols = { "", "", "", "", "", "" };
 
             using (SqlDataReader reader = WfmDbHelper.WfmExecuteReader(connStr, qryStr))
             {
@@ -124,7 +124,8 @@ WHERE CENTER_ID = '{0}' AND SECOND_GID = '{1}' ";
             string centerID = CurCenter;
 
             string qryStr =
-                  "SELECT SECTION, USECHK, VALUE, REMARK FROM SMC_INI WHERE KEYWORD = '" + SqlText(Keyword) + "' ";
+                  "SELECT SECTION, USECHK, VALUE, REMARK FROM SMC_INI WHERE CENTER_ID = '" + centerID +
+                  "' AND KEYWORD = '" + SqlText(Keyword) + "' ";
             StringBuilder retJSon = new StringBuilder();
             retJSon.Append("{");
 
@@ -288,7 +289,7 @@ WHERE CENTER_ID = '{3}' AND KEYWORD = '{4}' ";
                 candidateuse = (candidateuse == "Y") ? "avail" : "unavail";
                 retJSon = "{";
                 retJSon += String.Format("\"val\":\"{0} {2}\",\"use\":\"{1}\",\"desc\":\"{3}\"",
-                    candidateval, candidateuse, timeunit, candidateremark); 
+                    HttpUtility.HtmlEncode(candidateval), candidateuse, timeunit, HttpUtility.HtmlEncode(candidateremark)); 
                 retJSon += "}";
             }
             catch (Exception ex)
