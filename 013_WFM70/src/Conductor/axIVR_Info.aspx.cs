@@ -89,6 +89,12 @@ namespace WFM70.Conductor
       return (Value == null)? null : Value.Replace("'", "''");
     }
 
+    // JSON 문자열 값의 특수문자를 이스케이프
+    private static String EscapeJson(String Value)
+    {
+      return (Value == null)? null : Value.Replace("\\", "\\\\").Replace("\"", "\\\"").Replace("\r", "\\r").Replace("\n", "\\n").Replace("\t", "\\t");
+    }
+
     private void ShowIVRList()
     {
       String sCenter   = CurCenter;
@@ -142,7 +148,7 @@ ORDER BY SVC_NAME ";
         
         String sLink ="<a href=\"?id={0}&amp;ds={1}&amp;gp={2}&sp={3}\" title=\"{0}\" onclick=\"return getInf(this);\">{4}</a>";
         e.Item.Cells[3].Text = String.Format(sLink, sCode, drItemView["AREA_CODE"].ToString(),
-          drItemView["PRIMARY_GID"].ToString(), drItemView["SECOND_GID"].ToString(), sName);
+          drItemView["PRIMARY_GID"].ToString(), drItemView["SECOND_GID"].ToString(), HttpUtility.HtmlEncode(sName));
 
 
         String sClass = (drItemView["USE_CHK"].ToString() == "Y")? "use" : "disuse";
@@ -184,12 +190,12 @@ FROM SMC_VMS_SVC WHERE CENTER_ID = '{0}' AND SVC_CODE = '{1}' ";
           sGid = sGid.Replace(";", ":");
 
           sbResult.Append("\"id\" : \"" + sSvcId + "\",");
-          sbResult.Append("\"name\" : \"" + drResult["SVC_NAME"].ToString() + "\",");
-          sbResult.Append("\"desc\" : \"" + drResult["REMARK"].ToString() + "\",");
-          sbResult.Append("\"use\" : \"" + drResult["USE_CHK"].ToString() + "\",");
-          sbResult.Append("\"gid\" : \"" + sGid + "\",");
-          sbResult.Append("\"gname\" : \"" + sLastGName + "\",");
-          sbResult.Append("\"gfname\" : \"" + sFullGName + "\"");
+          sbResult.Append("\"name\" : \"" + EscapeJson(drResult["SVC_NAME"].ToString()) + "\",");
+          sbResult.Append("\"desc\" : \"" + EscapeJson(drResult["REMARK"].ToString()) + "\",");
+          sbResult.Append("\"use\" : \"" + EscapeJson(drResult["USE_CHK"].ToString()) + "\",");
+          sbResult.Append("\"gid\" : \"" + EscapeJson(sGid) + "\",");
+          sbResult.Append("\"gname\" : \"" + EscapeJson(sLastGName) + "\",");
+          sbResult.Append("\"gfname\" : \"" + EscapeJson(sFullGName) + "\"");
         }
       }
 
