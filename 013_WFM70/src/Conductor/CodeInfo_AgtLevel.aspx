@@ -17,6 +17,7 @@
     }
 
     function fillForm(text) {
+      if (text.charAt(0) != '{') { showMsg(text); return; }
       var r = JSON.parse(text);
       gEi('tb_name').value = r.name || ''; gEi('tb_desc').value = r.desc || '';
       var span = curLink.parentNode.getElementsByTagName('span')[0];

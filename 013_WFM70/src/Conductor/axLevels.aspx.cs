@@ -21,7 +21,8 @@ namespace WFM70.Conductor
       if (sType == "u")
         sResult = SaveLevelInfo();
 
-      sResult = RetrieveLevelInfo();
+      if (sResult == "SUCC")
+        sResult = RetrieveLevelInfo();
 
       Response.Clear();
       Response.Write(sResult);
