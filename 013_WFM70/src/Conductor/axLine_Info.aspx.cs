@@ -330,13 +330,14 @@ VALUES (@linetype, @telno, @use, @pbxno, @ars, @center, @ip, @trunkrtype, '') ";
 			int start = CommLib.StrToInt(StartNum, 0);
 			int end = CommLib.StrToInt(EndNum, 0);
 			string sNum = "0";
-			// The range includes both ends. Each number is rebuilt from the int, so a leading zero
-			// in snum is not kept. Only the last InsertOnePort result is returned, so earlier
-			// messages are overwritten.
+			// The range includes both ends. Each number is rebuilt from the int; when snum and enum
+			// have the same length, it is padded with leading zeros to that length. The first
+			// InsertOnePort message that is not "SUCC" is returned.
 			for (int i = start; i <= end; i++)
 			{
-				sNum = i.ToString();
-				sProc = InsertOnePort(Conn, Center, PortType, sNum, SysIp, Node, UseChk, Rule);
+				sNum = (StartNum.Length == EndNum.Length) ? i.ToString().PadLeft(StartNum.Length, '0') : i.ToString();
+				string sRet = InsertOnePort(Conn, Center, PortType, sNum, SysIp, Node, UseChk, Rule);
+				if (sProc == "SUCC") sProc = sRet;
 			}
 
 			return sProc;
