@@ -91,19 +91,29 @@ namespace WFM70.Conductor
 				if(dr.Read())
 				{
 					a_lvl = dr["AGENT_LEVEL"].ToString();
-					sb.Append("\"use\" : \""+dr["USE_CHK"].ToString()+"\",");
-					sb.Append("\"id\" : \""+dr["AGENT_ID"].ToString()+"\",");
-					sb.Append("\"stp\" : \""+m_sSupervisorType+"\",");
-					sb.Append("\"name\" : \""+dr["AGENT_NAME"].ToString()+"\",");
-					sb.Append("\"lvl\" : \""+a_lvl+"\",");
-					sb.Append("\"lname\" : \""+m_sManager.GetStringRes("Supervisor_Level")+" "+a_lvl+"\",");
-					sb.Append("\"adel\" : \""+dr["AGENT_LEVEL1"].ToString()+"\",");
-					sb.Append("\"cdel\" : \""+dr["AGENT_LEVEL2"].ToString()+"\",");
-					sb.Append("\"desc\" : \""+dr["REMARK"].ToString()+"\"");
+					sb.Append("\"use\" : \""+JsonEsc(dr["USE_CHK"].ToString())+"\",");
+					sb.Append("\"id\" : \""+JsonEsc(dr["AGENT_ID"].ToString())+"\",");
+					sb.Append("\"stp\" : \""+JsonEsc(m_sSupervisorType)+"\",");
+					sb.Append("\"name\" : \""+JsonEsc(dr["AGENT_NAME"].ToString())+"\",");
+					sb.Append("\"lvl\" : \""+JsonEsc(a_lvl)+"\",");
+					sb.Append("\"lname\" : \""+JsonEsc(m_sManager.GetStringRes("Supervisor_Level")+" "+a_lvl)+"\",");
+					sb.Append("\"adel\" : \""+JsonEsc(dr["AGENT_LEVEL1"].ToString())+"\",");
+					sb.Append("\"cdel\" : \""+JsonEsc(dr["AGENT_LEVEL2"].ToString())+"\",");
+					sb.Append("\"desc\" : \""+JsonEsc(dr["REMARK"].ToString())+"\"");
 				}
 			}
 			sb.Append("}");
 			return sb.ToString();			
+		}
+		private static string JsonEsc(string s)
+		{
+			StringBuilder b = new StringBuilder();
+			foreach(char c in s){
+				if(c=='\\' || c=='"') b.Append('\\').Append(c);
+				else if(c < ' ') b.Append("\\u").Append(((int)c).ToString("x4"));
+				else b.Append(c);
+			}
+			return b.ToString();
 		}
 		private void ShowSupervisorList()
 		{
@@ -151,7 +161,7 @@ namespace WFM70.Conductor
 				DataRowView drv = (DataRowView)e.Item.DataItem;
 				string id = drv["AGENT_ID"].ToString();
 				string format = "<a href=\"?id={0}&amp;stp={1}\" onclick=\"return getInf(this);\">{0}</a>";
-				e.Item.Cells[2].Text = string.Format(format, id, m_sSupervisorType);
+				e.Item.Cells[2].Text = string.Format(format, HttpUtility.HtmlEncode(id), HttpUtility.HtmlEncode(m_sSupervisorType));
 				string use = drv["USE_CHK"].ToString()=="Y"? "use" : "disuse";
 				e.Item.Cells[1].Attributes.Add("class", use);
 				e.Item.Cells[1].Text = "<span class=\"hide\">"+e.Item.Cells[1].Text+"</span>";
