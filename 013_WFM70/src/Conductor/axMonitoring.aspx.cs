@@ -9,10 +9,13 @@ namespace WFM70.Conductor
 
 	public class axMonitoring : ConBasePage
 	{
+		private static readonly object _moniLock = new object();
+
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 			string sSvl = (Request["svl"] != null)? Request["svl"] : "5";
 			bool bStart = true;
+			lock(_moniLock){
 			if(Global._moniClient == null) bStart = StartWallboardThread();
 			Response.Clear();
 			if(bStart){
@@ -28,6 +31,7 @@ namespace WFM70.Conductor
 			}
 			else{
 				Response.Write("Server Error");
+			}
 			}
 			Response.End();
 		}
@@ -67,6 +71,7 @@ namespace WFM70.Conductor
 			}
 			catch(Exception)
 			{
+				Global._moniClient = null;
 				bStart = false;
 			}
 			return bStart;
