@@ -317,7 +317,8 @@ SELECT ISNULL(DEFAULT_WRAPUP_TIME, 10) DWT FROM SMC_AGENT_GROUP_INFO
 WHERE CENTER_ID = '{0}' AND AREA_CODE = '{1}' AND PRIMARY_GID = '{2}' AND SECOND_GID = '{3}' ";
 			query = string.Format(query, EscapeSql(Center), EscapeSql(Division), EscapeSql(PGID), EscapeSql(SGID)); 
 
-			int nDWT = (int)WfmDbHelper.WfmExecuteScalar(connstr, query);
+			object oDWT = WfmDbHelper.WfmExecuteScalar(connstr, query);
+			int nDWT = (oDWT == null || oDWT is DBNull) ? 10 : (int)oDWT;
 			return nDWT.ToString();
 		}
 
@@ -343,7 +344,7 @@ UPDATE SMC_AGENT_INFO SET AGENT_NAME = @name,
  BLEND_USE = 'N', 
  NO_ANSWER_DISCONNECT = @noans, USE_CHK = @use, REMARK = @remark,
  PCLESS_AGENT_TELNO = @telno, 
- PCLESS_AGENT_WRAPUP_TIME = (SELECT DEFAULT_WRAPUP_TIME FROM SMC_AGENT_GROUP_INFO WHERE AREA_CODE = @area AND PRIMARY_GID = @pgroup AND SECOND_GID = @sgroup), 
+ PCLESS_AGENT_WRAPUP_TIME = (SELECT DEFAULT_WRAPUP_TIME FROM SMC_AGENT_GROUP_INFO WHERE CENTER_ID = @center AND AREA_CODE = @area AND PRIMARY_GID = @pgroup AND SECOND_GID = @sgroup), 
  AGENT_SKILL = @viphandle, AGENT_LEVEL1 = @skill
 WHERE CENTER_ID = @center AND AGENT_ID = @id ";
 			SqlParameter[] sqlParams = new SqlParameter[12];
