@@ -432,8 +432,10 @@ VALUES(@center, @area, @pgid, @sgid, @name, @type, @use, @acdport, @defwutime,
 				}
 
 				string[] arrayDE = s_OFDest.Split(':');
-				s_OFDest = "";
-				arrayDest = arrayDE;
+				if(arrayDE.Length >= 3) {
+					s_OFDest = "";
+					arrayDest = arrayDE;
+				}
 			}
 
 			if(s_OFUse == "N")
