@@ -27,8 +27,8 @@ namespace WFM70
 			// A non-blank instance is joined with a backslash, e.g. Database "db1" and
 			// InstanceName "WFM" give server=db1\WFM. A blank one leaves only the server name.
 			if (InstanceName.Length > 0) InstanceName = "\\" + InstanceName;
-			string strConn = "server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<password>;";
-			strConn = string.Format(strConn, Database, InstanceName);
+			string strConn = "server={0}{1}; database=ACDDB; User ID={2}; Password={3};";
+			strConn = string.Format(strConn, Database, InstanceName, ConfigurationSettings.AppSettings["DBUserID"], ConfigurationSettings.AppSettings["DBPassword"]);
 
 			// This one command and connection serve every Execute method, so each call overwrites
 			// the connection, type and text set by the one before.

@@ -356,8 +356,8 @@ WHERE AGENT_ID = '{0}' AND AGENT_SKILL = '999' AND USE_CHK = 'Y' ";
 
 				instName = instName.ToLower() == "local" ? "(local)" : instName;
 
-				string conFmt = @"server={0}{1}; database=ACDDB; User ID=acdUser0; Password=<db-password>;";
-				m_SysInfo.DBConnection = string.Format(conFmt, instName, dbName );
+				string conFmt = @"server={0}{1}; database=ACDDB; User ID={2}; Password={3};";
+				m_SysInfo.DBConnection = string.Format(conFmt, instName, dbName, System.Configuration.ConfigurationSettings.AppSettings[ "DBUserID" ], System.Configuration.ConfigurationSettings.AppSettings[ "DBPassword" ] );
 
 				return true;
 			}
