@@ -389,7 +389,7 @@ namespace WFM70
 			// that to 9, and maxTick becomes 90.
 			if(numTicks*tickStep<maxTick-minTick)
 				numTicks++;
-			this.maxTick=numTicks*tickSpace;
+			this.maxTick=minTick+numTicks*tickSpace;
 		}
 		/// <summary>
 		/// Each series is read for indexes 0 to seriesSize-1, the length of the longest series
@@ -449,10 +449,10 @@ namespace WFM70
 				ComputeTicks();
 
 			// Sizes are in pixels. Each pass shrinks the title by 2 px until it fits the bitmap
-			// width.
+			// width or cannot shrink further.
 			int newFontSize=titleFontSize;
             Font titleFont=new Font(this.fontFamily,newFontSize,FontStyle.Bold,GraphicsUnit.Pixel);
-            while(g.MeasureString(graphTitle,titleFont).Width>maxWidth)
+            while(newFontSize>2 && g.MeasureString(graphTitle,titleFont).Width>maxWidth)
 			{
                 newFontSize-=2;
 				titleFont=new Font(this.fontFamily,newFontSize,FontStyle.Bold,GraphicsUnit.Pixel);
@@ -674,11 +674,13 @@ namespace WFM70
 			}
 			int itemV=5+labelHeight;
 			int itemH=labelHeight+5+(maxValueLength==0?0:maxValueLength+5)+maxLabelLength+5;
-			// Example: width 500 with 95 px items fits 475/95 = 5 per row. At least one item must
-			// fit, because the row count below divides by this.
+			// Example: width 500 with 95 px items fits 475/95 = 5 per row. At least one item is
+			// kept per row, because the row count below divides by this.
 			int numItemsPerRow=(int)((maxWidth-25)/(float)itemH);
 			if(numItemsPerRow>graphLegend.Count)
 				numItemsPerRow=graphLegend.Count;
+			if(numItemsPerRow<1)
+				numItemsPerRow=1;
 			// The row count rounds up: 7 items at 5 per row need 2 rows.
 			int numRows=graphLegend.Count/numItemsPerRow+(graphLegend.Count%numItemsPerRow==0?0:1);
 			totalHeight=itemV*numRows+5;
@@ -1091,9 +1093,8 @@ namespace WFM70
 							this.barHeight=this.GetBarHeight(this.tmpSeries.GetData(this.s),yScale);
 							this.barL=this.xApexPoint+barSpace/2+this.s*(this.barWidth+barSpace);
 							if(this.barHeight>this.yAxisHeight)
-								this.barT=yApexPoint-this.yAxisHeight;
-							else
-								this.barT=yApexPoint-this.barHeight;
+								this.barHeight=this.yAxisHeight;
+							this.barT=yApexPoint-this.barHeight;
 							this.DrawOneBar(g,this.barL,this.barT,this.barWidth,this.barHeight,GetColor(this.s));						
 						}
 					}
@@ -1137,9 +1138,8 @@ namespace WFM70
 							this.barHeight=this.GetBarHeight(this.tmpSeries.GetData(this.s),yScale);
 							this.barL=this.tickXLocation-this.dataPlotSize/2+this.s*this.barWidth;
 							if(this.barHeight>this.yAxisHeight)
-								this.barT=yApexPoint-this.yAxisHeight;
-							else
-								this.barT=yApexPoint-this.barHeight;
+								this.barHeight=this.yAxisHeight;
+							this.barT=yApexPoint-this.barHeight;
 							// Colour follows the point index, matching the legend swatch index.
 							this.DrawOneBar(g,this.barL,this.barT,this.barWidth,this.barHeight,GetColor(this.s));						
 						}
@@ -1217,6 +1217,8 @@ namespace WFM70
 					this.tickYLocation=yApexPoint-(y*this.seriesSpace-this.seriesSpace/2);
 					for(this.s=0;this.s<this.seriesSize;this.s++)
 					{
+						if(tmpSeries.GetData(this.s)<0)
+							continue;
 						this.barWidth=this.GetBarHeight(tmpSeries.GetData(this.s),xScale);
 						// Point 0 is the bottom bar of the group, and the group is centred on the
 						// series tick.
@@ -1234,6 +1236,8 @@ namespace WFM70
 						this.tickYLocation=this.yApexPoint-(this.y*this.seriesSpace-this.seriesSpace/2);
 						for(this.s=0;this.s<this.seriesSize;this.s++)
 						{
+							if(this.tmpSeries.GetData(this.s)<0)
+								continue;
 							this.barWidth=this.GetBarHeight(this.tmpSeries.GetData(this.s),xScale);
 							this.barT=this.tickYLocation+this.dataPlotSize/2-(this.s+1)*this.barHeight;
 							if(this.barWidth>this.xAxisWidth)
@@ -1323,7 +1327,8 @@ namespace WFM70
 				tmpSeries=(GraphSeries)graphSeries[j-1];
 				total=0;
 				for(int i=0;i<seriesSize;i++)
-					total+=tmpSeries.GetData(i);
+					if(tmpSeries.GetData(i)>0)
+						total+=tmpSeries.GetData(i);
 				if(graphSeries.Count==1)
 				{
 					xCenter=xApexPoint+xAxisWidth/2-diameter;
