@@ -62,7 +62,7 @@ namespace WFM70
             // Each entry is one statement, var NAME = "text";, with no line breaks between
             // entries. The resource text is placed between the double quotes as it is.
             StringBuilder strFile = new StringBuilder();
-            StringManager strMgr = new StringManager();
+            StringManager strMgr = new StringManager(name);
 
             // Words used as column and field captions. These variable names are what including
             // scripts read, so renaming one means changing every script that uses it.
