@@ -93,6 +93,7 @@ namespace WFM70.Lib
 					m_oClient = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
 				}
 
+				connectDone.Reset();
 				m_oClient.BeginConnect( remoteEP, 
 					new AsyncCallback(ConnectCallback), m_oClient);
 				// Waits at most 3 seconds for ConnectCallback. The Connected check below, not the
@@ -177,6 +178,14 @@ namespace WFM70.Lib
 				// Read data from the remote device.
 				int bytesRead = client.EndReceive(ar);
 
+				if( bytesRead == 0 )
+				{
+					ShutDownClient();
+					receiveDone.Set();
+
+					return;
+				}
+
 				// response holds only the latest chunk, decoded as ASCII; each receive overwrites
 				// it.
 				response = Encoding.ASCII.GetString(state.buffer, 0, bytesRead);
@@ -220,6 +229,7 @@ namespace WFM70.Lib
 			{
 				response = DateTime.Now.ToString("HH:mm:ss") +"\r\n Send fail" + se.Message;
 				ShutDownClient();
+				sendDone.Set();
 			}
 		}
 
@@ -228,7 +238,10 @@ namespace WFM70.Lib
 			// 연결 되어 에지 않으면 다시 연결 요청
 			if( m_oClient == null || !m_oClient.Connected )
 			{
-				Connect();
+				if( _oThread == null || !_oThread.IsAlive )
+				{
+					Start();
+				}
 			}
 
 			// Stamps the read time that ReceiveCallback measures its reply window from. The
@@ -274,6 +287,11 @@ namespace WFM70.Lib
 				Send(m_oClient, req.PacketStream);
 				// Blocks until SendCallback signals; neither wait here has a timeout.
 				sendDone.WaitOne();
+
+				if( m_oClient == null || !m_oClient.Connected )
+				{
+					return;
+				}
 
 				Receive(m_oClient);
 				receiveDone.WaitOne();
