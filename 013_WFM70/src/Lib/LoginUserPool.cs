@@ -27,15 +27,19 @@ namespace WFM70.Lib
 		public void Refresh()
 		{
 			DateTime remTime = DateTime.Now.AddMinutes( -10 ) ;
-			string[] ids = this.GetIds();
-			foreach ( string id in ids )
+			lock ( LPOOL_LOCK )
 			{
-				UserInfoData user = (UserInfoData) _UserHash[ id ];
-
-				if ( user.LastAccessTime < remTime )
+				string[] ids = this.GetIds();
+				foreach ( string id in ids )
 				{
-					this._UserHash.Remove( id );
+					UserInfoData user = (UserInfoData) _UserHash[ id ];
+
+					if ( user.LastAccessTime < remTime )
+					{
+						this._UserHash.Remove( id );
+					}
 				}
+				_userCnt = _UserHash.Count;
 			}
 		}
 
@@ -46,13 +50,16 @@ namespace WFM70.Lib
 
 		public string[] GetIds()
 		{
-			string[] ids = new string[ Count ]; 
-			int i = 0;
-			foreach ( string id in _UserHash.Keys )
+			lock ( LPOOL_LOCK )
 			{
-				ids[i++] = id;
+				string[] ids = new string[ Count ]; 
+				int i = 0;
+				foreach ( string id in _UserHash.Keys )
+				{
+					ids[i++] = id;
+				}
+				return ids;
 			}
-			return ids;
 		}
 
 		public UserInfoData[] GetUsers()
@@ -78,7 +85,7 @@ namespace WFM70.Lib
 
 		public void ReplaceUser( string sUserKey, UserInfoData sUser, string proceName )
 		{
-			lock ( _UserHash )
+			lock ( LPOOL_LOCK )
 			{
 				if ( _UserHash.ContainsKey( sUserKey ) )
 				{
@@ -128,7 +135,7 @@ namespace WFM70.Lib
 		public bool IsFull( string moduleType )
 		{
 			int cnt = 0;
-			lock ( _UserHash )
+			lock ( LPOOL_LOCK )
 			{
 				string[] ids = GetIds();
 				foreach ( string id in ids )
