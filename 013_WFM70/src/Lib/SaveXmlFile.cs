@@ -76,7 +76,7 @@ namespace WFM70.Lib
 
         XmlNode node = doc.SelectSingleNode(xpath);
         string[] permits = node.Attributes["level"].Value.Split(new char[] { ';' });
-        if (permit >= permits.Length) return "Menu file has invalid level format!";
+        if (permit > permits.Length) return "Menu file has invalid level format!";
         permits[permit - 1] = val;
         node.Attributes["level"].Value = string.Join(";", permits);
 
