@@ -88,27 +88,34 @@ namespace WFM70.Lib
       {
         msg = data.Substring(25, 8).Trim();
         cmd = data.Substring(33, 8);
-        if (_reqList.Count == MAX_MSG_CNT)
+        lock (_reqList)
         {
-          _reqList.RemoveAt(0);
-        }
-        if (_reqList.ContainsKey(msg))
-        {
-          SortedList cmds = (SortedList)_reqList[msg];
-          if (cmds.ContainsKey(cmd))
+          if (_reqList.Count == MAX_MSG_CNT)
           {
-            ((AdmCommandInfo)cmds[cmd])._recvData = data;
+            _reqList.RemoveAt(0);
+          }
+          if (_reqList.ContainsKey(msg))
+          {
+            SortedList cmds = (SortedList)_reqList[msg];
+            if (cmds.ContainsKey(cmd))
+            {
+              ((AdmCommandInfo)cmds[cmd])._recvData = data;
+            }
           }
         }
       }
+      handler.Close();
     }
 
     public SortedList IndexOfCommand(string admid)
     {
       SortedList s = null;
-      if (_reqList.ContainsKey(admid))
+      lock (_reqList)
       {
-        s = (SortedList)_reqList[admid];
+        if (_reqList.ContainsKey(admid))
+        {
+          s = (SortedList)_reqList[admid];
+        }
       }
       return s;
     }
@@ -116,42 +123,51 @@ namespace WFM70.Lib
     public void AddCommand(Object admid, AdmCommandInfo cinfo)
     {
       SortedList lstCmd = null;
-      if (_reqList.ContainsKey(admid))
+      lock (_reqList)
       {
-        lstCmd = (SortedList)_reqList[admid];
-        lstCmd.Add(cinfo._cmmdID, cinfo);
-      }
-      else
-      {
-        lstCmd = new SortedList();
-        lstCmd.Add(cinfo._cmmdID, cinfo);
-        _reqList.Add(admid, lstCmd);
+        if (_reqList.ContainsKey(admid))
+        {
+          lstCmd = (SortedList)_reqList[admid];
+          lstCmd.Add(cinfo._cmmdID, cinfo);
+        }
+        else
+        {
+          lstCmd = new SortedList();
+          lstCmd.Add(cinfo._cmmdID, cinfo);
+          _reqList.Add(admid, lstCmd);
+        }
       }
     }
 
     public void RemoveCommand(object admid, string cmdid)
     {
-      if (_reqList.ContainsKey(admid))
+      lock (_reqList)
       {
-        SortedList s = (SortedList)_reqList[admid];
-        if (s == null)
+        if (_reqList.ContainsKey(admid))
         {
-          return;
-        }
-        if (s.ContainsKey(cmdid))
-        {
-          s.Remove(cmdid);
-          s.TrimToSize();
+          SortedList s = (SortedList)_reqList[admid];
+          if (s == null)
+          {
+            return;
+          }
+          if (s.ContainsKey(cmdid))
+          {
+            s.Remove(cmdid);
+            s.TrimToSize();
+          }
         }
       }
     }
 
     public void ClearCommand(object admid)
     {
-      if (_reqList.ContainsKey(admid))
+      lock (_reqList)
       {
-        _reqList.Remove(admid);
-        _reqList.TrimToSize();
+        if (_reqList.ContainsKey(admid))
+        {
+          _reqList.Remove(admid);
+          _reqList.TrimToSize();
+        }
       }
     }
   }
