@@ -307,7 +307,7 @@ WHERE AGENT_ID = '{0}' AND AGENT_SKILL = '999' AND USE_CHK = 'Y' ";
 
 		private System.Globalization.CultureInfo GetCurrentCulture()
 		{
-			string strCurrentCulture = Request.UserLanguages[0];
+			string strCurrentCulture = (Request.UserLanguages != null && Request.UserLanguages.Length > 0) ? Request.UserLanguages[0] : "en";
 			strCurrentCulture = strCurrentCulture.Split(';')[0];
 
 			if (strCurrentCulture.Substring(0, 2).Equals("en"))
@@ -316,7 +316,14 @@ WHERE AGENT_ID = '{0}' AND AGENT_SKILL = '999' AND USE_CHK = 'Y' ";
 				strCurrentCulture="en";
 			}
 
-			return new System.Globalization.CultureInfo(strCurrentCulture);
+			try
+			{
+				return new System.Globalization.CultureInfo(strCurrentCulture);
+			}
+			catch (ArgumentException)
+			{
+				return System.Globalization.CultureInfo.InvariantCulture;
+			}
 		}
 
 		private int GetUserLimite( string Conn, string Module )

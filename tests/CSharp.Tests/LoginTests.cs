@@ -55,7 +55,8 @@ public class LoginTests : IDisposable
 		string id = "t12s" + DateTime.Now.ToString("MMddHHmmss");
 		db.AddSupervisor(id, "pw3", 3, "01");
 
-		SiteSession first = new SiteSession();
+		// The first browser names no language: the site takes its default.
+		SiteSession first = new SiteSession { Language = null };
 		first.Login(id, "pw3");
 		Assert.Equal("/Conductor/Main.aspx", new Uri(new Uri(SiteSession.SiteUrl), first.Location).AbsolutePath);
 		first.Get("Conductor/Main.aspx");

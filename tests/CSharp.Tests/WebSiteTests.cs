@@ -65,10 +65,8 @@ public class WebSiteTests
 		Assert.Contains("/Lib/OWC_Handler.ashx", added);
 		Assert.Contains("OWC_Handler.ProcessRequest", added);
 
-		// An AJAX request (ws=ajax) gets the error page's address as script instead; the login
-		// page throws when the browser names no language.
-		b.Language = null;
-		page = b.Get("Default.aspx?ws=ajax");
+		// An AJAX request (ws=ajax) gets the error page's address as script instead.
+		page = b.Request("Lib/OWC_Handler.ashx", "ws=ajax");
 		Assert.Equal("location.href = '../Lib/ErrorPage.aspx'", page);
 	}
 }

@@ -19,13 +19,21 @@ namespace WFM70.Lib
     {
       HttpContext page = HttpContext.Current;
 
-      string[] langArr = page.Request.UserLanguages[0].Split(new char[]{';'});
+      string[] langUser = page.Request.UserLanguages;
+      string[] langArr = (langUser != null && langUser.Length > 0) ? langUser[0].Split(new char[]{';'}) : new string[]{""};
       string langString = langArr[0];
       int pos = langString.IndexOf("-");
       if (pos > 0)
         langString = langString.Substring(0, pos);
       
-      this.ci = CultureInfo.CreateSpecificCulture(langString);
+      try
+      {
+        this.ci = CultureInfo.CreateSpecificCulture(langString);
+      }
+      catch (ArgumentException)
+      {
+        this.ci = CultureInfo.InvariantCulture;
+      }
       this.resManager = new ResourceManager(ResFile, Assembly.GetExecutingAssembly());
     }
 
