@@ -350,6 +350,7 @@ namespace WFM70.Lib
             }
             catch
             {
+                if (connection != null) connection.Close();
                 throw;
             }
         }
