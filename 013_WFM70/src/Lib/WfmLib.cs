@@ -527,13 +527,15 @@ namespace WFM70.Lib
 
 			// FileMode.Append creates the file when missing but not the Log folder, which must
 			// already exist. Append is allowed only with FileAccess.Write.
-			FileStream fs = new FileStream(filename, FileMode.Append, FileAccess.Write);
+			using (FileStream fs = new FileStream(filename, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
 			// Encoding.Default is the server's ANSI code page.
-			StreamWriter m_streamWriter = new StreamWriter(fs, Encoding.Default);
-			// The timestamp uses the current culture's default date and time format.
-			m_streamWriter.WriteLine(DateTime.Now.ToString()+" : "+message);
-			m_streamWriter.Flush();
-			m_streamWriter.Close();
+			using (StreamWriter m_streamWriter = new StreamWriter(fs, Encoding.Default))
+			{
+				// The timestamp uses the current culture's default date and time format.
+				m_streamWriter.WriteLine(DateTime.Now.ToString()+" : "+message);
+				m_streamWriter.Flush();
+				m_streamWriter.Close();
+			}
 		}        
         
         #region data grid control/sql search
@@ -612,9 +614,23 @@ namespace WFM70.Lib
         public static string MakeGUID(string pf)
         {
             // "y" gives the year without century or padding and "f" gives tenths of a second, so
-            // the suffix is 12 or 13 characters. Two calls with the same pf within one tenth of a
-            // second return the same value.
-            return string.Format("{0}{1}",pf,DateTime.Now.ToString("yMMddHHmmssf") );
+            // the suffix is 12 or 13 characters. A second call in this process with the same pf
+            // within one tenth of a second waits for the next tenth, so values stay distinct.
+            lock (guidLock)
+            {
+                string key = pf ?? "";
+                string stamp = DateTime.Now.ToString("yMMddHHmmssf");
+                while (stamp == (string)lastGuidStamps[key])
+                {
+                    System.Threading.Thread.Sleep(1);
+                    stamp = DateTime.Now.ToString("yMMddHHmmssf");
+                }
+                lastGuidStamps[key] = stamp;
+                return string.Format("{0}{1}",pf,stamp );
+            }
         }
+
+        private static readonly object guidLock = new object();
+        private static readonly Hashtable lastGuidStamps = new Hashtable();
     }
 }
