@@ -72,8 +72,13 @@ namespace WFM70
                 sTmp1 = key.Substring(0, nLen);
                 if(sTmp.Equals(sTmp1))
 				{
-					sUser = key;
-					break;
+					if(sUser.Length == 0)
+						sUser = key;
+					if(((UserInfoData)m_aLoginUser[key]).LoginTime.Year > 2005)
+					{
+						sUser = key;
+						break;
+					}
 				}
 			}
 			
