@@ -5,6 +5,7 @@ using System.Text;
 using System.Text.RegularExpressions;
 using System.Threading;
 using System.Data;
+using System.IO;
 
 namespace WFM70
 {
@@ -74,31 +75,34 @@ namespace WFM70
 
       int len = 1, cnt = 0;
       bool exitLoop = false;
+      MemoryStream recvData = new MemoryStream();
       do
       {
         try
         {
-          cnt++;
           len = socket.Receive(recvbuf, recvbuf.Length, 0);
-          strRet += Encoding.Default.GetString(recvbuf, 0, len);
+          recvData.Write(recvbuf, 0, len);
+          cnt = 0;
         }
         catch (SocketException)
         {
-          if (cnt > 30) 
+          // Once a header has come, one quiet pause ends the reply.
+          if (++cnt > 30 || (cnt > 1 && recvData.Length >= S_PACKET.HEADER_LENGTH)) 
             break;
           System.Threading.Thread.Sleep(100);
           continue;
         }
 
-        if (len == 0 || (len >= S_PACKET.HEADER_LENGTH))
+        if (len == 0)
           exitLoop = true;
       }
       while (!exitLoop);
 
       socket.Close();
-      if (cnt > 30) 
+      if (cnt > 30 && recvData.Length < S_PACKET.HEADER_LENGTH) 
         return null;
 
+      strRet = Encoding.Default.GetString(recvData.ToArray());
       return strRet;
     }
 
