@@ -111,7 +111,7 @@ FROM SMC_GROUP_RESULT_CODE_INFO ORDER BY RESULT_CODE1, RESULT_CODE2 ";
 							bOpened = false;
 						}
 
-						sb.Append( "<li><span class=\"lbDivision\">" + dr["CODE_DESC"].ToString() + "</span>");
+						sb.Append( "<li><span class=\"lbDivision\">" + HttpUtility.HtmlEncode(dr["CODE_DESC"].ToString()) + "</span>");
 						sb.Append("<ul>");
 						prevCode1 = curCode1;
 						bOpened = true;
@@ -120,7 +120,7 @@ FROM SMC_GROUP_RESULT_CODE_INFO ORDER BY RESULT_CODE1, RESULT_CODE2 ";
 			
 					if (! curCode2.Equals("**"))
 					{
-						sb.Append(string.Format(leafPattern, curCode1, curCode2, dr["CODE_DESC"].ToString()));
+						sb.Append(string.Format(leafPattern, curCode1, curCode2, HttpUtility.HtmlEncode(dr["CODE_DESC"].ToString())));
 						iCnt ++;
 					}
 				}

@@ -93,7 +93,7 @@ ORDER BY AGENT_NAME ";
 				while (dr.Read())
 				{
 					aid = dr["AGENT_ID"].ToString();
-					sb.Append(string.Format( tmplte, aid, dr["AGENT_NAME"].ToString()));
+					sb.Append(string.Format( tmplte, aid, HttpUtility.HtmlEncode(dr["AGENT_NAME"].ToString())));
 					iCnt++;
 				}
 			}

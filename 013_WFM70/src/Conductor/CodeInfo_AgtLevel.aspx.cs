@@ -104,7 +104,7 @@ WHERE LEVEL_TYPE = '0' ORDER BY LEVEL_CODE ASC";
 					{
 						levelType = "Skill Level " + sCode;
 					}
-					sb.Append(string.Format( pattern, levelType, sCode, dr["LEVEL_NAME"].ToString()));
+					sb.Append(string.Format( pattern, levelType, sCode, HttpUtility.HtmlEncode(dr["LEVEL_NAME"].ToString())));
 					iCnt++;
 				}
 				// The placeholder keeps the list non-empty when no skill level rows exist.

@@ -93,7 +93,7 @@ WHERE LEVEL_TYPE = '1' ORDER BY LEVEL_CODE ASC";
 				{
 					sCode = dr["LEVEL_CODE"].ToString();
 					levelType = "Admin Level " + sCode;
-					sb.Append(string.Format( pattern, levelType, sCode, dr["LEVEL_NAME"].ToString()));
+					sb.Append(string.Format( pattern, levelType, sCode, HttpUtility.HtmlEncode(dr["LEVEL_NAME"].ToString())));
 					iCnt++;
 				}
 				// The placeholder keeps the list non-empty when no admin level rows exist.

@@ -197,14 +197,14 @@ ORDER BY RESULT_CODE1 ASC, RESULT_CODE2 ASC ";
                             bOpen = false;
                         }
 
-                        sb.Append(string.Format(groupTag, dr["CODE_DESC"].ToString()));
+                        sb.Append(string.Format(groupTag, HttpUtility.HtmlEncode(dr["CODE_DESC"].ToString())));
                         nRow = 0;
                         bOpen = true;
                     }
                     else
                     {
                         // The checkbox id is "code1;code2", the same form as GID.
-                        sb.Append(string.Format(itemTag, gId, dr["CODE_DESC"].ToString()));
+                        sb.Append(string.Format(itemTag, gId, HttpUtility.HtmlEncode(dr["CODE_DESC"].ToString())));
                         nRow++;
                     }
                 }

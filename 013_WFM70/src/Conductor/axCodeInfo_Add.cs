@@ -142,7 +142,7 @@ WHERE A.CENTER_ID = '{0}' AND A.MAJOR_CD = 'IVR' ORDER BY A.CODE_DESC ";
 			sb.Append("{");
 			using( System.Data.SqlClient.SqlDataReader reader = WfmDbHelper.WfmExecuteReader(strConn, strSql)) {
 				if( reader.Read() ) {
-					sb.Append("\"name\" : \"" + reader["CODE_DESC"].ToString() + "\",");
+					sb.Append("\"name\" : \"" + HttpUtility.JavaScriptStringEncode(reader["CODE_DESC"].ToString()) + "\",");
 					sb.Append("\"use\" : \"" + reader["USE_YN"].ToString() + "\",");
 					sb.Append("\"ip\" : \"" + reader["REMARK1"].ToString() + "\",");
 					sb.Append("\"preip\" : \"" + reader["REMARK1"].ToString() + "\"");

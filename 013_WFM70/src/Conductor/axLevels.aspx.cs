@@ -72,8 +72,8 @@ namespace WFM70.Conductor
         if (drResult.Read())
         {
           sbResult.Append("\"id\": \"" + sLevel + "\",");
-          sbResult.Append("\"name\": \"" + drResult["LEVEL_NAME"].ToString() + "\",");
-          sbResult.Append("\"desc\": \"" + drResult["REMARK"].ToString() + "\"");
+          sbResult.Append("\"name\": \"" + HttpUtility.JavaScriptStringEncode(drResult["LEVEL_NAME"].ToString()) + "\",");
+          sbResult.Append("\"desc\": \"" + HttpUtility.JavaScriptStringEncode(drResult["REMARK"].ToString()) + "\"");
         }
       }
 

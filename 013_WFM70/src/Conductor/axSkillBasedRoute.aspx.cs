@@ -352,7 +352,7 @@ ORDER BY GROUP_NAME ";
             {
                 if (dr.Read())
                 {
-                    strBuilder.Append("\"gname\":\"" + dr["GROUP_NAME"].ToString() + "\",");
+                    strBuilder.Append("\"gname\":\"" + HttpUtility.JavaScriptStringEncode(dr["GROUP_NAME"].ToString()) + "\",");
                     strBuilder.Append("\"use\":\"" + dr["USE_CHK"].ToString() + "\",");
                     if (dr["MINLEVEL"].ToString().Equals("NONE"))
                     {
