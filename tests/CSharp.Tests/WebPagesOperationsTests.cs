@@ -111,6 +111,7 @@ public class WebPagesOperationsTests : IDisposable
 		Assert.Equal("SUCC", site.Ax("Conductor/axGroupRlt_Code_Assign.ashx", Split + "&codes=" + E("Q5;01")));
 		Assert.Equal("{ \"codes\":[\"Q5;01\",\"\"] }", site.Ax("Conductor/axGroupRlt_Code_Assign.ashx", "tp=s&" + Split));
 		Assert.Equal("Cannot delete this code because it's being used by Split", site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=l&uc=Q5&lc=01"));
+		Assert.Equal("Cannot delete this code because it's being used by Split", site.Ax("Conductor/axGroupRltCode_Input.ashx", "tp=d&ctp=u&uc=Q5"));
 
 		// History by code and by agent.
 		db.Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, AGENT_SKILL, USE_CHK) VALUES ('00', 't15cc', 'Code Agent', 'Q5', '001', 'Y')");
@@ -215,6 +216,9 @@ public class WebPagesOperationsTests : IDisposable
 		Assert.Equal("SUCC", site.Ax("Conductor/AxPacketWork.aspx", "cls=cc&an=t15bl&gid=" + E("Q5;P1500;S1510")));
 		Assert.Contains("data=[00Q5P1500S1510************01t15bl   ]", SiteSession.CtiLogSince(from, " MCB "));
 		Assert.Equal("Error", site.Ax("Conductor/AxPacketWork.aspx", "cls=bd&an=t15bl&gid=Q5"));
+		from = SiteSession.CtiLogLength();
+		site.Ax("Conductor/AxPacketWork.aspx", "cls=rs&an=2017");
+		Assert.Contains("ACC seq=0 tel= flag=S err=00000 rsv=      data=[2017    ]", SiteSession.CtiLogSince(from, " ACC "));
 
 		// A PC-less agent: login waits for the server's answer (PLI), a break and the wrap-up time go as PLB and PLW.
 		db.Exec("INSERT INTO SMC_AGENT_INFO (CENTER_ID, AGENT_ID, AGENT_NAME, AREA_CODE, PRIMARY_GID, SECOND_GID, AGENT_SKILL, USE_CHK, PCLESS_AGENT_FLAG, PCLESS_AGENT_TELNO) " +
