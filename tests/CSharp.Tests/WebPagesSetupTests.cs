@@ -220,8 +220,8 @@ public class WebPagesSetupTests : IDisposable
 	public void Lines_ARangeOfPortsIsAdded_OneUpdated_AndOneDeleted()
 	{
 		Browser b = new Browser();
-		db.Later("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
-		db.Exec("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403')");
+		db.Later("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403', '091404', '091405')");
+		db.Exec("DELETE FROM SMC_LINE_INFO WHERE USE_TYPE = 'AGT' AND TEL_NO IN ('91401', '91402', '91403', '091404', '091405')");
 
 		string list = b.Ax("axLine_Info.aspx", "tp", "i", "ptp", "AGT", "node", "1", "snum", "91401", "enum", "91403", "use", "A", "sysip", "", "ivrtp", "2", "rrule", "---");
 		foreach (string num in new string[] { "91401", "91402", "91403" })
@@ -234,6 +234,8 @@ public class WebPagesSetupTests : IDisposable
 		list = b.Ax("axLine_Info.aspx", "tp", "d", "ptp", "AGT", "node", "1", "snum", "91403");
 		Assert.Contains("snum=91402\" class=\"unavail\"", list);
 		Assert.DoesNotContain("snum=91403\"", list);
+		// Start and end of one length: the numbers keep their leading zero.
+		Assert.Contains("snum=091405\" class=\"avail\"", b.Ax("axLine_Info.aspx", "tp", "i", "ptp", "AGT", "node", "1", "snum", "091404", "enum", "091405", "use", "A", "sysip", "", "ivrtp", "2", "rrule", "---"));
 		Assert.Contains("<a class=\"nodeCap lbDivision\" href=\"?ptp=AGT\">Agent Stations</a>", b.Page("Line_Info.aspx"));
 	}
 
