@@ -17,7 +17,7 @@ namespace SCP_WBDLib
             // FindConnectionPoint reports failure as an exception, so on failure no connection
             // point is stored and no list is created.
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pPoint);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pPoint;
+            m_ConnectionPoint = pPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         public void add_ReadyStateChange(_DSCP_WBDEvents_ReadyStateChangeEventHandler value)

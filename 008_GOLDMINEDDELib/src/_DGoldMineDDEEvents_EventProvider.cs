@@ -26,7 +26,7 @@ namespace GOLDMINEDDELib
                 ref tmpIID,
                 out tmpConnectionPoint);
 
-            m_ConnectionPoint = (IConnectionPoint)tmpConnectionPoint;
+            m_ConnectionPoint = tmpConnectionPoint;
             m_aEventSinkHelpers = new ArrayList();
         }
 
