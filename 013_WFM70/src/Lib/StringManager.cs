@@ -111,8 +111,8 @@ namespace WFM70.Lib
 
       string database = System.Configuration.ConfigurationSettings.AppSettings["Database"];
       string server = (database.ToLower() == "local") ? "(local)" : database;
-      string xxx = "server={0}{1}; database=ACDDB; User ID={2}; Password={3};";
-      m_sDBConnection = string.Format(xxx, server, namesInst, System.Configuration.ConfigurationSettings.AppSettings["DBUserID"], System.Configuration.ConfigurationSettings.AppSettings["DBPassword"]);
+      string connFormat = "server={0}{1}; database=ACDDB; User ID={2}; Password={3};";
+      m_sDBConnection = string.Format(connFormat, server, namesInst, System.Configuration.ConfigurationSettings.AppSettings["DBUserID"], System.Configuration.ConfigurationSettings.AppSettings["DBPassword"]);
 
       m_sIServerIP = System.Configuration.ConfigurationSettings.AppSettings["M_SERVER_IP"];
       m_sIServerID = System.Configuration.ConfigurationSettings.AppSettings["CURCENTER"];
