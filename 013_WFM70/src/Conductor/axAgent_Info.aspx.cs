@@ -112,30 +112,6 @@ namespace WFM70.Conductor
 		{
 			return (value == null) ? "" : value.Replace("'", "''");
 		}
-
-		/// <summary>
-		/// Escape a value for use inside a quoted JSON string
-		/// </summary>
-		/// <param name="value"></param>
-		/// <returns></returns>
-		private static string JsonEscape(string value)
-		{
-			if (value == null)
-				return "";
-			StringBuilder sb = new StringBuilder(value.Length);
-			foreach (char c in value)
-			{
-				if (c == '\\')
-					sb.Append("\\\\");
-				else if (c == '"')
-					sb.Append("\\\"");
-				else if (c < 0x20 || c == '<' || c == '>' || c == '&' || c == '\'')
-					sb.Append("\\u" + ((int)c).ToString("x4"));
-				else
-					sb.Append(c);
-			}
-			return sb.ToString();
-		}
 		
 		private void ShowAgentList()
 		{		
@@ -268,16 +244,16 @@ WHERE CENTER_ID = '{0}' AND AGENT_ID = '{1}' ";
 					gName = GroupCach.GetLastGroupName(curCenter, gid);
 					fgName = GroupCach.GetGroupNames(Conn, curCenter, gid);
 
-					json.Append("\"id\":\"" + JsonEscape(key) + "\",");
-					json.Append("\"name\":\"" + JsonEscape(DR["AGENT_NAME"].ToString()) + "\",");
-					json.Append("\"desc\":\"" + JsonEscape(DR["REMARK"].ToString()) + "\",");
-					json.Append("\"use\":\"" + JsonEscape(DR["USE_CHK"].ToString()) + "\",");
-					json.Append("\"hndv\":\"" + JsonEscape(DR["HANDLEVIP"].ToString()) + "\",");
-					json.Append("\"slvl\":\"" + JsonEscape(DR["SECURITY_LEVEL"].ToString()) + "\",");
-					json.Append("\"noans\":\"" + JsonEscape(DR["NO_ANSWER_DISCONNECT"].ToString()) + "\",");
-					json.Append("\"gid\":\"" + JsonEscape(gid.Replace(";", ":")) + "\",");
-					json.Append("\"gname\":\"" + JsonEscape(gName) + "\",");
-					json.Append("\"gfname\":\"" + JsonEscape(fgName) + "\"");
+					json.Append("\"id\":\"" + HttpUtility.JavaScriptStringEncode(key) + "\",");
+					json.Append("\"name\":\"" + HttpUtility.JavaScriptStringEncode(DR["AGENT_NAME"].ToString()) + "\",");
+					json.Append("\"desc\":\"" + HttpUtility.JavaScriptStringEncode(DR["REMARK"].ToString()) + "\",");
+					json.Append("\"use\":\"" + HttpUtility.JavaScriptStringEncode(DR["USE_CHK"].ToString()) + "\",");
+					json.Append("\"hndv\":\"" + HttpUtility.JavaScriptStringEncode(DR["HANDLEVIP"].ToString()) + "\",");
+					json.Append("\"slvl\":\"" + HttpUtility.JavaScriptStringEncode(DR["SECURITY_LEVEL"].ToString()) + "\",");
+					json.Append("\"noans\":\"" + HttpUtility.JavaScriptStringEncode(DR["NO_ANSWER_DISCONNECT"].ToString()) + "\",");
+					json.Append("\"gid\":\"" + HttpUtility.JavaScriptStringEncode(gid.Replace(";", ":")) + "\",");
+					json.Append("\"gname\":\"" + HttpUtility.JavaScriptStringEncode(gName) + "\",");
+					json.Append("\"gfname\":\"" + HttpUtility.JavaScriptStringEncode(fgName) + "\"");
 				}
 			}
 			json.Append("}");

@@ -89,12 +89,6 @@ namespace WFM70.Conductor
       return (Value == null)? null : Value.Replace("'", "''");
     }
 
-    // JSON 문자열 값의 특수문자를 이스케이프
-    private static String EscapeJson(String Value)
-    {
-      return (Value == null)? null : Value.Replace("\\", "\\\\").Replace("\"", "\\\"").Replace("\r", "\\r").Replace("\n", "\\n").Replace("\t", "\\t");
-    }
-
     private void ShowIVRList()
     {
       String sCenter   = CurCenter;
@@ -190,12 +184,12 @@ FROM SMC_VMS_SVC WHERE CENTER_ID = '{0}' AND SVC_CODE = '{1}' ";
           sGid = sGid.Replace(";", ":");
 
           sbResult.Append("\"id\" : \"" + sSvcId + "\",");
-          sbResult.Append("\"name\" : \"" + EscapeJson(drResult["SVC_NAME"].ToString()) + "\",");
-          sbResult.Append("\"desc\" : \"" + EscapeJson(drResult["REMARK"].ToString()) + "\",");
-          sbResult.Append("\"use\" : \"" + EscapeJson(drResult["USE_CHK"].ToString()) + "\",");
-          sbResult.Append("\"gid\" : \"" + EscapeJson(sGid) + "\",");
-          sbResult.Append("\"gname\" : \"" + EscapeJson(sLastGName) + "\",");
-          sbResult.Append("\"gfname\" : \"" + EscapeJson(sFullGName) + "\"");
+          sbResult.Append("\"name\" : \"" + HttpUtility.JavaScriptStringEncode(drResult["SVC_NAME"].ToString()) + "\",");
+          sbResult.Append("\"desc\" : \"" + HttpUtility.JavaScriptStringEncode(drResult["REMARK"].ToString()) + "\",");
+          sbResult.Append("\"use\" : \"" + HttpUtility.JavaScriptStringEncode(drResult["USE_CHK"].ToString()) + "\",");
+          sbResult.Append("\"gid\" : \"" + HttpUtility.JavaScriptStringEncode(sGid) + "\",");
+          sbResult.Append("\"gname\" : \"" + HttpUtility.JavaScriptStringEncode(sLastGName) + "\",");
+          sbResult.Append("\"gfname\" : \"" + HttpUtility.JavaScriptStringEncode(sFullGName) + "\"");
         }
       }
 

@@ -91,29 +91,19 @@ namespace WFM70.Conductor
 				if(dr.Read())
 				{
 					a_lvl = dr["AGENT_LEVEL"].ToString();
-					sb.Append("\"use\" : \""+JsonEsc(dr["USE_CHK"].ToString())+"\",");
-					sb.Append("\"id\" : \""+JsonEsc(dr["AGENT_ID"].ToString())+"\",");
-					sb.Append("\"stp\" : \""+JsonEsc(m_sSupervisorType)+"\",");
-					sb.Append("\"name\" : \""+JsonEsc(dr["AGENT_NAME"].ToString())+"\",");
-					sb.Append("\"lvl\" : \""+JsonEsc(a_lvl)+"\",");
-					sb.Append("\"lname\" : \""+JsonEsc(m_sManager.GetStringRes("Supervisor_Level")+" "+a_lvl)+"\",");
-					sb.Append("\"adel\" : \""+JsonEsc(dr["AGENT_LEVEL1"].ToString())+"\",");
-					sb.Append("\"cdel\" : \""+JsonEsc(dr["AGENT_LEVEL2"].ToString())+"\",");
-					sb.Append("\"desc\" : \""+JsonEsc(dr["REMARK"].ToString())+"\"");
+					sb.Append("\"use\" : \""+HttpUtility.JavaScriptStringEncode(dr["USE_CHK"].ToString())+"\",");
+					sb.Append("\"id\" : \""+HttpUtility.JavaScriptStringEncode(dr["AGENT_ID"].ToString())+"\",");
+					sb.Append("\"stp\" : \""+HttpUtility.JavaScriptStringEncode(m_sSupervisorType)+"\",");
+					sb.Append("\"name\" : \""+HttpUtility.JavaScriptStringEncode(dr["AGENT_NAME"].ToString())+"\",");
+					sb.Append("\"lvl\" : \""+HttpUtility.JavaScriptStringEncode(a_lvl)+"\",");
+					sb.Append("\"lname\" : \""+HttpUtility.JavaScriptStringEncode(m_sManager.GetStringRes("Supervisor_Level")+" "+a_lvl)+"\",");
+					sb.Append("\"adel\" : \""+HttpUtility.JavaScriptStringEncode(dr["AGENT_LEVEL1"].ToString())+"\",");
+					sb.Append("\"cdel\" : \""+HttpUtility.JavaScriptStringEncode(dr["AGENT_LEVEL2"].ToString())+"\",");
+					sb.Append("\"desc\" : \""+HttpUtility.JavaScriptStringEncode(dr["REMARK"].ToString())+"\"");
 				}
 			}
 			sb.Append("}");
 			return sb.ToString();			
-		}
-		private static string JsonEsc(string s)
-		{
-			StringBuilder b = new StringBuilder();
-			foreach(char c in s){
-				if(c=='\\' || c=='"') b.Append('\\').Append(c);
-				else if(c < ' ') b.Append("\\u").Append(((int)c).ToString("x4"));
-				else b.Append(c);
-			}
-			return b.ToString();
 		}
 		private void ShowSupervisorList()
 		{
