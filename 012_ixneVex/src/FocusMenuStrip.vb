@@ -4,7 +4,7 @@ Public Class FocusMenuStrip
   Inherits MenuStrip
   Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
     ' With no open forms, every message passes through.
-    If Application.OpenForms.Count > 0 AndAlso Not Application.OpenForms(0).ContainsFocus Then
+    If Application.OpenForms.Count > 0 AndAlso Me.FindForm() IsNot Nothing AndAlso Not Me.FindForm().ContainsFocus Then
       Select Case m.Msg
         Case &H200 ' WM_MOUSEMOVE
           ' Swallowed so hovering never highlights items while the form lacks focus.
