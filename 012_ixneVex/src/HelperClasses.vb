@@ -14,21 +14,29 @@ Class rndNoHighlight
                         ' the next 16 characters, then appends the item Text and a state suffix.
                         ' Fewer than 16 characters after the dot makes Remove throw, and a missing
                         ' resource makes Image.FromStream fail.
-                        e.Graphics.DrawImage(Image.FromStream(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream((My.Application.ToString.Remove(My.Application.ToString.IndexOf(".") + 1, 16) & e.Item.Text) & "_Enabled_Pressed.png")), e.ImageRectangle.X, e.ImageRectangle.Y)
+                        DrawResourceImage(e, "_Enabled_Pressed.png")
                     Else
-                        e.Graphics.DrawImage(Image.FromStream(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream((My.Application.ToString.Remove(My.Application.ToString.IndexOf(".") + 1, 16) & e.Item.Text) & "_Enabled_Hover.png")), e.ImageRectangle.X, e.ImageRectangle.Y)
+                        DrawResourceImage(e, "_Enabled_Hover.png")
                     End If
                 Else
-                    e.Graphics.DrawImage(Image.FromStream(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream((My.Application.ToString.Remove(My.Application.ToString.IndexOf(".") + 1, 16) & e.Item.Text) & "_Enabled.png")), e.ImageRectangle.X, e.ImageRectangle.Y)
+                    DrawResourceImage(e, "_Enabled.png")
                 End If
             Else
                 ' Disabled items with empty Text draw nothing extra, but enabled items with empty
                 ' Text still look up a resource named only by prefix and suffix.
                 If Not e.Item.Text = "" Then
-                    e.Graphics.DrawImage(Image.FromStream(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream((My.Application.ToString.Remove(My.Application.ToString.IndexOf(".") + 1, 16) & e.Item.Text) & "_Disabled.png")), e.ImageRectangle.X, e.ImageRectangle.Y)
+                    DrawResourceImage(e, "_Disabled.png")
                 End If
             End If
         End If
+    End Sub
+
+    Private Sub DrawResourceImage(ByVal e As System.Windows.Forms.ToolStripItemImageRenderEventArgs, ByVal suffix As String)
+        Using s As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream((My.Application.ToString.Remove(My.Application.ToString.IndexOf(".") + 1, 16) & e.Item.Text) & suffix)
+            Using img As Image = Image.FromStream(s)
+                e.Graphics.DrawImage(img, e.ImageRectangle.X, e.ImageRectangle.Y)
+            End Using
+        End Using
     End Sub
 
     ''' <summary>
