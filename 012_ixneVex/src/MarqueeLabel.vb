@@ -80,6 +80,7 @@ Partial Public Class MarqueeLabel
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        Me.tmrScroll.Interval = Me._ScrollSpeed * 10
         Me.SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, True)
         Me.SetStyle(System.Windows.Forms.ControlStyles.AllPaintingInWmPaint, True)
         Me.SetStyle(System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer, True)
@@ -108,12 +109,14 @@ Partial Public Class MarqueeLabel
         ' wider than the control, otherwise one control width to the right. When _startPosition
         ' reaches that distance and resets to 0, the picture looks the same, so the loop appears
         ' seamless.
-        g.DrawString(Me._Text, Me.Font, New SolidBrush(Me.ForeColor), 1 - Me._startPosition, Me.Height / 2 - size.Height / 2)
-        If Me.Width < size.Width Then
-            g.DrawString(Me._Text, Me.Font, New SolidBrush(Me.ForeColor), size.Width - Me._startPosition, Me.Height / 2 - size.Height / 2)
-        Else
-            g.DrawString(Me._Text, Me.Font, New SolidBrush(Me.ForeColor), Me.Width - Me._startPosition, Me.Height / 2 - size.Height / 2)
-        End If
+        Using textBrush As New SolidBrush(Me.ForeColor)
+            g.DrawString(Me._Text, Me.Font, textBrush, 1 - Me._startPosition, Me.Height / 2 - size.Height / 2)
+            If Me.Width < size.Width Then
+                g.DrawString(Me._Text, Me.Font, textBrush, size.Width - Me._startPosition, Me.Height / 2 - size.Height / 2)
+            Else
+                g.DrawString(Me._Text, Me.Font, textBrush, Me.Width - Me._startPosition, Me.Height / 2 - size.Height / 2)
+            End If
+        End Using
         _width = size.Width
     End Sub
 
@@ -124,7 +127,7 @@ Partial Public Class MarqueeLabel
             ' The wrap distance matches the second copy's offset in OnPaint. Example: a 115-wide
             ' control with 60-wide text wraps after 115 ticks, about 2.3 s at speed 2.
             If Me.Width > _width Then
-                If Me._startPosition = Me.Width Then
+                If Me._startPosition >= Me.Width Then
                     Me._startPosition = 0
                     ' 100 means run without limit, so revolutions are counted only below 100.
                     If Me._Revolutions <> 100 Then
@@ -135,7 +138,7 @@ Partial Public Class MarqueeLabel
                     Me._startPosition += 1
                 End If
             Else
-                If Me._startPosition = _width Then
+                If Me._startPosition >= _width Then
                     Me._startPosition = 0
                     If Me._Revolutions <> 100 Then
                         Me._RevCount += 1
@@ -146,7 +149,7 @@ Partial Public Class MarqueeLabel
                 End If
             End If
         Else
-            If Me._startPosition = Me.Width Then
+            If Me._startPosition >= Me.Width Then
                 Me._startPosition = 0
                 If Me._Revolutions <> 100 Then
                     Me._RevCount += 1
