@@ -103,8 +103,12 @@ Imports System.ComponentModel
         Dim drawing As Graphics = Graphics.FromImage(img)
 
         drawing.DrawImage(resize, 0, 0, img.Width + 1, img.Height + 1)
+        drawing.Dispose()
+        resize.Dispose()
 
+        Dim oldFront As Image = Me.picFrontLayer.Image
         Me.picFrontLayer.Image = img
+        ReleaseLayer(oldFront)
 
     End Sub
 
@@ -138,9 +142,12 @@ Imports System.ComponentModel
 
             drawing.DrawImage(resize, 0, 0, img.Width - 1, img.Height - 1)
             drawing2.DrawImage(resize2, 0, 0, img2.Width - 1, img2.Height - 1)
+            drawing.Dispose()
+            drawing2.Dispose()
+            resize.Dispose()
+            resize2.Dispose()
 
-            Me.picFrontLayer.Image = img
-            Me.picBackLayer.Image = img2
+            SetLayerImages(img, img2)
 
         Else
 
@@ -158,9 +165,12 @@ Imports System.ComponentModel
 
             drawing.DrawImage(resize, 0, 0, img.Width - 1, img.Height - 1)
             drawing2.DrawImage(resize2, 0, 0, img2.Width - 1, img2.Height - 1)
+            drawing.Dispose()
+            drawing2.Dispose()
+            resize.Dispose()
+            resize2.Dispose()
 
-            Me.picFrontLayer.Image = img
-            Me.picBackLayer.Image = img2
+            SetLayerImages(img, img2)
         End If
 
         Me.Invalidate()
@@ -187,6 +197,7 @@ Imports System.ComponentModel
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseMove(e)
 
         ' Coordinates forwarded from child controls are relative to that child, not to this
         ' control.
@@ -222,9 +233,12 @@ Imports System.ComponentModel
 
                 drawing.DrawImage(resize, 0, 0, img.Width - 1, img.Height - 1)
                 drawing2.DrawImage(resize2, 0, 0, img2.Width - 1, img2.Height - 1)
+                drawing.Dispose()
+                drawing2.Dispose()
+                resize.Dispose()
+                resize2.Dispose()
 
-                Me.picFrontLayer.Image = img
-                Me.picBackLayer.Image = img2
+                SetLayerImages(img, img2)
 
             Else
 
@@ -250,9 +264,12 @@ Imports System.ComponentModel
 
                 drawing.DrawImage(resize, 0, 0, img.Width - 1, img.Height - 1)
                 drawing2.DrawImage(resize2, 0, 0, img2.Width - 1, img2.Height - 1)
+                drawing.Dispose()
+                drawing2.Dispose()
+                resize.Dispose()
+                resize2.Dispose()
 
-                Me.picFrontLayer.Image = img
-                Me.picBackLayer.Image = img2
+                SetLayerImages(img, img2)
             End If
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 _Selected = True
@@ -311,6 +328,19 @@ Imports System.ComponentModel
         Return _Checked
 
     End Function
+
+    Private Sub ReleaseLayer(ByVal old As Image)
+        If old IsNot Nothing AndAlso old IsNot _Fore AndAlso old IsNot _Back Then old.Dispose()
+    End Sub
+
+    Private Sub SetLayerImages(ByVal front As Image, ByVal back As Image)
+        Dim oldFront As Image = Me.picFrontLayer.Image
+        Dim oldBack As Image = Me.picBackLayer.Image
+        Me.picFrontLayer.Image = front
+        Me.picBackLayer.Image = back
+        ReleaseLayer(oldFront)
+        ReleaseLayer(oldBack)
+    End Sub
 
 
     ''' <summary>
