@@ -101,6 +101,8 @@ Public Class RollButton1
         Dim newImg As New Bitmap(CInt(img.Width / shrinkCoeff), CInt(img.Height / shrinkCoeff))
         Dim g As Graphics = Graphics.FromImage(newImg)
         g.DrawImage(img, 0, 0, newImg.Width + 1, newImg.Height + 1)
+        g.Dispose()
+        img.Dispose()
         picFrontLayer.Image = newImg
     End Sub
 
@@ -130,8 +132,11 @@ Public Class RollButton1
             ' untouched.
             gForeL.DrawImage(img, 0, 0, newImgForeL.Width - 1, newImgForeL.Height - 1)
             gBackL.DrawImage(bckImg, 0, 0, newBackImgL.Width - 1, newBackImgL.Height - 1)
-            picFrontLayer.Image = newImgForeL
-            picBackLayer.Image = newBackImgL
+            gForeL.Dispose()
+            gBackL.Dispose()
+            img.Dispose()
+            bckImg.Dispose()
+            SetLayerImages(newImgForeL, newBackImgL)
         Else
             lblSplit.ForeColor = Color.Black
             Dim scaleBackCoeff As Single = 0.5
@@ -149,8 +154,11 @@ Public Class RollButton1
 
             gBack.DrawImage(bckImg, 0, 0, newBackImg.Width - 1, newBackImg.Height - 1)
             gFore.DrawImage(img, 0, 0, newImgFore.Width - 1, newImgFore.Height - 1)
-            picFrontLayer.Image = newBackImg
-            picBackLayer.Image = newImgFore
+            gBack.Dispose()
+            gFore.Dispose()
+            bckImg.Dispose()
+            img.Dispose()
+            SetLayerImages(newBackImg, newImgFore)
 
         End If
 
@@ -191,6 +199,7 @@ Public Class RollButton1
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
 
+        MyBase.OnMouseMove(e)
         'se non era selezionato prima di muoverci
         If Not _Selected Then
             ' _Selected turns True on any move inside the bounds, so this fires on the first move
@@ -229,8 +238,11 @@ Public Class RollButton1
 
                 gForeL.DrawImage(img, 0, 0, newImgForeL.Width - 1, newImgForeL.Height - 1)
                 gBackL.DrawImage(bckImg, 0, 0, newBackImgL.Width - 1, newBackImgL.Height - 1)
-                picFrontLayer.Image = newImgForeL
-                picBackLayer.Image = newBackImgL
+                gForeL.Dispose()
+                gBackL.Dispose()
+                img.Dispose()
+                bckImg.Dispose()
+                SetLayerImages(newImgForeL, newBackImgL)
 
             Else
                 lblSplit.ForeColor = Color.Blue
@@ -252,8 +264,11 @@ Public Class RollButton1
 
                 gBack.DrawImage(img, 0, 0, newImgBack.Width - 1, newImgBack.Height - 1)
                 gFore.DrawImage(bckImg, 0, 0, newImgFore.Width - 1, newImgFore.Height - 1)
-                picFrontLayer.Image = newImgBack
-                picBackLayer.Image = newImgFore
+                gBack.Dispose()
+                gFore.Dispose()
+                img.Dispose()
+                bckImg.Dispose()
+                SetLayerImages(newImgBack, newImgFore)
             End If
 
             If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -338,8 +353,11 @@ Public Class RollButton1
 
             gForeL.DrawImage(img, 0, 0, newImgForeL.Width - 1, newImgForeL.Height - 1)
             gBackL.DrawImage(bckImg, 0, 0, newBackImgL.Width - 1, newBackImgL.Height - 1)
-            picFrontLayer.Image = newImgForeL
-            picBackLayer.Image = newBackImgL
+            gForeL.Dispose()
+            gBackL.Dispose()
+            img.Dispose()
+            bckImg.Dispose()
+            SetLayerImages(newImgForeL, newBackImgL)
         Else
             lblSplit.ForeColor = Color.Black
             Dim scaleBackCoeff As Single = 0.5
@@ -354,11 +372,25 @@ Public Class RollButton1
 
             gBack.DrawImage(bckImg, 0, 0, newBackImg.Width - 1, newBackImg.Height - 1)
             gFore.DrawImage(img, 0, 0, newImgFore.Width - 1, newImgFore.Height - 1)
-            picFrontLayer.Image = newBackImg
-            picBackLayer.Image = newImgFore
+            gBack.Dispose()
+            gFore.Dispose()
+            bckImg.Dispose()
+            img.Dispose()
+            SetLayerImages(newBackImg, newImgFore)
         End If
 
         Invalidate()
+    End Sub
+
+    Private Sub SetLayerImages(ByVal front As Image, ByVal back As Image)
+        ' Previous pictures are generated copies, except the Fore and Back images themselves.
+        Dim oldFront As Image = picFrontLayer.Image
+        Dim oldBack As Image = picBackLayer.Image
+        picFrontLayer.Image = front
+        picBackLayer.Image = back
+        For Each old As Image In New Image() {oldFront, oldBack}
+            If old IsNot Nothing AndAlso old IsNot _Fore AndAlso old IsNot _Back Then old.Dispose()
+        Next
     End Sub
 
 End Class
