@@ -19,7 +19,7 @@ Public Class dlgAddFave
 
     ''' <summary>
     ''' These are parallel arrays filled at nCurInd: the agent ID, the name, and the caret-joined
-    ''' node key for each agent. With bounds of 500 they hold at most 501 distinct agents.
+    ''' node key for each agent. They start with bounds of 500 and grow when more distinct agents are found.
     ''' </summary>
     Private strAgtKeyArr(500) As String
     Private strAgtArr(500) As String
@@ -128,6 +128,11 @@ Public Class dlgAddFave
                                         Dim intKey As Integer = Array.IndexOf(strAgtKeyArr, Trim(oAgentDetails.ID))
                                         'Save as array instead
                                         If intKey = -1 Then
+                                            If nCurInd = strAgtKeyArr.Length Then
+                                                ReDim Preserve strAgtKeyArr(nCurInd)
+                                                ReDim Preserve strAgtNameArr(nCurInd)
+                                                ReDim Preserve strAgtArr(nCurInd)
+                                            End If
                                             strAgtKeyArr(nCurInd) = Trim(oAgentDetails.ID)
                                             strAgtNameArr(nCurInd) = Trim(oAgentDetails.Name)
                                             strAgtArr(nCurInd) = strAgentVal
@@ -142,7 +147,7 @@ Public Class dlgAddFave
                     oGrp = Nothing
                 Next idxSplit
 
-                ReDim strAgentArr(500)
+                ReDim strAgentArr(strAgtNameArr.Length - 1)
 
                 'Sort by agent name, then add to tree
                 For i = 0 To strAgtKeyArr.Length - 1
@@ -251,6 +256,11 @@ Public Class dlgAddFave
                                         Dim intKey As Integer = Array.IndexOf(strAgtKeyArr, Trim(oAgentDetails.ID))
                                         'Save as array instead
                                         If intKey = -1 Then
+                                            If nCurInd = strAgtKeyArr.Length Then
+                                                ReDim Preserve strAgtKeyArr(nCurInd)
+                                                ReDim Preserve strAgtNameArr(nCurInd)
+                                                ReDim Preserve strAgtArr(nCurInd)
+                                            End If
                                             strAgtKeyArr(nCurInd) = Trim(oAgentDetails.ID)
                                             strAgtNameArr(nCurInd) = Trim(oAgentDetails.Name)
                                             strAgtArr(nCurInd) = strAgentVal
@@ -265,7 +275,7 @@ Public Class dlgAddFave
                     oGrp = Nothing
                 Next idxSplit
 
-                ReDim strAgentArr(500)
+                ReDim strAgentArr(strAgtNameArr.Length - 1)
 
                 'Sort by agent name, then add to tree
                 For i = 0 To strAgtKeyArr.Length - 1
@@ -362,6 +372,11 @@ Public Class dlgAddFave
                                         Dim intKey As Integer = Array.IndexOf(strAgtKeyArr, Trim(oAgentDetails.ID))
                                         'Save as array instead
                                         If intKey = -1 Then
+                                            If nCurInd = strAgtKeyArr.Length Then
+                                                ReDim Preserve strAgtKeyArr(nCurInd)
+                                                ReDim Preserve strAgtNameArr(nCurInd)
+                                                ReDim Preserve strAgtArr(nCurInd)
+                                            End If
                                             strAgtKeyArr(nCurInd) = Trim(oAgentDetails.ID)
                                             strAgtNameArr(nCurInd) = Trim(oAgentDetails.Name)
                                             strAgtArr(nCurInd) = strAgentVal
@@ -376,7 +391,7 @@ Public Class dlgAddFave
                     oGrp = Nothing
                 Next idxSplit
 
-                ReDim strAgentArr(500)
+                ReDim strAgentArr(strAgtNameArr.Length - 1)
 
                 'Sort by agent name, then add to tree
                 For i = 0 To strAgtKeyArr.Length - 1
@@ -632,7 +647,7 @@ Public Class dlgAddFave
             If intExisting < CType(Me.Owner, frmFavoritesList).strFaves.Length Then
                 If strWindowType = "Split" Then
                     strDest = strTarget
-                ElseIf strWindowType = "Agent-ID" Or strWindowType = "Agent-NM" Then
+                ElseIf strWindowType = "Agent-ID" Or strWindowType = "Agent-NM" Or strWindowType = "Agent" Then
                     strDest = txtNumber.Text & "$" & strTarget
                 Else
                     strDest = txtNumber.Text
