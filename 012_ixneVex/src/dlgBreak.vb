@@ -45,8 +45,8 @@ Public Class dlgBreak
     Private Sub pnlPlatform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
         ' Light top and left lines with dark right and bottom lines give a raised edge; Width - 1
         ' and Height - 1 are the last visible pixel.
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, Me.pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 2, Me.pnlPlatform.Height)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, Me.pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 0, Me.pnlPlatform.Height)
 
         e.Graphics.DrawLine(Pens.DarkGray, Me.pnlPlatform.Width - 1, 0, Me.pnlPlatform.Width - 1, Me.pnlPlatform.Height)
         e.Graphics.DrawLine(Pens.DarkGray, 0, Me.pnlPlatform.Height - 1, Me.pnlPlatform.Width, Me.pnlPlatform.Height - 1)
