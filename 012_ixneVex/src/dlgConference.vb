@@ -71,8 +71,8 @@ Public Class dlgConference
     ''' panel.
     ''' </summary>
     Private Sub pnlPlatform_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, Me.pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 2, Me.pnlPlatform.Height)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, Me.pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 0, Me.pnlPlatform.Height)
         e.Graphics.DrawLine(Pens.DarkGray, Me.pnlPlatform.Width - 1, 0, Me.pnlPlatform.Width - 1, Me.pnlPlatform.Height)
         e.Graphics.DrawLine(Pens.DarkGray, 0, Me.pnlPlatform.Height - 1, Me.pnlPlatform.Width, Me.pnlPlatform.Height - 1)
 
@@ -128,7 +128,7 @@ Public Class dlgConference
                                 ReDim strArr1(2)
                                 strArr1 = Split(strArr(0), "$")
 
-                                If Not (strArr1(1) Is Nothing) Then
+                                If strArr1.Length > 1 AndAlso Not (strArr1(1) Is Nothing) Then
                                     If Trim(strArr1(1)) <> Nothing Then
                                         CType(Owner, frmACDAgent).nxferType = LIFE_XFER.xfLiveAgent
                                         CType(Owner, frmACDAgent).strLastDialed = Trim(strArr1(1))
