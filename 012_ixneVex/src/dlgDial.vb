@@ -21,8 +21,8 @@ Public Class dlgDial
         ' call is being placed. It is reset only when the box is empty.
         If bBtnSavePrs = False Then
             bBtnSavePrs = True
-            Me.DialogResult = DialogResult.OK
             If txtNumber.Text <> "" Then
+                Me.DialogResult = DialogResult.OK
                 ' dial from number
                 ' Transfer Dialog and Dial Dialog are the SAME
                 Me.Visible = False
@@ -139,7 +139,7 @@ Public Class dlgDial
                                 ' after it is the number. An empty part means the agent is logged
                                 ' out, and the box is cleared.
                                 strTmp = Split(strSplit(0), "$")
-                                If Not (strTmp(1) Is Nothing) Then
+                                If strTmp.Length > 1 AndAlso Not (strTmp(1) Is Nothing) Then
                                     If Not Trim(strTmp(1)) = Nothing Then
                                         ' fave agent
                                         txtNumber.Text = Trim(strTmp(1))
