@@ -45,7 +45,7 @@ Partial Public Class dlgOptions
 			If Trim(txtPath.Text) <> vbNullString Then
                 If Directory.Exists(Trim(txtPath.Text)) Then
 
-                    nRet = WritePrivateProfileString("Common", "Directory", txtPath.Text, Application.StartupPath & "\" & "SmartCall.ini")
+                    nRet = WritePrivateProfileString("Common", "Directory", Trim(txtPath.Text), Application.StartupPath & "\" & "SmartCall.ini")
                     strPath = Trim(txtPath.Text)
                 Else
                     Try
@@ -57,7 +57,7 @@ Partial Public Class dlgOptions
                         txtPath.Text = strPath
                         Exit Sub
                     End Try
-                    nRet = WritePrivateProfileString("Common", "Directory", txtPath.Text, Application.StartupPath & "\" & "SmartCall.ini")
+                    nRet = WritePrivateProfileString("Common", "Directory", Trim(txtPath.Text), Application.StartupPath & "\" & "SmartCall.ini")
                     strPath = Trim(txtPath.Text)
                 End If
             Else
@@ -108,7 +108,7 @@ Partial Public Class dlgOptions
             If CType(Me.Owner, frmACDAgent).bLoggedIn AndAlso Not txtDelay.ReadOnly Then
                 If bDelayChg = True Then
                     strAutoAnswerTime = Trim(txtDelay.Text)
-                    CType(Me.Owner, frmACDAgent).AutoAnswerTimer.Interval = CLng(strAutoAnswerTime) * 1000
+                    CType(Me.Owner, frmACDAgent).AutoAnswerTimer.Interval = Math.Max(1L, CLng(strAutoAnswerTime) * 1000)
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments\View\" & strAgentStructure(1), "Auto Answer Time", strAutoAnswerTime)
                 End If
             End If
@@ -224,8 +224,8 @@ Partial Public Class dlgOptions
     Private Sub pnlPlatform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
         ' Light top and left edges with dark bottom and right edges give the panel a raised
         ' border.
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 2, pnlPlatform.Height)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 0, pnlPlatform.Height)
         e.Graphics.DrawLine(Pens.DarkGray, pnlPlatform.Width - 1, 0, pnlPlatform.Width - 1, pnlPlatform.Height)
         e.Graphics.DrawLine(Pens.DarkGray, 0, pnlPlatform.Height - 1, pnlPlatform.Width, pnlPlatform.Height - 1)
     End Sub
