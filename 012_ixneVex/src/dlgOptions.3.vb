@@ -217,6 +217,7 @@ Partial Public Class dlgOptions
                     CType(Owner, frmACDAgent).dtHotKeys.Rows(intCounter).Item(1) = strEntry
                     CType(Owner, frmACDAgent).dtHotKeys.AcceptChanges()
                 End Try
+                If CType(Owner, frmACDAgent).hkyShortcuts(intCounter).Hotkey <> strHotKey Then Exit For
                 CType(Owner, frmACDAgent).AssignHotKey(lblAction.Text, strHotKey)
                 ' Child windows get the new key only while logged in, each only if it exists, and
                 ' most only once their blnLoad flag is set.
