@@ -54,8 +54,8 @@ Public Class dlgRename
         ' Date      Reason
         ' 02/17/09  set borders in the set short name dialog
         '==========================================================================================
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 2) 'Top Line
-        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 2, pnlPlatform.Height) 'Left Line
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 0) 'Top Line
+        e.Graphics.DrawLine(Pens.AntiqueWhite, 0, 0, 0, pnlPlatform.Height) 'Left Line
         ' The right and bottom lines sit at Width - 1 and Height - 1 because the last visible
         ' pixel is one less than the size.
         e.Graphics.DrawLine(Pens.DarkGray, pnlPlatform.Width - 1, 0, pnlPlatform.Width - 1, pnlPlatform.Height) 'Right Line
