@@ -285,7 +285,7 @@ Public Class dlgScreenPop
         If strHotKey.Trim <> String.Empty Then
             ' The modifier values are those of System.Windows.Forms.Keys: Control 131072, Alt
             ' 262144, Shift 65536. Prefixes are read only in the order Ctrl+, Alt+, Shift+.
-            If strHotKey.Substring(0, 5) = "Ctrl+" Then
+            If strHotKey.Length >= 5 AndAlso strHotKey.Substring(0, 5) = "Ctrl+" Then
                 ' Hot key includes ctrl key
                 iHotKey = 131072
                 nStartPos = 5
@@ -568,9 +568,11 @@ Public Class dlgScreenPop
                     Dim s = Me.ResultString
 
                     ' write result code
-                    Dim ret As Long = CType(Owner, frmACDAgent).AxSCall1.CtiGroupResultCodeReg(s)
-                    If ret <> 0 Then
-                        CType(Owner, frmACDAgent).ShowLastErrorMsg("Write result code", "dlgScreenPop::btnSave_Click", False, True, False, True, False)
+                    If s <> "" Then
+                        Dim ret As Long = CType(Owner, frmACDAgent).AxSCall1.CtiGroupResultCodeReg(s)
+                        If ret <> 0 Then
+                            CType(Owner, frmACDAgent).ShowLastErrorMsg("Write result code", "dlgScreenPop::btnSave_Click", False, True, False, True, False)
+                        End If
                     End If
 
                     Me.DialogResult = DialogResult.OK
@@ -660,7 +662,7 @@ Public Class dlgScreenPop
                 If msgRset = MsgBoxResult.Yes Then
                     Me.DialogResult = DialogResult.Cancel
                     If strAgentState = "S" Then
-                        If CType(Owner, frmACDAgent).nStateTime >= CInt(strAutoWrapupTime) Then
+                        If CType(Owner, frmACDAgent).AUtoEndWrapUpTimer.Enabled AndAlso CType(Owner, frmACDAgent).nStateTime >= CInt(strAutoWrapupTime) Then
                             Dim n As Long = CType(Owner, frmACDAgent).AxSCall1.CtiEndReady()
                             If n = 0 Then
                                 If CType(Owner, frmACDAgent).bIn Then
@@ -723,8 +725,8 @@ Public Class dlgScreenPop
     Private Sub pnlPlatform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
         ' Light top and left edges with dark right and bottom edges give the panel a raised
         ' border.
-        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, 2, pnlPlatform.Height)
+        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, 0, pnlPlatform.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.DarkGray, pnlPlatform.Width - 1, 0, pnlPlatform.Width - 1, pnlPlatform.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.DarkGray, 0, pnlPlatform.Height - 1, pnlPlatform.Width, pnlPlatform.Height - 1)
 
