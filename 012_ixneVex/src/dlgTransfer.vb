@@ -106,8 +106,8 @@ Public Class dlgTransfer
     ''' dark lines sit at Width-1 and Height-1, the last visible pixels.
     ''' </summary>
     Private Sub pnlPlatform_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
-        e.Graphics.DrawLine(Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(Drawing.Pens.AntiqueWhite, 0, 0, 2, pnlPlatform.Height)
+        e.Graphics.DrawLine(Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(Drawing.Pens.AntiqueWhite, 0, 0, 0, pnlPlatform.Height)
         e.Graphics.DrawLine(Drawing.Pens.DarkGray, pnlPlatform.Width - 1, 0, pnlPlatform.Width - 1, pnlPlatform.Height)
         e.Graphics.DrawLine(Drawing.Pens.DarkGray, 0, pnlPlatform.Height - 1, pnlPlatform.Width, pnlPlatform.Height - 1)
 
@@ -495,9 +495,9 @@ Public Class dlgTransfer
                         Call AddAgents(strResult)
                     End If
                 Else
-                    ' A failed agent query ends Load here. Later groups, agent nodes and
-                    ' favourites are then not added.
-                    Exit Sub
+                    ' A failed agent query skips only this group. Later groups, agent nodes and
+                    ' favourites are still added.
+                    Continue For
                 End If
             End If
             oGroup = Nothing
