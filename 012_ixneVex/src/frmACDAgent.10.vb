@@ -94,7 +94,7 @@ Partial Friend Class frmACDAgent
                     End If
                 Else
                     strVal = Trim(strSplitStatBuf.Substring(4, 5))
-                    If UCase(strVal.Substring(strVal.Length - 1, 1)) = "Y" Then
+                    If strVal <> Nothing AndAlso UCase(strVal.Substring(strVal.Length - 1, 1)) = "Y" Then
                         bAutoAnswer = True
                     Else
                         bAutoAnswer = False
@@ -155,7 +155,7 @@ Partial Friend Class frmACDAgent
             If strVal <> Nothing Then
                 If UCase(strVal) = "N" Then
                     bCheckAutoAnswerTime = True
-                ElseIf IsNumeric(strVal) And CLng(strVal) >= 1 Then
+                ElseIf IsNumeric(strVal) AndAlso CLng(strVal) >= 1 Then
                     strAutoWrapupTime = CInt(strVal)
                     bCheckAutoAnswerTime = False
                 Else
@@ -204,7 +204,7 @@ Partial Friend Class frmACDAgent
                         ' The agent's stored default wins only when the switch also flags a break
                         ' with that code as default. Otherwise the last Y-flagged break is used,
                         ' and failing that, code 1.
-                        If intDefaultBreak = CDbl(strBreaks(n).Substring(0, 1)) AndAlso strLastBreak = "Y" Then
+                        If intDefaultBreak = nLastBreak AndAlso strLastBreak = "Y" Then
                             strTempBuf = "Y"
                         End If
                     Next
@@ -354,6 +354,7 @@ Partial Friend Class frmACDAgent
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Return False
         End Try
+        Return True
     End Function
 
     Private Function SendWBItems() As Boolean
@@ -376,7 +377,7 @@ Partial Friend Class frmACDAgent
                 End If
             Next
             ' ReDim makes nSize+1 slots. Agent stats that repeat a split stat are not added twice,
-            ' so unused slots stay 0.
+            ' so nSize and the array are then cut to the number of items actually added.
             ReDim nSelItemIndex(nSize)
             If nSize <> 0 Then
                 nCtr = 0
@@ -400,6 +401,8 @@ Partial Friend Class frmACDAgent
                         End If
                     End If
                 Next
+                nSize = nCtr
+                ReDim Preserve nSelItemIndex(nSize)
             End If
             If nSize <> 0 Then
                 AxSCP_WBD1.DataCount = nSize
@@ -471,6 +474,8 @@ Partial Friend Class frmACDAgent
                         End If
                     End If
                 Next
+                nSize = nCtr
+                ReDim Preserve nSelItemIndex(nSize)
             End If
             strLog = ""
             If bWBLogin Then
