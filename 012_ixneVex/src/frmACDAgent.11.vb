@@ -271,8 +271,8 @@ Partial Friend Class frmACDAgent
 
             ' this code will get group members of all splits
             grpAgtList = New List(Of SplitAgentList)
-            ' The loop starts at 1, so group 0 is never queried for agents.
-            For j = 1 To GroupCnt - 1
+            ' Every group, starting with group 0, is queried for agents.
+            For j = 0 To GroupCnt - 1
                 grp = grpList.Item(j)
                 ' A group is skipped if either its primary or its secondary id is "*****".
                 If grp.strPriGID <> "*****" And _
@@ -380,11 +380,12 @@ Partial Friend Class frmACDAgent
                 End If
             Next
             ' The request starts with the count as plain digits, for example "3". It is followed
-            ' by center, area, primary and secondary ids for slots 0 to count-1 only. This relies
-            ' on the named groups occupying the lowest slots.
+            ' by center, area, primary and secondary ids for each named slot, in slot order.
             ListGroupID = DataPointer2
-            For i = 0 To DataPointer2 - 1
-                ListGroupID = ListGroupID & strCenterID(i) & strAreaCode(i) & strPriGId(i) & strSecGId(i)
+            For i = LBound(strTmpGrpNames) To UBound(strTmpGrpNames)
+                If strTmpGrpNames(i) <> vbNullString Then
+                    ListGroupID = ListGroupID & strCenterID(i) & strAreaCode(i) & strPriGId(i) & strSecGId(i)
+                End If
             Next i
             GrpResCodeList = AxSCall1.CtiGroupResultCodeList(ListGroupID)
             bGrpResCode = System.Text.Encoding.Unicode.GetBytes(GrpResCodeList)
