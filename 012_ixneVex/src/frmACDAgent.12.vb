@@ -22,6 +22,7 @@ Partial Friend Class frmACDAgent
                         ' If the configured ring file cannot be opened, the embedded ring resource
                         ' is used instead.
                         sndRinger = New System.Media.SoundPlayer(strRing)
+                        sndRinger.Load()
 
 
                     Catch ex As Exception
@@ -403,6 +404,8 @@ Partial Friend Class frmACDAgent
                     MsgBox(objRes.LoadString(1635) & vbCrLf & ex.Message)
                 End Try
 
+            ElseIf Not blnScreenPopTop AndAlso mnuAlwaysOnTop.Checked Then
+                Me.TopMost = True
             End If
             'display the selected contact manager if required
             Select Case strCIMSelected
@@ -515,7 +518,7 @@ Partial Friend Class frmACDAgent
                         ' bottom of the softphone.
                         childFrmMsgTicker.Left = Location.X
 						If mnuFavorites.Checked Then
-							If Not childFrmMsgTicker Is Nothing Then
+							If Not childFrmFavList Is Nothing Then
 								childFrmMsgTicker.Top = childFrmFavList.Top + childFrmFavList.Height - 1
 							End If
 						ElseIf mnuSplits.Checked Then 
