@@ -63,7 +63,7 @@ Partial Friend Class frmACDAgent
 
         If bXfer Then bXfer = False
         If bConf Then bConf = False
-        If bEmergency Then bEmergency = False
+        If bEmergency And CallInfoList.Count = 0 Then bEmergency = False
         ' This local hides the form field of the same name, so the loop below never changes the
         ' field.
         Dim bFlag As Boolean
@@ -185,16 +185,16 @@ Partial Friend Class frmACDAgent
                     ' which is checked before removing in the disposed case.
                     j = dlgPopList.Count - 1
                 Else
-                    ' The chosen pop-up depends on where the match sits in CallInfoList, not on k.
-                    ' A match at call index 0 picks pop-up 1, and a match at any other index picks
-                    ' pop-up 0, so only entries 0 and 1 are ever chosen. For example, if the only
-                    ' remaining call matches pop-up 0, then l = 0 and pop-up 1 is finished.
+                    ' The chosen pop-up is the other one of the first two, opposite the pop-up
+                    ' whose call still remains. A match for pop-up 0 picks pop-up 1, and a match
+                    ' for any other pop-up picks pop-up 0, so only entries 0 and 1 are ever chosen.
+                    ' For example, if the only remaining call matches pop-up 0, pop-up 1 is finished.
                     For k = 0 To dlgPopList.Count - 1
                         Dlg2 = dlgPopList(k)
                         For l = 0 To CallInfoList.Count - 1
                             objNextCallInfo1 = CallInfoList.Item(l)
                             If objNextCallInfo1.CallID = Dlg2.callinfo.CallID Then
-                                If l = 0 Then
+                                If k = 0 Then
                                     Dlg1 = dlgPopList(1)
                                     j = 1
                                 Else
@@ -229,7 +229,7 @@ Partial Friend Class frmACDAgent
                                 End If
                             Else
                                 Dlg1.Close()
-                                dlgPopList.RemoveAt(j)
+                                If j <> -1 Then dlgPopList.RemoveAt(j)
                             End If
                         Else
                             If j <> -1 Then dlgPopList.RemoveAt(j)
@@ -371,6 +371,7 @@ Partial Friend Class frmACDAgent
                 ' Never open a second login dialog while one is already visible.
                 If Not dlgLog Is Nothing Then
                     If CType(dlgLog, Form).Visible Then
+                        bInSockCLosed = False
                         Exit Function
                     End If
                 End If
