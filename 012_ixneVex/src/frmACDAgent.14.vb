@@ -207,7 +207,7 @@ Partial Friend Class frmACDAgent
         If Trim(sConvTemp) <> vbNullString And Trim(sConvTemp) <> "00000000000000" Then 'The Time must be a number
 
             'Get Am or Pm:
-            If Val(Mid(sConvTemp, 9, 2)) < 13 Then
+            If Val(Mid(sConvTemp, 9, 2)) < 12 Then
                 strTmeAmPm = "am"
             Else
                 strTmeAmPm = "pm"
@@ -219,7 +219,7 @@ Partial Friend Class frmACDAgent
                 strNewHours = Format(Val(Mid(sConvTemp, 9, 2)) - 12, "0#")
                 ' The Mid statement overwrites the hour in place, so the rebuild below picks up
                 ' the 12-hour value.
-                Mid(sConvTemp, 9, 2) = strNewHours
+                If Val(Mid(sConvTemp, 9, 2)) > 12 Then Mid(sConvTemp, 9, 2) = strNewHours
             End If
 
             ' The seconds come from the last two characters, not from position 13, so a string
