@@ -300,11 +300,12 @@ Partial Friend Class frmACDAgent
     End Sub
     ''' <summary>
     ''' Entry guard: bDisconnectPrsd blocks a second Disconnect while one is running. It is cleared
-    ''' only at the end of this method or on the early exit after a successful reconnect.
+    ''' whenever this method exits, including the early exit after a successful reconnect.
     ''' </summary>
     Friend Sub Disconnect()
         If bDisconnectPrsd Then Exit Sub
         bDisconnectPrsd = True
+        Try
         Dim ret As Integer
         'Verify whether to retrieve the conference after disconnecting the current call
         If bXfer Or bConf Or bEmergency Then
@@ -638,7 +639,9 @@ Partial Friend Class frmACDAgent
                 End If
             End If
         End If
-        bDisconnectPrsd = False
+        Finally
+            bDisconnectPrsd = False
+        End Try
         Try
         Catch ex As Exception
         End Try
