@@ -282,13 +282,15 @@ Partial Friend Class frmACDAgent
                 bTapiRes = tapi.Create
                 If bTapiRes = False Then
                     MsgBox("TAPI Initialization Failed. Please Check your Phone and Modem Settings. Application is exiting", MsgBoxStyle.Critical)
-                    ' Application.Exit does not end this method, so the lines after it still run.
+                    ' Application.Exit does not end this method, so Exit Sub follows it.
                     Application.Exit()
+                    Exit Sub
                 End If
 
             Catch ex As Exception
                 MsgBox("Unable to read Phone and modem settings. Application could not startup. Please check your Phone and Modem Settings.", MsgBoxStyle.Critical)
                 Application.Exit()
+                Exit Sub
             End Try
 
             AxSCall1.ConfigFile = My.Application.Info.DirectoryPath + "\smartcall.ini"
@@ -671,9 +673,9 @@ Partial Friend Class frmACDAgent
         Catch ex As Exception
             ' The message box is system-modal when IsPopVisible returns True.
             If IsPopVisible() = False Then
-                MsgBox(objRes.LoadString(1496) & vbCrLf & ex.Message)
+                MsgBox(objRes.LoadString(1596) & vbCrLf & ex.Message)
             Else
-                MsgBox(objRes.LoadString(1496) & vbCrLf & ex.Message, MsgBoxStyle.SystemModal)
+                MsgBox(objRes.LoadString(1596) & vbCrLf & ex.Message, MsgBoxStyle.SystemModal)
             End If
             If nLogLevel > 0 Then
                 Log(LogLevel.Log, 1, "ERR", "0", "dlgPassword", "frmACDAgent::mnuPassword_Click", 0, objRes.LoadString(1596) & ex.Message)
