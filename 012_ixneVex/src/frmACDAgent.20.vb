@@ -87,9 +87,9 @@ Partial Friend Class frmACDAgent
         Dim strCharKey As String
 
         If strHotKey.Trim <> String.Empty Then
-            ' Key text shorter than five characters makes Substring throw, so the text must be
-            ' empty, blank or at least five characters long.
-            If strHotKey.Substring(0, 5) = "Ctrl+" Then
+            ' Key text of any length is accepted; text without a Ctrl or Alt prefix is skipped
+            ' below.
+            If strHotKey.Length >= 5 AndAlso strHotKey.Substring(0, 5) = "Ctrl+" Then
                 ' These are the Keys.Control, Keys.Alt and Keys.Shift values. Only these prefixes
                 ' are accepted: "Ctrl+", "Ctrl+Alt+", "Ctrl+Shift+", "Ctrl+Alt+Shift+", "Alt+" and
                 ' "Alt+Shift+". For "Ctrl+Alt+F5" the result is 131072 + 262144 plus the value
@@ -431,7 +431,9 @@ Partial Friend Class frmACDAgent
                                 If dlgMainCall.Visible = False Then dlgMainCall.Show()
                             Else
                                 dlgMainCall.Close()
-                                dlgPopList.RemoveAt(idx)
+                                If idx <> -1 Then
+                                    dlgPopList.RemoveAt(idx)
+                                End If
                             End If
                         Else
                             If idx <> -1 Then
