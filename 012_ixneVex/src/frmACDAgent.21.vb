@@ -211,7 +211,7 @@ Partial Friend Class frmACDAgent
 
                     End Try
 
-                    CType(dlgScreenPop, dlgScreenPop).bAnswered = True
+                    If Not dlgScreenPop Is Nothing Then CType(dlgScreenPop, dlgScreenPop).bAnswered = True
                     str1.Items("lblCall" & CallInfoList.Count).ForeColor = Color.Black
                     strStatus.Items("LblStatusCall" & CallInfoList.Count).ForeColor = Color.Black
                     str1.Items("lblCall" & CallInfoList.Count).Visible = True
