@@ -9,9 +9,9 @@ Partial Friend Class frmACDAgent
 	Inherits System.Windows.Forms.Form
 	
 	''' <summary>
-	''' Fills the captions from resource IDs in the user's language. If any lookup throws, the empty
-	''' catch ends the run silently, so every caption after the failing line keeps its designer
-	''' text.
+	''' Fills the captions from resource IDs in the user's language. If any lookup throws, the
+	''' catch logs the error and every caption after the failing line keeps its designer text.
+	''' The per-call labels are hidden either way.
 	''' </summary>
 	Private Sub InitCompText()
         Try
@@ -96,23 +96,22 @@ Partial Friend Class frmACDAgent
             ' Both lines share idle text 1411, and the "1-" and "2-" prefixes tell them apart.
             LblStatusCall1.Text = "1-" & objRes.LoadString(1411) '"No call"
             LblStatusCall2.Text = "2-" & objRes.LoadString(1411) '"No call"
-            ' This method only hides the eight per-call labels and never shows them.
-            lblCall1.Visible = False
-            lblCall2.Visible = False
-            lblCall3.Visible = False
-            lblCall4.Visible = False
-            lblCall5.Visible = False
-            lblCall6.Visible = False
-            lblCall7.Visible = False
-            lblCall8.Visible = False
-
             ' The status bar starts with the login, DND and auto-answer texts 1549, 1593 and 1591.
             lblStatusLogin.Text = objRes.LoadString(1549)
             lblStatusDND.Text = objRes.LoadString(1593)
             lblStatusAutoAnswer.Text = objRes.LoadString(1591)
 
         Catch ex As Exception
-
+            If nLogLevel > 0 Then Log(5, 1, "ERR", "", "", "", 0, "InitCompText: " & ex.ToString)
         End Try
+        ' This method only hides the eight per-call labels and never shows them.
+        lblCall1.Visible = False
+        lblCall2.Visible = False
+        lblCall3.Visible = False
+        lblCall4.Visible = False
+        lblCall5.Visible = False
+        lblCall6.Visible = False
+        lblCall7.Visible = False
+        lblCall8.Visible = False
     End Sub
 End Class
