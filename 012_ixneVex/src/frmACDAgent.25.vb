@@ -61,8 +61,8 @@ Partial Friend Class frmACDAgent
                         End Try
                     End If
 
-                    ' Here the split list also needs bSplitStatFlag, as the wallboard does below.
-                    If bSplitStatFlag AndAlso mnuSplits.Checked AndAlso Not childFrmSplitList Is Nothing Then
+                    ' Here the split list needs only its menu item; bSplitStatFlag gates just the wallboard below.
+                    If mnuSplits.Checked AndAlso Not childFrmSplitList Is Nothing Then
                         Try : CType(childFrmSplitList, frmSplitList).Show()
                         Catch er As Exception
                             If Not IsPopVisible() Then
