@@ -68,12 +68,12 @@ Partial Friend Class frmACDAgent
 			If (Not mnuSplits.Checked) Then
 				DirectCast(childFrmSplitList, System.Windows.Forms.Form).Hide()
 				' Every checked window must exist here; a checked item whose window is Nothing
-				' makes the member access throw. Windows below move up by Height + 1, e.g. 121
+				' makes the member access throw. Windows below move up by Height - 1, e.g. 119
 				' pixels for a 120-pixel split list.
-				If mnuFavorites.Checked Then DirectCast(childFrmFavList, frmFavoritesList).Top = DirectCast(childFrmFavList, frmFavoritesList).Top - (DirectCast(childFrmSplitList, frmSplitList).Height + 1)
-				If mnuMessage.Checked Then DirectCast(childFrmMsgTicker, frmMessage).Top = DirectCast(childFrmMsgTicker, frmMessage).Top - (DirectCast(childFrmSplitList, frmSplitList).Height + 1)
-				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmSplitList, frmSplitList).Height + 1)
-				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmSplitList, frmSplitList).Height + 1)
+				If mnuFavorites.Checked Then DirectCast(childFrmFavList, frmFavoritesList).Top = DirectCast(childFrmFavList, frmFavoritesList).Top - (DirectCast(childFrmSplitList, frmSplitList).Height - 1)
+				If mnuMessage.Checked Then DirectCast(childFrmMsgTicker, frmMessage).Top = DirectCast(childFrmMsgTicker, frmMessage).Top - (DirectCast(childFrmSplitList, frmSplitList).Height - 1)
+				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmSplitList, frmSplitList).Height - 1)
+				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmSplitList, frmSplitList).Height - 1)
 			Else
 				' If the main form was hidden, it is made visible and every other checked
 				' companion is re-shown. Each has its own Try so one failure does not stop the
@@ -90,7 +90,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Favorite list!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Favorite list!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Favorite list!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								' Only this failure is gated on nLogLevel; the other show failures
 								' are logged at every level.
@@ -107,7 +107,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Message window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmMessage.show: " & exc.ToString)
 							End Try
@@ -122,7 +122,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Split Stat Window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Split Stat Window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Split Stat Window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmWB.show: " & exc.ToString)
 							End Try
@@ -137,7 +137,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmSplits.show: " & exc.ToString)
 							End Try
@@ -175,9 +175,9 @@ Partial Friend Class frmACDAgent
 		If (Not childFrmFavList Is Nothing) Then
 			If (Not mnuFavorites.Checked) Then
 				DirectCast(childFrmFavList, frmFavoritesList).Hide()
-				If mnuMessage.Checked Then DirectCast(childFrmMsgTicker, frmMessage).Top = DirectCast(childFrmMsgTicker, frmMessage).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height + 1)
-				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height + 1)
-				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height + 1)
+				If mnuMessage.Checked Then DirectCast(childFrmMsgTicker, frmMessage).Top = DirectCast(childFrmMsgTicker, frmMessage).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height - 1)
+				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height - 1)
+				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmFavList, frmFavoritesList).Height - 1)
 				Me.Focus()
 			Else
 				If Not Me.Visible Then 
@@ -190,7 +190,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Message window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmMessage.show: " & exc.ToString)
 							End Try
@@ -205,7 +205,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmSplitList.show: " & exc.ToString)
 							End Try
@@ -220,7 +220,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmWB.show: " & exc.ToString)
 							End Try
@@ -235,7 +235,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmFav.show: " & exc.ToString)
 							End Try
@@ -262,7 +262,7 @@ Partial Friend Class frmACDAgent
 					If (Not IsPopVisible()) Then
 						MsgBox("Failed to show FavoriteList window!", MsgBoxStyle.Exclamation)
 					Else
-						MsgBox("Failed to show FavoriteList window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+						MsgBox("Failed to show FavoriteList window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 					End If
 					modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmfavList.show: " & exc.ToString)
 				End Try
@@ -284,8 +284,8 @@ Partial Friend Class frmACDAgent
 		If (Not childFrmMsgTicker Is Nothing) Then
 			If (Not mnuMessage.Checked) Then
 				DirectCast(childFrmMsgTicker, frmMessage).Hide()
-				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmMsgTicker, frmMessage).Height + 1)
-				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmMsgTicker, frmMessage).Height + 1)
+				If mnuWallboard.Checked And bSplitStatFlag Then DirectCast(childFrmWB, frmWallboard).Top = DirectCast(childFrmWB, frmWallboard).Top - (DirectCast(childFrmMsgTicker, frmMessage).Height - 1)
+				If mnuAgtStat.Checked And bAgtStatFlag Then DirectCast(childFrmAgtStats, frmAgtWallboard).Top = DirectCast(childFrmAgtStats, frmAgtWallboard).Top - (DirectCast(childFrmMsgTicker, frmMessage).Height - 1)
 			Else
 				If Not Me.Visible Then 
 					Me.Visible = True
@@ -297,7 +297,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmFavList.show: " & exc.ToString)
 							End Try
@@ -312,7 +312,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmSplitList.show: " & exc.ToString)
 							End Try
@@ -327,7 +327,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmWB.show: " & exc.ToString)
 							End Try
@@ -342,7 +342,7 @@ Partial Friend Class frmACDAgent
 								If (Not IsPopVisible()) Then
 									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Exclamation)
 								Else
-									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+									MsgBox("Failed to show Agent Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 								End If
 								modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmMsg.show: " & exc.ToString)
 							End Try
@@ -366,7 +366,7 @@ Partial Friend Class frmACDAgent
 					If (Not IsPopVisible()) Then
 						MsgBox("Failed to show Message window!", MsgBoxStyle.Exclamation)
 					Else
-						MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+						MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 					End If
 					modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmMessage.show: " & exc.ToString)
 				End Try
