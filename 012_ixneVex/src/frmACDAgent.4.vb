@@ -37,7 +37,7 @@ Partial Friend Class frmACDAgent
                 CType(childFrmWB, Form).Hide()
                 If mnuAgtStat.Checked = True And bAgtStatFlag Then
                     frmAgt = CType(childFrmAgtStats, frmAgtWallboard)
-                    frmAgt.Top = frmAgt.Top - (CType(childFrmWB, frmWallboard).Height + 1)
+                    frmAgt.Top = frmAgt.Top - (CType(childFrmWB, frmWallboard).Height - 1)
                 End If
             Else
                 ' With no items configured the wallboard is refused. Both check items and
@@ -152,7 +152,7 @@ Partial Friend Class frmACDAgent
                     Log(5, 1, "ERR", "", "", "", 0, "frmWB.show: " & ex.ToString)
                 End Try
             End If
-            If mnuAgtStat.Checked = True And bAgtStatFlag Then
+            If mnuWallboard.Checked = True And mnuAgtStat.Checked = True And bAgtStatFlag Then
                 frmAgt = CType(childFrmAgtStats, frmAgtWallboard)
                 frmAgt.Top = frmAgt.Top + (CType(childFrmWB, frmWallboard).Height - 1)
             End If
@@ -297,6 +297,7 @@ Partial Friend Class frmACDAgent
                     MsgBox(AxSCall1.CtiErrorMessage, MsgBoxStyle.SystemModal)
                 End If
                 mnuDND.Checked = False
+                ToolStripMenuItem28.Checked = mnuDND.Checked
                 bDND = False
                 bUserDND = False
                 lblStatusDND.ForeColor = SystemColors.GrayText
@@ -316,6 +317,7 @@ Partial Friend Class frmACDAgent
                     MsgBox(AxSCall1.CtiErrorMessage, MsgBoxStyle.SystemModal)
                 End If
                 mnuDND.Checked = True
+                ToolStripMenuItem28.Checked = mnuDND.Checked
                 bDND = True
                 bUserDND = True
                 lblStatusDND.ForeColor = SystemColors.ControlText
