@@ -89,7 +89,7 @@ Partial Friend Class frmACDAgent
 
         Else
             ' Set before the prompt is shown, so clicks that arrive while the Yes/No box is open
-            ' are ignored. It is cleared after a completed logout or a declined prompt.
+            ' are ignored. It is cleared after a completed or failed logout and a declined prompt.
             If bBtnLogoutPrsd Then Exit Sub
             bBtnLogoutPrsd = True
             'if login spec button, prompt whether the command should be applied
@@ -125,6 +125,7 @@ Partial Friend Class frmACDAgent
                                         MsgBox(AxSCall1.CtiErrorMessage(), MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
                                     End If
                                     'exit - don't display logout button
+                                    bBtnLogoutPrsd = False
                                     Exit Sub
                                 Else
                                     'set login status to logged out
@@ -146,6 +147,7 @@ Partial Friend Class frmACDAgent
                             MsgBox(AxSCall1.CtiErrorMessage(), MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
                         End If
                         nLoginSplits = 0
+                        bBtnLogoutPrsd = False
                         Exit Sub
                     End If
                 End If
@@ -329,8 +331,8 @@ Partial Friend Class frmACDAgent
         Dim cInfo As modCommon.CallDetails
 
         ' Guards against a second transfer click while one is in progress. The flag is cleared on
-        ' the early exit, after the Try block, and in the Catch, which swallows any exception
-        ' without showing it.
+        ' the early exit, after the Try block, and in the Catch, which shows and logs any
+        ' exception.
         If bXferPrsd Then Exit Sub
 
         bXferPrsd = True
@@ -501,7 +503,9 @@ Partial Friend Class frmACDAgent
                                         End If
                                     Else
                                         frm.Close()
-                                        dlgPopList.RemoveAt(indx)
+                                        If indx <> -1 Then
+                                            dlgPopList.RemoveAt(indx)
+                                        End If
                                     End If
                                 Else
                                     If indx <> -1 Then
@@ -566,6 +570,17 @@ Partial Friend Class frmACDAgent
                 bXfer = False
             End If
         Catch ex As Exception
+            bXfer = False
+            If Not IsPopVisible() Then
+                MsgBox(objRes.LoadString(104) & vbCrLf & ex.Message)
+            Else
+                MsgBox(objRes.LoadString(104) & vbCrLf & ex.Message, MsgBoxStyle.SystemModal)
+            End If
+
+            'error logging
+            If nLogLevel > 0 Then
+                Log(5, 1, "ERR", "", "Transfer", "frmACDAgent::tbtTransfer_Click", 0, objRes.LoadString(104) & ex.Message)
+            End If
             bXferPrsd = False
         End Try
         bXferPrsd = False
