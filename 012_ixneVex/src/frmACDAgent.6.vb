@@ -153,7 +153,9 @@ Partial Friend Class frmACDAgent
                                     Else
                                         'Modify PRB0057258 Enable user select no compCode
                                         dlgscreen.Close()
-                                        dlgPopList.RemoveAt(dlgscreenindex)
+                                        If Not dlgscreenindex = -1 Then
+                                            dlgPopList.RemoveAt(dlgscreenindex)
+                                        End If
                                     End If
                                 Else
                                     If Not dlgscreenindex = -1 Then
@@ -206,6 +208,9 @@ Partial Friend Class frmACDAgent
                 bXfer = False
             End If
         Catch ex As Exception
+            bXfer = False
+            'Logger
+            If nLogLevel > 0 Then Log(5, 1, "ERR", "", "", "", 0, ex.Message)
             bXferPrsd = False
         End Try
         bXferPrsd = False
