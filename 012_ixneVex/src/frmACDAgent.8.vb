@@ -229,6 +229,10 @@ Partial Friend Class frmACDAgent
 
                 strTmp = getMyInfo(True)
                 If strTmp = "" Then
+                    AxSCall1.CtiLogout()
+                    AgentLogout()
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                    PerformLogin = False
                     Exit Function
                 End If
 
@@ -242,17 +246,24 @@ Partial Friend Class frmACDAgent
                         AxSCall1.CtiLogout()
                         AgentLogout()
                         Me.Cursor = System.Windows.Forms.Cursors.Default
+                        PerformLogin = False
                         Exit Function
                     End If
                 End If
 
                 ' GetSystemWideParams and getGroups must succeed before the result codes and agent
-                ' splits are loaded.
-                If Not GetSystemWideParams Then Exit Function
+                ' splits are loaded. Each logs the agent out itself when it fails.
+                If Not GetSystemWideParams Then
+                    PerformLogin = False
+                    Exit Function
+                End If
 
                 dlgOpt.cboBreak.Enabled = True
 
-                If Not getGroups Then Exit Function
+                If Not getGroups Then
+                    PerformLogin = False
+                    Exit Function
+                End If
 
                 ' Failing to load result codes undoes the server login the same way.
                 If Not GetGroupsResCode Then
@@ -260,6 +271,7 @@ Partial Friend Class frmACDAgent
                     AxSCall1.CtiLogout()
                     AgentLogout()
                     Me.Cursor = System.Windows.Forms.Cursors.Default
+                    PerformLogin = False
                     Exit Function
                 End If
 
@@ -267,6 +279,7 @@ Partial Friend Class frmACDAgent
                     AxSCall1.CtiLogout()
                     AgentLogout()
                     Me.Cursor = System.Windows.Forms.Cursors.Default
+                    PerformLogin = False
                     Exit Function
                 End If
 
@@ -485,8 +498,10 @@ Partial Friend Class frmACDAgent
             ' Any error after the login call logs the agent out at the server again.
             MsgBox("Agent Login Failed!", MsgBoxStyle.Critical)
             AxSCall1.CtiLogout()
+            AgentLogout()
             If nLogLevel > 0 Then Log(5, 1, "ERR", "", "", "", 0, "PerformLogin: " & excep.ToString())
             dlgLog.bLoginPrsd = False
+            PerformLogin = False
         End Try
 
         Me.Cursor = System.Windows.Forms.Cursors.Default
