@@ -85,8 +85,7 @@ Partial Friend Class frmACDAgent
     '*****************************************************************************/
     Public Function AgentLogout() As Boolean
         ' The empty Catch means an exception in any step silently skips every step after it.
-        ' No path assigns the return value, so the result is False whether or not the steps
-        ' complete.
+        ' The result is True only when every step completes.
         Try
             Dim y As Integer
 
@@ -324,6 +323,7 @@ Partial Friend Class frmACDAgent
             bAgtStatFlag = True
 
             Me.Invalidate()
+            AgentLogout = True
         Catch ex As Exception
 
         End Try
@@ -397,6 +397,7 @@ Partial Friend Class frmACDAgent
             ' Two slots each for the results and reasons that performLogin fills.
             ReDim strResults(1), strReason(1)
             If performLogin(strAgentStructure(0), strAgentStructure(1), strPass, strSplits, strSplitKeys, False, strResults, strReason, True) Then
+                AutoLogin = True
 
             End If
         Catch ex As Exception
@@ -410,12 +411,12 @@ Partial Friend Class frmACDAgent
 #Region " FormatDate Function "
     ''' <summary>
     ''' An 8-character date such as "01-02-03" becomes "010203" (characters 0-1, 3-4 and 6-7);
-    ''' input shorter than 7 characters gives "".
+    ''' input shorter than 8 characters gives "".
     ''' </summary>
     Private Function FormatDate(ByVal strdate As String) As String
 
         Dim strTemp As String = ""
-        If strdate.Length >= 7 Then
+        If strdate.Length >= 8 Then
             strTemp = strTemp & strdate.Substring(0, 2)
             strTemp = strTemp & strdate.Substring(3, 2)
             strTemp = strTemp & strdate.Substring(6, 2)
