@@ -48,7 +48,7 @@ Public Class frmAgtWallboard
         ' so unused slots leave no gaps.
         For nSIcont = 0 To 16
             If CType(Me.Owner, frmACDAgent).sttAgtStats(nSIcont).Used Then
-                If CType(Me.Owner, frmACDAgent).sttAgtStats(nSPcont).nItemIndex <> 11 Then
+                If CType(Me.Owner, frmACDAgent).sttAgtStats(nSIcont).nItemIndex <> 11 Then
                     strName = "pnlStat" & nSPcont
                     Me.pnlWallboard.Controls(strName).Visible = True
                     Me.pnlWallboard.Controls(strName).Controls("lblStat" & nSPcont).Visible = True
