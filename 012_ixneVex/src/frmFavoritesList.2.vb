@@ -13,8 +13,8 @@ Partial Public Class frmFavoritesList
     Public Function SaveFavesList() As Boolean
         ' Error Trapping: Complete
 
-        Dim faveKey As Microsoft.Win32.RegistryKey
-        Dim faveSubKey As Microsoft.Win32.RegistryKey
+        Dim faveKey As Microsoft.Win32.RegistryKey = Nothing
+        Dim faveSubKey As Microsoft.Win32.RegistryKey = Nothing
         Dim keyx, i As Integer
         Dim sfpValue As String  ' Sub field part of the value
         '------------------------------------------------------------------------------
@@ -29,10 +29,10 @@ Partial Public Class frmFavoritesList
             faveSubKey = faveKey.OpenSubKey("Software\ACD\Agent\Favorite List\" & strAgentStructure(1), True)
 
             If Not (faveSubKey Is Nothing) Then
-                ' The upper bound is read once, so this deletes AGENT1 through AGENTn, with n the
-                ' value count at the start of the loop.
-                For keyx = 1 To faveSubKey.ValueCount()
-                    faveSubKey.DeleteValue("AGENT" & CStr(keyx))
+                ' Every existing AGENT value is deleted by name, so gaps in the numbering are
+                ' handled.
+                For Each valueName As String In faveSubKey.GetValueNames()
+                    If valueName.StartsWith("AGENT") Then faveSubKey.DeleteValue(valueName, False)
                 Next
                 faveSubKey.Close()
             End If
@@ -74,9 +74,14 @@ Partial Public Class frmFavoritesList
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Favorite List\" & strAgentStructure(1), "AGENT" & CStr(keyx + 1), sfpValue)
                 End If
             Next keyx
+            Return True
         Catch eSave As System.Exception
-            ' Any failure is shown and swallowed, so values already deleted above stay deleted.
+            ' Any failure is shown and reported as False, and values already deleted above stay deleted.
             MsgBox(eSave.ToString, MsgBoxStyle.Critical)
+            Return False
+        Finally
+            If faveSubKey IsNot Nothing Then faveSubKey.Close()
+            If faveKey IsNot Nothing Then faveKey.Close()
         End Try
 
     End Function
