@@ -494,6 +494,8 @@ Public Class frmSplitList
             Dim priority As Integer = 0
             Dim priKeys As String = ""
             Dim bDup As Boolean = False
+            Dim nSel As Integer = -1
+            Dim oldPri As Integer = 0
             For x As Integer = 0 To strSplits.Length - 1
                 If strSplits(x) = lblName.Text Then
                     ' The priority comes from the menu item name after "mnuPri". mnuPri10 maps to
@@ -519,8 +521,10 @@ Public Class frmSplitList
                         If intPriority(x) = priority Then
                             Exit Sub
                         Else
+                            oldPri = intPriority(x)
                             intPriority(x) = priority
                             x = SortSplits(x)
+                            nSel = x
                             ShowInfoPanel(x)
                             Exit For
                         End If
@@ -553,6 +557,13 @@ Public Class frmSplitList
 
                 If CType(Owner, frmACDAgent).childFrmWB IsNot Nothing And CType(Owner, frmACDAgent).bSplitStatFlag = True Then CType(CType(Owner, frmACDAgent).childFrmWB, frmWallboard).UpdateSplits(1)
                 CType(Owner, frmACDAgent).getAgentSplits()
+            Else
+                If nSel >= 0 Then
+                    intPriority(nSel) = oldPri
+                    nSel = SortSplits(nSel)
+                    ShowInfoPanel(nSel)
+                End If
+                MsgBox("Error while changing the Split Priority!", MsgBoxStyle.Exclamation)
             End If
 
 
@@ -580,6 +591,7 @@ Public Class frmSplitList
                 lnkPri.Enabled = False
             End If
         Else
+            lnkStat.Enabled = False
             If CType(Owner, frmACDAgent).bMultiGrp = True Then
                 If strLogin(intSplit) = objRes.LoadString(1548) Then
                     bMultiGrp = True
@@ -630,7 +642,7 @@ Public Class frmSplitList
             ' The modifier values are the Keys.Control (131072), Keys.Alt (262144) and Keys.Shift
             ' (65536) flags. Only the order Ctrl, Alt, Shift is recognised. Example:
             ' "Ctrl+Shift+A" gives 131072 + 65536, and "A" is looked up from position 11.
-            If strHotKey.Substring(0, 5) = "Ctrl+" Then
+            If strHotKey.Length >= 5 AndAlso strHotKey.Substring(0, 5) = "Ctrl+" Then
                 intHotKey = 131072
                 pos1 = 5
                 If strHotKey.Length - pos1 > 4 Then
