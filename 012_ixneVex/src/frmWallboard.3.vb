@@ -98,7 +98,11 @@ Partial Public Class frmWallboard
             For intSplitCheck = strSplits.Length To 7
                 pnlWallboard.Controls("lblSplit" & intSplitCheck + 1).Visible = False
                 For intLabelIndex = 1 To 7
-                    pnlWallboard.Controls("lblVal" & intLabelIndex & intSplitCheck).Visible = False
+                    If intSplitCheck = 0 Then
+                        pnlWallboard.Controls("pnlStat" & intLabelIndex).Controls("lblVal" & intLabelIndex & intSplitCheck).Visible = False
+                    Else
+                        pnlWallboard.Controls("lblVal" & intLabelIndex & intSplitCheck).Visible = False
+                    End If
                 Next
             Next
 
