@@ -19,11 +19,11 @@ Partial Public Class frmWallboard
         Dim nKeyVal As Integer
         Dim sKeyName As String
 
-        ' A non-empty hotkey must be at least five characters long, because Substring(0, 5) runs
-        ' before any length check.
+        ' A non-empty hotkey shorter than five characters matches no modifier, so it is
+        ' ignored.
         If strHotKey.Trim <> String.Empty Then
 
-            If strHotKey.Substring(0, 5) = "Ctrl+" Then
+            If strHotKey.Length >= 5 AndAlso strHotKey.Substring(0, 5) = "Ctrl+" Then
                 ' 131072, 262144 and 65536 are the Keys.Control, Keys.Alt and Keys.Shift bits.
                 ' "Ctrl+Alt+A" gives 131072 + 262144 plus the table value for "A".
                 fsflwhmod = 131072
