@@ -14,14 +14,14 @@ Module modUtil
     ''' <summary>
     ''' Wraps the native LogFile call. If it fails with an access violation, a new timestamped log
     ''' file is started and its header written. The message that failed is not written again, and
-    ''' any other exception is swallowed.
+    ''' any other exception is written to the trace listeners.
     ''' </summary>
     Sub Log(ByVal nMaxLevel As Integer, ByVal nLevel As Integer, ByVal strType As String, ByVal strErrCode As String, ByVal strKey As String, ByVal strFileName As String, ByVal nLineNum As Integer, ByVal strFormat As String)
 
         Try
             Log1(nMaxLevel, nLevel, strType, strErrCode, strKey, strFileName, nLineNum, strFormat)
         Catch ex As Exception
-            If ex.Message = "Attempted to read or write protected memory. This is often an indication that other memory is corrupt." Then
+            If TypeOf ex Is AccessViolationException Then
                 Dim strDate As String
                 ' The parts are joined without zero padding, so the name length varies; for
                 ' example, hour 9 and minute 5 give "95".
@@ -46,6 +46,8 @@ Module modUtil
                 strMsg = "Exe Path: " & My.Application.Info.DirectoryPath
 
                 Log1(5, 1, "LOG", "", "", "", 0, strMsg)
+            Else
+                System.Diagnostics.Trace.WriteLine(ex.ToString())
             End If
         End Try
     End Sub
