@@ -66,8 +66,8 @@ Public Class dlgDial
 
     Private Sub pnlPlatform_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlPlatform.Paint
 
-        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 2)
-        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, 2, pnlPlatform.Height)
+        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, pnlPlatform.Width, 0)
+        e.Graphics.DrawLine(System.Drawing.Pens.AntiqueWhite, 0, 0, 0, pnlPlatform.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.DarkGray, pnlPlatform.Width - 1, 0, pnlPlatform.Width - 1, pnlPlatform.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.DarkGray, 0, pnlPlatform.Height - 1, pnlPlatform.Width, pnlPlatform.Height - 1)
 
