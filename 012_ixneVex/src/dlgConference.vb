@@ -11,8 +11,8 @@ Public Class dlgConference
     Private strAgtKeyArr(100) As String
     ''' <summary>
     ''' The three agent arrays run in parallel by index: key, display name and the node name
-    ''' "ext^status^name^key". Each holds 101 slots (0 to 100), and nCurInd is the next free slot
-    ''' across every split read during one Load.
+    ''' "ext^status^name^key". Each starts with 101 slots (0 to 100) and grows when full; nCurInd is
+    ''' the next free slot across every split read during one Load.
     ''' </summary>
     Private strAgtArr(100) As String
     Private strAgtNameArr(100) As String
@@ -256,6 +256,11 @@ Public Class dlgConference
                             ' lists it wins, because the key is compared after trimming.
                             i = Array.IndexOf(Me.strAgtKeyArr, Trim(strAgtKey))
                             If i = -1 Then
+                                If nCurInd = strAgtKeyArr.Length Then
+                                    ReDim Preserve strAgtKeyArr(nCurInd)
+                                    ReDim Preserve strAgtNameArr(nCurInd)
+                                    ReDim Preserve strAgtArr(nCurInd)
+                                End If
                                 strAgtKeyArr(nCurInd) = Trim(strAgtKey)
                                 strAgtNameArr(nCurInd) = Trim(strName)
                                 strAgtArr(nCurInd) = Trim(strExt) & "^" & Trim(straStatus) & "^" & Trim(strName) & "^" & Trim(strAgtKey)
@@ -402,7 +407,7 @@ Public Class dlgConference
         Next
 
         'local array
-        Dim s As String() = New String(100) {}
+        Dim s As String() = New String(strAgtNameArr.Length - 1) {}
 
         'Copying the contents from strAgtNameArr(i) array to local array s(i)
         Array.Copy(DirectCast(strAgtNameArr, System.Array), DirectCast(s, System.Array), strAgtNameArr.Length)

@@ -6,8 +6,8 @@ Public Class dlgDial
     Private blnDragging As Boolean
     Private callid As Integer
     ''' <summary>
-    ''' Shared across groups, with indexes 0 to 100, so 101 agents at most; nCurInd is the next free
-    ''' slot.
+    ''' Shared across groups, with indexes 0 to 100 at first, growing when more agents come; nCurInd
+    ''' is the next free slot.
     ''' </summary>
     Dim strAgtKeyArr(100) As String
     Dim strAgtArr(100) As String
@@ -271,7 +271,7 @@ Public Class dlgDial
             End If
         Next i
         ' sort arrays
-        Dim temparr(100) As String
+        Dim temparr(strAgtNameArr.Length - 1) As String
         ' Names are sorted twice, once against the full entries and once, through the copy,
         ' against the keys, so the three arrays stay index-aligned. Sorting strAgtNameArr in place
         ' first would leave nothing to sort the keys by.
@@ -398,9 +398,12 @@ Public Class dlgDial
                             ' group that reported it.
                             If inde = -1 Then
                                 ' nCurInd is never reset, so the arrays fill across every
-                                ' AddAgents call of this load. Past 101 entries the assignment
-                                ' throws and the rest of that list is lost, logged only when
-                                ' nLogLevel is above zero.
+                                ' AddAgents call of this load, and they grow when they are full.
+                                If nCurInd = strAgtKeyArr.Length Then
+                                    ReDim Preserve strAgtKeyArr(nCurInd)
+                                    ReDim Preserve strAgtNameArr(nCurInd)
+                                    ReDim Preserve strAgtArr(nCurInd)
+                                End If
                                 strAgtKeyArr(nCurInd) = Trim(strTime)
                                 strAgtNameArr(nCurInd) = Trim(strName)
                                 strAgtArr(nCurInd) = Trim(strID) & "^" & Trim(strType) & "^" & Trim(strName) & "^" & Trim(strTime)

@@ -27,8 +27,8 @@ Public Class dlgTransfer
     Dim strAgtNameArr(100) As String
 
     ''' <summary>
-    ''' This is the next free slot in the three parallel 101-entry arrays. It is never reset, so
-    ''' slots fill across all groups.
+    ''' This is the next free slot in the three parallel arrays, which start with 101 entries and
+    ''' grow when full. It is never reset, so slots fill across all groups.
     ''' </summary>
     Dim nCurInd As Integer = 0
 
@@ -327,6 +327,11 @@ Public Class dlgTransfer
                             ' A device already in the key array means the agent was listed by an
                             ' earlier group, so the agent is not added again.
                             If nindex = -1 Then
+                                If nCurInd = strAgtKeyArr.Length Then
+                                    ReDim Preserve strAgtKeyArr(nCurInd)
+                                    ReDim Preserve strAgtNameArr(nCurInd)
+                                    ReDim Preserve strAgtArr(nCurInd)
+                                End If
                                 strAgtKeyArr(nCurInd) = Trim(agent_device)
                                 strAgtNameArr(nCurInd) = Trim(agent_name)
                                 strAgtArr(nCurInd) = Trim(agent_id) & "^" & _
@@ -519,7 +524,7 @@ Public Class dlgTransfer
         ' Array.Sort(keys, items) sorts the key array in place. The names are copied first so the
         ' second sort can order strAgtKeyArr by the same unsorted names and keep it parallel to
         ' strAgtArr.
-        ReDim strResArra(100)
+        ReDim strResArra(Me.strAgtNameArr.Length - 1)
         Array.Copy(Me.strAgtNameArr, strResArra, Me.strAgtNameArr.Length)
         Array.Sort(Me.strAgtNameArr, Me.strAgtArr)
         Array.Sort(strResArra, Me.strAgtKeyArr)
