@@ -105,7 +105,7 @@ Partial Friend Class frmACDAgent
                     If nLogLevel > 0 Then
                         Log(5, 1, "LOG", "", "AutoAnswerTime", "", 0, strAutoAnswerTime)
                     End If
-                    AutoAnswerTimer.Interval = CInt(strAutoAnswerTime) * 1000
+                    AutoAnswerTimer.Interval = Math.Max(1L, CLng(strAutoAnswerTime) * 1000)
                 End If
             Else
                 strVal = Trim(strSplitStatBuf.Substring(4, 5))

@@ -219,10 +219,10 @@ Partial Friend Class frmACDAgent
 		Next
 		
 		mnuDND.Checked = False
-		' strAutoAnswerTime holds seconds; for example, "5" gives 5000 ms. A non-numeric value
-		' makes CInt throw. A value of 0 or less is rejected by Timer.Interval, and there is no
-		' Catch here.
-		AutoAnswerTimer.Interval = CInt(strAutoAnswerTime) * 1000
+		' strAutoAnswerTime holds seconds; for example, "5" gives 5000 ms, and "0", which the
+		' Options dialog accepts, gives 1 ms. A non-numeric value makes the conversion throw, and
+		' there is no Catch here.
+		AutoAnswerTimer.Interval = Math.Max(1L, CLng(strAutoAnswerTime) * 1000)
 		DisconnectFailTimer.Interval = 500
 		strDefBreak = "1"
 		' This polls every 5 seconds.
