@@ -474,7 +474,7 @@ Partial Friend Class frmACDAgent
 										If IsPopVisible() = False Then
 											MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Exclamation)
 										Else
-											MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+											MsgBox("Failed to show Favotite List window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 										End If
 										Call modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmFavList.show: " & ex.ToString)
 									End Try
@@ -489,7 +489,7 @@ Partial Friend Class frmACDAgent
 										If IsPopVisible() = False Then
 											MsgBox("Failed to show SplitList window!", MsgBoxStyle.Exclamation)
 										Else
-											MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+											MsgBox("Failed to show SplitList window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 										End If
 										Call modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmSplitList.show: " & ex.ToString)
 									End Try
@@ -504,7 +504,7 @@ Partial Friend Class frmACDAgent
 										If IsPopVisible() = False Then
 											MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Exclamation)
 										Else
-											MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+											MsgBox("Failed to show Split Stat window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 										End If
 										Call modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmWB.show: " & ex.ToString)
 									End Try
@@ -533,7 +533,7 @@ Partial Friend Class frmACDAgent
 							If IsPopVisible() = False Then
 								MsgBox("Failed to show Message window!", MsgBoxStyle.Exclamation)
 							Else
-								MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.SystemModal)
+								MsgBox("Failed to show Message window!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal)
 							End If
 							Call modUtil.Log(5, 1, "ERR", "", "", "", 0, "frmMessage.show: " & ex.ToString)
 						End Try
