@@ -459,18 +459,18 @@ Public Class frmSplitList
         CType(Owner, frmACDAgent).mnuSplits.Checked = False
         CType(Owner, frmACDAgent).ToolStripMenuItem5.Checked = CType(Owner, frmACDAgent).mnuSplits.Checked
         If CType(Owner, frmACDAgent).mnuFavorites.Checked = True Then
-            ' Each docked child window below moves up by the strip height plus 1 px (79 px at the
-            ' fixed height of 78) to close the gap.
-            CType(Owner, frmACDAgent).childFrmFavList.Top -= (Me.Height + 1)
+            ' Each docked child window below moves up by the strip height less 1 px (77 px at the
+            ' fixed height of 78), as the View menu moves it, to close the gap.
+            CType(Owner, frmACDAgent).childFrmFavList.Top -= (Me.Height - 1)
         End If
         If CType(Owner, frmACDAgent).mnuMessage.Checked = True Then
-            CType(Owner, frmACDAgent).childFrmMsgTicker.Top -= (Me.Height + 1)
+            CType(Owner, frmACDAgent).childFrmMsgTicker.Top -= (Me.Height - 1)
         End If
         If CType(Owner, frmACDAgent).mnuWallboard.Checked = True And CType(Owner, frmACDAgent).bSplitStatFlag = True Then
-            CType(Owner, frmACDAgent).childFrmWB.Top -= (Me.Height + 1)
+            CType(Owner, frmACDAgent).childFrmWB.Top -= (Me.Height - 1)
         End If
         If CType(Owner, frmACDAgent).mnuAgtStat.Checked = True And CType(Owner, frmACDAgent).bAgtStatFlag = True Then
-            CType(Owner, frmACDAgent).childFrmAgtStats.Top -= (Me.Height + 1)
+            CType(Owner, frmACDAgent).childFrmAgtStats.Top -= (Me.Height - 1)
         End If
         CType(Owner, frmACDAgent).Focus()
     End Sub

@@ -115,9 +115,9 @@ Partial Public Class frmWallboard
 
         If CType(Me.Owner, frmACDAgent).mnuAgtStat.Checked And CType(Me.Owner, frmACDAgent).bAgtStatFlag Then 'Move it up a bit 
             With CType(CType(Me.Owner, frmACDAgent).childFrmAgtStats, frmAgtWallboard)
-                ' The agent statistics window moves up by this form's height plus 1 to close the
-                ' gap that the hidden wallboard leaves.
-                .Top -= (Me.Height + 1)
+                ' The agent statistics window moves up by this form's height less 1, as the View
+                ' menu moves it, to close the gap that the hidden wallboard leaves.
+                .Top -= (Me.Height - 1)
             End With
         End If
 

@@ -132,12 +132,12 @@ cont:
             CType(Me.Owner, frmACDAgent).ToolStripMenuItem9.Checked = False
             CType(Me.Owner, frmACDAgent).mnuWallboard.Checked = False
             Me.Hide()
-            ' When the agent stats window is showing, it is moved up by this window's height plus
+            ' When the agent stats window is showing, it is moved up by this window's height less
             ' one pixel to close the gap this window leaves.
             If CType(Me.Owner, frmACDAgent).mnuAgtStat.Checked And CType(Me.Owner, frmACDAgent).bAgtStatFlag Then
                 If Not CType(Me.Owner, frmACDAgent).childFrmAgtStats Is Nothing Then
                     If CType(Me.Owner, frmACDAgent).childFrmAgtStats.IsDisposed = False Then
-                        CType(CType(Me.Owner, frmACDAgent).childFrmAgtStats, frmAgtWallboard).Top -= (Me.Height + 1)
+                        CType(CType(Me.Owner, frmACDAgent).childFrmAgtStats, frmAgtWallboard).Top -= (Me.Height - 1)
                     End If
                 End If
             End If
