@@ -528,9 +528,9 @@ Partial Friend Class frmACDAgent
                 Else
                     ' Several pops are open. With no calls left, the current pop is the one
                     ' finished and nCnt points at the last list entry. Otherwise the first pop
-                    ' whose call is still active decides which one ended: a match at
-                    ' CallInfoList(0) picks pop 1, any other position picks pop 0. For example,
-                    ' pops A and B with only B's call left at index 0 gives dlgTmp = B.
+                    ' whose call is still active decides which one ended: the other of the first
+                    ' two, so a match for pop 0 picks pop 1 and any other pop picks pop 0. For
+                    ' example, pops A and B with only B's call left gives dlgTmp = A.
                     Dim dlgTmp As dlgScreenPop = Nothing
                     Dim nCnt As Integer = 0
                     If CallInfoList.Count = 0 Then
@@ -550,7 +550,7 @@ Partial Friend Class frmACDAgent
                                 If tmpCall.CallID = tmpdlg.callinfo.CallID Then
                                     'normal disposition menu has to be displayed if the second call is not the
                                     'disconnected call
-                                    If j = 0 Then
+                                    If i = 0 Then
                                         dlgTmp = dlgPopList(1)
                                         nCnt = 1
                                     Else

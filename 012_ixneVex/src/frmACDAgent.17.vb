@@ -326,7 +326,7 @@ Partial Class frmACDAgent
                                         Dim objc As CallDetails = CallInfoList(j)
                                         If objc.CallID = pop.callinfo.CallID Then
                                             'found the other call alive
-                                            If j = 0 Then
+                                            If n = 0 Then
                                                 objscrppopupsn1 = CType(dlgPopList(1), dlgScreenPop)
                                                 nscrindex = 1
                                             Else

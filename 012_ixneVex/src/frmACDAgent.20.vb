@@ -396,10 +396,10 @@ Partial Friend Class frmACDAgent
                         For j As Integer = 0 To CallInfoList.Count - 1
                             Dim tempcall As CallDetails = CallInfoList(j)
                             ' A pop-up whose call is still in CallInfoList belongs to a call that
-                            ' stays up. When that call is first in the list, pop-up 1 is taken as
-                            ' the transferred call; otherwise pop-up 0 is.
+                            ' stays up. When that pop-up is the first, pop-up 1 is taken as the
+                            ' transferred call; otherwise pop-up 0 is.
                             If tempcall.CallID = tempdlg.callinfo.CallID Then
-                                If j = 0 Then
+                                If i = 0 Then
                                     dlgMainCall = dlgPopList(1)
                                     idx = 1
                                 Else

@@ -457,13 +457,13 @@ Partial Friend Class frmACDAgent
                                 'current call
                                 Dim cFrm As dlgScreenPop = dlgPopList(i)
                                 ' Finds the first pop-up whose call is still in CallInfoList. If
-                                ' that call is the first entry (j = 0), pop-up 1 is treated as the
+                                ' that pop-up is the first (i = 0), pop-up 1 is treated as the
                                 ' transferred call; otherwise pop-up 0 is. dlgPopList(1) needs at
                                 ' least two pop-ups in the list.
                                 For j = 0 To modCommon.CallInfoList.Count - 1 'calls in callinfolist
                                     cInfo = modCommon.CallInfoList(j)
                                     If cInfo.CallID = cFrm.callinfo.CallID Then
-                                        If j = 0 Then
+                                        If i = 0 Then
                                             frm = dlgPopList(1)
                                             indx = 1
                                         Else

@@ -114,10 +114,10 @@ Partial Friend Class frmACDAgent
                                 For j = 0 To CallInfoList.Count - 1
                                     Dim callinfo As CallDetails = CallInfoList.Item(j)
                                     If callinfo.callid = dlg.callinfo.callid Then
-                                        If j = 0 Then
-                                            ' The popup is picked by where its call sits in
-                                            ' CallInfoList: a match on the first call takes the
-                                            ' popup at index 1, any later match takes index 0.
+                                        If i = 0 Then
+                                            ' The popup is the other of the first two: a match
+                                            ' for the first popup takes the popup at index 1,
+                                            ' any later match takes index 0.
                                             ' Both reads assume dlgPopList holds at least two
                                             ' popups.
                                             dlgscreen = dlgPopList.Item(1)
