@@ -140,22 +140,42 @@ Public Class CallTests
         Assert.Equal(1, closer.Shown)
     End Sub
 
+    ''' <summary>Logged in ready; 5551111 answered, then 5552222 answered with 5551111 held.</summary>
+    Private Shared Sub TwoCallsAnswered(ByVal frm As frmACDAgent)
+        LogInReady(frm)
+        Switch("CALL 5551111")
+        Assert.True(WaitFor(Function() CallsShown() = "I 5551111;"))
+        frm.tbtAnswer.PerformClick()
+        Switch("CALL 5552222")
+        Assert.True(WaitFor(Function() CallsShown() = "B 5551111;I 5552222;"))
+        frm.tbtAnswer.PerformClick()
+        Assert.True(WaitFor(Function() CallsShown() = "L 5551111;B 5552222;"))
+    End Sub
+
     <Fact> Public Sub DisconnectAndHoldActOnTheCallShown()
         Using frm As frmACDAgent = NewAgentWindow()
-            LogInReady(frm)
-            Switch("CALL 5551111")
-            Assert.True(WaitFor(Function() CallsShown() = "I 5551111;"))
-            frm.tbtAnswer.PerformClick()
-            Switch("CALL 5552222")
-            Assert.True(WaitFor(Function() CallsShown() = "B 5551111;I 5552222;"))
-            frm.tbtAnswer.PerformClick()
-            Assert.True(WaitFor(Function() CallsShown() = "L 5551111;B 5552222;"))
+            TwoCallsAnswered(frm)
 
             ' The call shown is the one released; the held caller comes back and is the one held.
             frm.tbtRelease.PerformClick()
             Assert.True(WaitFor(Function() CallsShown() = "B 5551111;"))
             frm.tbtHold.PerformClick()
             Assert.True(WaitFor(Function() CallsShown() = "L 5551111;"))
+        End Using
+    End Sub
+
+    <Fact> Public Sub HeldCallerHangingUpFinishesOnlyThatCallsPop()
+        Using frm As frmACDAgent = NewAgentWindow()
+            TwoCallsAnswered(frm)
+            Dim popHeld As dlgScreenPop = frm.dlgPopList(0)
+            Dim popTalking As dlgScreenPop = frm.dlgPopList(1)
+
+            ' The held caller hangs up: its pop is finished, and the pop of the call still talking stays.
+            Switch("HANGUP 5551111")
+            Assert.True(WaitFor(Function() CallsShown() = "B 5552222;"))
+            Assert.True(WaitFor(Function() Not frm.dlgPopList.Contains(popHeld) OrElse popHeld.btnCancel.Text = "&Close"))
+            Assert.Contains(popTalking, frm.dlgPopList)
+            Assert.NotEqual("&Close", popTalking.btnCancel.Text)
         End Using
     End Sub
 

@@ -23,6 +23,8 @@ Public Class HotkeyTests
             Assert.True(ticker.Visible)
             frm.AssignHotKey("Answer Call", "Ctrl+1")
             ticker.AssignHotKey("Disconnect Call", "Ctrl+Alt+H")
+            ' A key with no modifier, shorter than "Ctrl+", is left unassigned.
+            frm.AssignHotKey("Toggle Hold", "F5")
 
             Assert.StartsWith("OK ", Switch("CALL 5551234 split=011000100001"))
             Assert.True(WaitFor(Function() CallsShown() = "I 5551234;"))

@@ -5,8 +5,9 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' File > Options, Hotkeys tab: a key given to an action reaches the agent's hotkey list, its menu
 ''' and Data\HotKeyList.xml; a key another action already has is refused and nothing changes. General
-''' tab: the default break is one of the breaks agents may take. The contact manager and the caller
-''' fields chosen on the CIM and Screen Pop tabs reach the next screen pop.
+''' tab: the default break is one of the breaks agents may take, and an answer delay of 0 holds at the
+''' next login. The contact manager and the caller fields chosen on the CIM and Screen Pop tabs reach
+''' the next screen pop.
 ''' </summary>
 Public Class OptionsDialogTests
 
@@ -74,6 +75,7 @@ Public Class OptionsDialogTests
     <Fact> Public Sub ContactManagerAndCallerFieldsChosenReachTheNextPop()
         Dim strSaved As Object = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", "0")
         Dim nSaved As Integer = modCommon.strCIMSelected
+        Dim strDelaySaved As String = modCommon.strAutoAnswerTime
         ' OK writes the log folder to SmartCall.ini beside the program, here the test runner.
         Dim strIni As String = IO.Path.Combine(Application.StartupPath, "SmartCall.ini")
         Dim strIniSaved As String = If(IO.File.Exists(strIni), IO.File.ReadAllText(strIni), Nothing)
@@ -99,9 +101,16 @@ Public Class OptionsDialogTests
                 Assert.True(dlg.dgvInfo.BeginEdit(False))
                 dlg.dgvInfo.CurrentCell.Value = False
                 dlg.txtPath.Text = IO.Path.GetTempPath()
+                ' An answer delay of 0 seconds, which the field takes, is applied and kept for the agent.
+                dlg.txtDelay.Text = "0"
                 Click(dlg.btnOK)
                 Assert.Equal("", String.Join("|", closer.Texts))
                 Assert.Equal("2", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", ""))
+                closer.Answer = DialogResult.Yes
+                frm.tbtLogin.PerformClick()
+                Assert.True(WaitFor(Function() Not frm.bLoggedIn))
+                LogInReady(frm)
+                Assert.Equal("0", modCommon.strAutoAnswerTime)
 
                 Switch("CALL 5553333 cust=C44")
                 Assert.True(WaitFor(Function() frm.dlgPopList.Count = 1 AndAlso frm.dlgScreenPop.Visible))
@@ -112,6 +121,8 @@ Public Class OptionsDialogTests
                 closer.Stop()
                 If strIniSaved Is Nothing Then IO.File.Delete(strIni) Else IO.File.WriteAllText(strIni, strIniSaved)
                 modCommon.strCIMSelected = nSaved
+                modCommon.strAutoAnswerTime = strDelaySaved
+                Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACD\Agent\Environments\View\1001", True)?.DeleteValue("Auto Answer Time", False)
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", strSaved)
             End Try
         End Using
