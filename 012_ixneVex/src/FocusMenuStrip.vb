@@ -3,8 +3,9 @@ Imports System.Windows.Forms
 Public Class FocusMenuStrip
   Inherits MenuStrip
   Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-    ' With no open forms, every message passes through.
-    If Application.OpenForms.Count > 0 AndAlso Me.FindForm() IsNot Nothing AndAlso Not Me.FindForm().ContainsFocus Then
+    ' With no open forms, or no form hosting the strip, every message passes through.
+    Dim hostForm As Form = Me.FindForm()
+    If Application.OpenForms.Count > 0 AndAlso hostForm IsNot Nothing AndAlso Not hostForm.ContainsFocus Then
       Select Case m.Msg
         Case &H200 ' WM_MOUSEMOVE
           ' Swallowed so hovering never highlights items while the form lacks focus.
