@@ -150,16 +150,15 @@ Partial Friend Class frmACDAgent
             Dim bKey As Microsoft.Win32.RegistryKey
             Dim newKey As Microsoft.Win32.RegistryKey
             Dim i As Integer
-            Dim j As Integer
 
             'remove all Breaks 2-dec-2012
             bKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.CurrentUser, Microsoft.Win32.RegistryView.Default)
-            ' Deletes Break1 to BreakN by name, where N is the value count read once when the loop
-            ' starts, so breaks dropped from strBreaks do not remain after the save below.
+            ' Deletes every value the key holds by its own name, so breaks dropped from strBreaks do
+            ' not remain after the save below, even where an empty entry left a gap in the names.
             newKey = bKey.OpenSubKey("Software\ACD\Agent\Breaks List", True)
             If Not newKey Is Nothing Then
-                For j = 1 To newKey.ValueCount
-                    newKey.DeleteValue("Break" & CStr(j))
+                For Each strValueName As String In newKey.GetValueNames()
+                    newKey.DeleteValue(strValueName)
                 Next
                 newKey.Close()
             End If

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 ''' and Data\HotKeyList.xml; a key another action already has is refused and nothing changes. General
 ''' tab: the default break is one of the breaks agents may take, and an answer delay of 0 holds at the
 ''' next login. The contact manager and the caller fields chosen on the CIM and Screen Pop tabs reach
-''' the next screen pop.
+''' the next screen pop. Closing the window saves the breaks over an earlier list that has a gap.
 ''' </summary>
 Public Class OptionsDialogTests
 
@@ -126,6 +126,32 @@ Public Class OptionsDialogTests
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\ACD\Agent\Environments", "CIM Value", strSaved)
             End Try
         End Using
+    End Sub
+
+    <Fact> Public Sub ClosingTheWindowSavesTheBreaksOverAListWithAGap()
+        Const strKey As String = "HKEY_CURRENT_USER\Software\ACD\Agent\Breaks List"
+        For Each n As Integer In {1, 3, 9}
+            Microsoft.Win32.Registry.SetValue(strKey, "Break" & n, "old " & n)
+        Next
+        ' Closing the window ends the program: Application.Exit closes every open form, so none is left from an
+        ' earlier case.
+        For Each frmLeft As Form In Application.OpenForms.Cast(Of Form).ToList()
+            frmLeft.Dispose()
+        Next
+        Dim closer As New BoxAnswerer()
+        Try
+            Dim frm As frmACDAgent = NewAgentWindow()
+            LogInReady(frm)
+            frm.Close()
+            frm.Dispose()
+            closer.Stop()
+            Assert.Equal(0, closer.Shown)
+            Assert.Equal("2^Meal Break^Y", Microsoft.Win32.Registry.GetValue(strKey, "Break2", Nothing))
+            Assert.Null(Microsoft.Win32.Registry.GetValue(strKey, "Break9", Nothing))
+        Finally
+            closer.Stop()
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Breaks List", False)
+        End Try
     End Sub
 
 End Class
