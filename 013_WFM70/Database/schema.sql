@@ -322,15 +322,17 @@ CREATE TABLE IF NOT EXISTS SMC_IODS_CAMPINFO (
   C32_CAMPNAME_0 VARCHAR(32)
 );
 
--- DeleteCallBack_Proc @Mode, @SDate, @EDate, @State (CallBack_Del.aspx): deletes the callbacks
--- (@Mode '4') or abandoned calls ('5' -> CALL_TYPE '9') of the days @SDate to @EDate (yyyyMMdd),
--- all of them (@State '%') or those in call state @State; returns the number of rows deleted.
-CREATE OR REPLACE FUNCTION DeleteCallBack_Proc(p_mode VARCHAR, p_sdate VARCHAR, p_edate VARCHAR, p_state VARCHAR)
+-- DeleteCallBack_Proc @Mode, @SDate, @EDate, @State, @Center, @Gid (CallBack_Del.aspx): deletes the
+-- callbacks (@Mode '4') or abandoned calls ('5' -> CALL_TYPE '9') of the days @SDate to @EDate
+-- (yyyyMMdd) in center @Center and split @Gid (area;primary;secondary), all of them (@State '%') or
+-- those in call state @State; returns the number of rows deleted.
+CREATE OR REPLACE FUNCTION DeleteCallBack_Proc(p_mode VARCHAR, p_sdate VARCHAR, p_edate VARCHAR, p_state VARCHAR, p_center VARCHAR, p_gid VARCHAR)
 RETURNS INT LANGUAGE plpgsql AS $$
 DECLARE n INT;
 BEGIN
   DELETE FROM SMC_CALL_BACK
    WHERE CALL_TYPE = CASE p_mode WHEN '5' THEN '9' ELSE p_mode END
+     AND CENTER_ID = p_center AND AREA_CODE || ';' || PRIMARY_GID || ';' || SECOND_GID = p_gid
      AND CALL_DT >= to_timestamp(p_sdate, 'YYYYMMDD')::timestamp
      AND CALL_DT < to_timestamp(p_edate, 'YYYYMMDD')::timestamp + interval '1 day'
      AND (p_state = '%' OR coalesce(CALL_STATE, '0') = p_state);

@@ -6,7 +6,7 @@
   <title id="pageTitle" runat="server">Delete Callbacks</title>
   <script type="text/javascript">
     // Delete posts the form: DeleteCallBack_Proc removes the callbacks (dt=CB) or abandoned calls (dt=AD) of the
-    // dates, all or the completed ones. The date boxes take the form of their lang (ko yyyy-mm-dd, de dd.mm.yyyy,
+    // split (gid) and dates, all or the completed ones. The date boxes take the form of their lang (ko yyyy-mm-dd, de dd.mm.yyyy,
     // en-us mm/dd/yyyy, else dd/mm/yyyy).
     function clickDelBtn() {
       return confirm(DEL_CONFIRM);

@@ -115,7 +115,9 @@ namespace WFM70.Conductor
 								new SqlParameter("@Mode", strDelType),
 								new SqlParameter("@SDate", sSelDate),
 								new SqlParameter("@EDate", eSelDate),
-								new SqlParameter("@State", rbl_result.SelectedValue)
+								new SqlParameter("@State", rbl_result.SelectedValue),
+								new SqlParameter("@Center", CurCenter),
+								new SqlParameter("@Gid", this.hd_selgroup.Value)
 							};
 		
 			//삭제개수
