@@ -94,7 +94,7 @@ SELECT A.*,
  B2.GROUP_NAME SHORTGNAME
 FROM
 (
- SELECT CALL_UNI_ID, 
+ SELECT CALL_UNI_ID, SVC_DT SORT_DT,
   CONVERT(VARCHAR(10), SVC_DT, {4})+'  '+CONVERT(VARCHAR, SVC_DT, 8) SVC_DT,
   ANI_INFO, 
   CASE CUST_ID1 WHEN 'NONE' THEN '' WHEN '*****' THEN '' ELSE CUST_ID1 END CUST_ID1,   
@@ -109,7 +109,7 @@ FROM
 WHERE (A.PRIMARY_GID = B1.PRIMARY_GID AND B1.SECOND_GID = '*****') 
  AND (A.PRIMARY_GID = B2.PRIMARY_GID AND A.SECOND_GID = B2.SECOND_GID) 
  AND A.AREA_CODE = C.AREA_CODE
-ORDER BY A.SVC_DT DESC ";
+ORDER BY A.SORT_DT DESC ";
 			sSql = string.Format(sSql, sCenter, SqlQuote(sSTime), SqlQuote(sETime), SqlQuote(sKey), sDateType );
 			
 			using (System.Data.DataSet ds = Lib.WfmDbHelper.WfmExecuteDataset(sConn, sSql)) 
@@ -295,7 +295,7 @@ ORDER BY SVC_DT DESC ";
 				case "C":  sRet = m_sManager.GetStringRes("CallType_RmtAns");        break;
 				case "D":  sRet = m_sManager.GetStringRes("CallType_RmtAban");       break;
 			}			
-			return m_sManager.GetStringRes(sRet);
+			return sRet;
 		}
 	}
 }
