@@ -137,7 +137,8 @@ public class WebPagesOperationsTests : IDisposable
 		AgentsOnAgentPort();
 		AddAgent("t15cb", "Callback Agent", "2015");
 		db.Exec("INSERT INTO SMC_CALL_BACK (CENTER_ID, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_LOGID, CALL_TYPE, CALL_STATE, CALL_DT, START_DT, CUST_TELNO, CUST_ID2) " +
-			"VALUES ('00', 'Q5', 'P1500', 'S1510', 't15cb1', '4', '0', @p0, @p0, '0109998888', 'NONE'), ('00', 'Q5', 'P1500', 'S1510', 't15ab1', '9', '0', @p0, @p1, '0107776666', '1588')",
+			"VALUES ('00', 'Q5', 'P1500', 'S1510', 't15cb1', '4', '0', @p0, @p0, '0109998888', 'NONE'), ('00', 'Q5', 'P1500', 'S1510', 't15ab1', '9', '0', @p0, @p1, '0107776666', '1588'), " +
+			"('00', 'Q5', 'P1500', 'S1520', 't15cb2', '4', '0', @p0, @p0, '0109998887', 'NONE')",
 			DateTime.Today.AddHours(10), DateTime.Today.AddHours(10).AddSeconds(-40));
 		string list = "&" + Split + "&sdt=" + today + "&edt=" + today + "&sts=%25";
 
@@ -162,7 +163,7 @@ public class WebPagesOperationsTests : IDisposable
 		Assert.Contains("18828 127.0.0.1 CUC seq=0 tel= flag=S err=00000 rsv=00001 data=[********]", log);
 		Assert.Equal("t15cb", db.Scalar("SELECT AGENT_ID FROM SMC_CALL_BACK WHERE CALL_LOGID = 't15cb1'"));
 
-		// CallBack_Del: the callbacks of the day go, the abandoned call stays.
+		// CallBack_Del: the split's callbacks of the day go; the abandoned call and another split's callback stay.
 		page = site.Send("Conductor/CallBack_Del.aspx?dt=CB&gid=" + E("Q5;P1500;S1510"), null);
 		Assert.Contains("<input name=\"hd_selgroup\" id=\"hd_selgroup\" type=\"hidden\" value=\"Q5;P1500;S1510\" />", page);
 		string day = DateTime.Today.ToString("dd/MM/yyyy");
@@ -170,7 +171,7 @@ public class WebPagesOperationsTests : IDisposable
 		page = site.Send("Conductor/CallBack_Del.aspx", SiteSession.Hidden(page) + "tb_selgroup=" + E(group) + "&td_sdate=" + E(day) +
 			"&td_edate=" + E(day) + "&rbl_result=%25&Btn_Ok=Delete");
 		Assert.Contains("<span id=\"lb_delresult\">Delete Count : [ 1 ]</span>", page);
-		Assert.Equal("t15ab1", db.Scalar("SELECT CALL_LOGID FROM SMC_CALL_BACK WHERE AREA_CODE = 'Q5'"));
+		Assert.Equal(2L, Convert.ToInt64(db.Scalar("SELECT COUNT(*) FROM SMC_CALL_BACK WHERE CALL_LOGID IN ('t15ab1', 't15cb2')")));
 	}
 
 	[Fact]
@@ -187,6 +188,12 @@ public class WebPagesOperationsTests : IDisposable
 		Assert.Contains("<a href=\"?tp=p&id=t15call1\" onclick=\"goP(this);return false;\">" + d + "  11:00:00</a></td><td>0105551234</td><td>" + d +
 			"  11:01:00</td><td>11:01:30</td><td>Connected</td><td title=\"Test Area / Test Group / Test Split\">Test Split</td>",
 			site.Ax("Conductor/axCall_Trace.aspx", "tp=i&id=0105551&sdt=" + today + "&edt=" + today));
+		// Over several days the latest call comes first, though its date reads lower as text.
+		db.Exec("INSERT INTO SMC_VMS_CALL_LOG (CENTER_ID, CALL_UNI_ID, SVC_DT, ANI_INFO, CUST_ID1, AREA_CODE, PRIMARY_GID, SECOND_GID, CALL_TYPE) " +
+			"VALUES ('00', 't15call2', @p0, '0105552000', 'NONE', 'Q5', 'P1500', 'S1510', '3'), ('00', 't15call3', @p1, '0105552000', 'NONE', 'Q5', 'P1500', 'S1510', '3')",
+			new DateTime(2026, 1, 31, 11, 0, 0), new DateTime(2026, 2, 1, 11, 0, 0));
+		string days = site.Ax("Conductor/axCall_Trace.aspx", "tp=i&id=0105552&sdt=20260131&edt=20260201");
+		Assert.InRange(days.IndexOf("t15call3"), 0, days.IndexOf("t15call2"));
 		Assert.Contains("<td>" + d + "  11:04:00</td><td>00:03:00</td><td>Answered</td><td>Trace Agent</td>", site.Ax("Conductor/axCall_Trace.aspx", "tp=p&id=t15call1"));
 		Assert.Contains("<td>Connected</td><td>Test Split</td>", site.Ax("Conductor/axCall_Trace.aspx", "tp=q&id=t15call1"));
 		Assert.Contains("<td>11:01:00</td><td>11:04:00</td><td>00:03:00</td><td>ACD In</td><td>0105551234</td>",
