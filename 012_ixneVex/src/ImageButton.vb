@@ -211,6 +211,14 @@ Partial Public Class ImageButton
         OnClick(EventArgs.Empty)
     End Sub
     ''' <summary>
+    ''' As a button does, a click hands DialogResult to the form, so a modal dialog closes with it.
+    ''' </summary>
+    Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        Dim frm As System.Windows.Forms.Form = Me.FindForm()
+        If Not frm Is Nothing Then frm.DialogResult = _DialogResult
+        MyBase.OnClick(e)
+    End Sub
+    ''' <summary>
     ''' Becoming or leaving the form's default button does not change how this button looks.
     ''' </summary>
     Protected Sub NotifyDefault(ByVal value As Boolean) Implements IButtonControl.NotifyDefault
