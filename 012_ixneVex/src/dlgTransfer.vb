@@ -138,7 +138,9 @@ Public Class dlgTransfer
             nodeTmp = nodeTmp.Parent
         Next
 
-        If nodeTmp.Name = "ndeSplit" Then 'If the destination type is a Split
+        ' Only a secondary group (level 3) is named by its group ID; an area or primary group with
+        ' no splits below it is a leaf too, but its name is only the tree's own key.
+        If nodeTmp.Name = "ndeSplit" AndAlso nLvl = 3 Then 'If the destination type is a Split
             If lvAgtList.Visible Then 'Set the Agent panel invisible
                 Me.Height = 365
                 Me.lvAgtList.Visible = False
