@@ -42,7 +42,8 @@ Public Class dlgCallLog
 
         Dim i As Integer
 
-        ' Clears the visible ticks in both grids so the next show starts with nothing ticked.
+        ' Clears the visible ticks in both grids, and the toggles that follow them, so the next
+        ' show starts with nothing ticked.
         For i = 0 To dgvAbandon.Rows.Count - 1
             dgvAbandon.Rows(i).Cells(0).Value = False
         Next
@@ -50,6 +51,7 @@ Public Class dlgCallLog
         For i = 0 To dgvCallback.Rows.Count - 1
             dgvCallback.Rows(i).Cells(0).Value = False
         Next
+        Array.Clear(bSelArr, 0, bSelArr.Length)
 
         Me.DialogResult = DialogResult.OK
         nSelCnt = 0
