@@ -67,6 +67,7 @@ Public Class CallListsAndFavouritesTests
             Dim dlg As dlgCallLog = OpenCallLog(ticker)
             Assert.Equal(0, dlg.vstType.SelectedIndex)
             Assert.Equal(nBefore + 1, dlg.dgvAbandon.Rows.Count)
+            Assert.Equal("Cust #", dlg.dgvAbandon.Columns(3).HeaderText)
             Assert.Equal("(800)555-0100", ticker.abdCalls(0).Caller)
             Assert.Equal("18152207", ticker.abdCalls(0).CustID)
             Dim dteClosed As Date = ticker.abdCalls(0).DateRec
@@ -93,6 +94,7 @@ Public Class CallListsAndFavouritesTests
             Dim dlg As dlgCallLog = OpenCallLog(ticker)
             Assert.Equal(1, dlg.vstType.SelectedIndex)
             Assert.Equal(nBefore + 1, dlg.dgvCallback.Rows.Count)
+            Assert.False(dlg.dgvCallback.Columns(4).Visible)
             Assert.Equal("(800)555-0101", ticker.cbkCalls(0).Callback)
             Dim dteClosed As Date = ticker.cbkCalls(0).DateRec
 
