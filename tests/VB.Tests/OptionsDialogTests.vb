@@ -129,9 +129,8 @@ Public Class OptionsDialogTests
     End Sub
 
     <Fact> Public Sub ClosingTheWindowSavesTheBreaksOverAListWithAGap()
-        Const strKey As String = "HKEY_CURRENT_USER\Software\ACD\Agent\Breaks List"
         For Each n As Integer In {1, 3, 9}
-            Microsoft.Win32.Registry.SetValue(strKey, "Break" & n, "old " & n)
+            Microsoft.Win32.Registry.SetValue(modCommon.REG_KEY_BREAKS, "Break" & n, "old " & n)
         Next
         ' Closing the window ends the program: Application.Exit closes every open form, so none is left from an
         ' earlier case.
@@ -144,10 +143,9 @@ Public Class OptionsDialogTests
             LogInReady(frm)
             frm.Close()
             frm.Dispose()
-            closer.Stop()
             Assert.Equal(0, closer.Shown)
-            Assert.Equal("2^Meal Break^Y", Microsoft.Win32.Registry.GetValue(strKey, "Break2", Nothing))
-            Assert.Null(Microsoft.Win32.Registry.GetValue(strKey, "Break9", Nothing))
+            Assert.Equal("2^Meal Break^Y", Microsoft.Win32.Registry.GetValue(modCommon.REG_KEY_BREAKS, "Break2", Nothing))
+            Assert.Null(Microsoft.Win32.Registry.GetValue(modCommon.REG_KEY_BREAKS, "Break9", Nothing))
         Finally
             closer.Stop()
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ACD\Agent\Breaks List", False)
